@@ -1,0 +1,54 @@
+Partial Class FrmYearAreaDetail
+    Inherits System.Windows.Forms.Form
+
+    Private WithEvents _chkFarmType_3 As System.Windows.Forms.CheckBox
+    Private WithEvents _chkFarmType_1 As System.Windows.Forms.CheckBox
+    Private WithEvents _txtField_9 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_8 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_7 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_6 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_5 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_4 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_3 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_0 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_10 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_11 As System.Windows.Forms.TextBox
+    Public WithEvents CboOther2Type As System.Windows.Forms.ComboBox
+    Private WithEvents _chkFarmType_7 As System.Windows.Forms.CheckBox
+    Private WithEvents _txtField_13 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_12 As System.Windows.Forms.TextBox
+    Private WithEvents _chkOtherProductType1_1 As System.Windows.Forms.CheckBox
+    Private WithEvents _chkOtherProductType1_2 As System.Windows.Forms.CheckBox
+    Private WithEvents _chkOtherProductType1_3 As System.Windows.Forms.CheckBox
+    Private WithEvents _chkOtherProductType2_1 As System.Windows.Forms.CheckBox
+    Private WithEvents _chkOtherProductType2_2 As System.Windows.Forms.CheckBox
+    Private WithEvents _chkOtherProductType2_3 As System.Windows.Forms.CheckBox
+    Private WithEvents _txtTotals_3 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_13 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_4 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_12 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_2 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_14 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_15 As System.Windows.Forms.TextBox
+    Private WithEvents _chkFarmType_14 As System.Windows.Forms.CheckBox
+    Private WithEvents _txtTotals_10 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_9 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_8 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_11 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_7 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_6 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_5 As System.Windows.Forms.TextBox
+    Private WithEvents _txtTotals_1 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_16 As System.Windows.Forms.TextBox
+    Private WithEvents _txtField_17 As System.Windows.Forms.TextBox
+    Private WithEvents _Line2_2 As System.Windows.Forms.Label
+    Private WithEvents _Line2_0 As System.Windows.Forms.Label
+    Private WithEvents _Line1_2 As System.Windows.Forms.Label
+    Private WithEvents _Line1_1 As System.Windows.Forms.Label
+    Private WithEvents _Line1_0 As System.Windows.Forms.Label
+    Private WithEvents _xlabels_13 As System.Windows.Forms.Label
+    Private WithEvents _xlabels_12 As System.Windows.Forms.Label
+    Private WithEvents _xlabels_11 As System.Windows.Forms.Label
+    Private WithEvents _xlabels_9 As System.Windows.Forms.Label
+    Private WithEvents _xlabels_7 As System.Windows.Forms.Label
+End Class
