@@ -16,7 +16,7 @@ export MONO_IOMAP=all
 export PROGRAMDATA="${PROGRAMDATA:-$(mktemp -d)}"
 out=$(mktemp -d)
 status=0
-xvfb-run -a mono "$runner" "${dlls[@]}" -noappdomain -xml "$out/results.xml" || status=$?
+xvfb-run -a mono "$runner" "${dlls[@]}" -xml "$out/results.xml" || status=$?
 python3 - "$out/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET
 r = ET.parse(sys.argv[1]).getroot()

@@ -219,7 +219,7 @@ Err_BackColourLocked:
                 Next
                 flexGrid.FillStyle = C1.Win.C1FlexGrid.Classic.FillStyleSettings.flexFillSingle
                 flexGrid.Enabled = False
-                flexGrid.FindRow(1)
+                flexGrid.TopRow = 1
             ElseIf editMode Then
                 ' Each found row has its tag cleared to 0, so the search moves on from lRow + 1
                 ' and ends at -1. Cell colours are left as painted.

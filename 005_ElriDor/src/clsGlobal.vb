@@ -50,6 +50,13 @@ Imports ElriDor.modCommon
         emCopy
         emRollover
         emSpecialFunction
+        emClientChoose
+        emNone
+        NOCURRENTRECORD
+        emFullDelete
+        emModeFunctional
+        EditYearBFinancial
+        EditYearBPhysical
     End Enum
 
     Enum ErResult
@@ -581,10 +588,13 @@ MsgError:
             fileWriter.WriteString(Environment.NewLine & "203.0.113.65     BRISALIN")
             If fileWriter.LastError > "" Then
                 MessageBox.Show(fileWriter.LastError, Application.ProductName)
+            Else
+                bHostFound = True
             End If
             fileWriter.CloseStream()
             fileWriter = Nothing
         End If
+        CheckHostsFileOk = bHostFound
 
 ExitFunction:
         Cursor.Current = Cursors.Default

@@ -1,0 +1,232 @@
+-- BrisaLin starting ("static") data: the rows the program reads before and while the year screens
+-- show, kept small. The same file is loaded into the synchronisation server replacement's
+-- database (stubs/FarmSync/make-server.sh), which serves these tables on Refresh Static Data.
+-- Load after Schema.sql and Queries.sql.
+--
+-- Formulas (DynamicField.Calculation/MonthCalculation, CalculationDynamicField.Description) use
+-- the calculation engine's grammar (ClsCalculation): a bare whole number is a data field id (its
+-- value for the year, or for the month in a month formula), <n> is the constant n, with + - * / ^
+-- and brackets. Every field a formula reads has a DynamicFieldDependancy row.
+-- No licence is granted here: no licence types, expiry dates or privileged (Godmode) passwords.
+
+INSERT INTO Version (ID, Version) VALUES (1, '5.03.08');
+
+-- Licence parameters read by ClsGlobal.LoadStaticData (whole numbers).
+INSERT INTO Settings (Description, Value) VALUES
+('DAYS_PER_ANNUALREPORT_LICENSE', '63'),
+('DAYS_PER_UPGRADETOPHYSICAL_LICENSE', '63'),
+('FREE_AREAS_PER_LICENSE', '1'),
+('MONTHS_PER_LICENSE', '12'),
+('MONTHS_THAT_UPGRADE_ALLOWED', '10');
+
+INSERT INTO [DateTime] (ClientAdjustment) VALUES (0);
+
+INSERT INTO StockType (ID, Name) VALUES
+(0, 'All'), (1, 'Dairy'), (2, 'Sheep'), (3, 'Beef'), (4, 'Other'), (5, 'Estimates'), (6, 'Other 2'), (7, 'Crop');
+
+-- Validation types = ClsValidate.EnumValidateType values.
+INSERT INTO ValidationType (ID, Description) VALUES
+(0, 'None'), (1, 'Zero only'), (2, 'Non zero'), (3, 'Cannot be blank'), (4, 'Exceeds maximum'),
+(7, 'Non negative'), (10, 'Zero preferred');
+
+-- Sections = the six year grids (grid index + 1); section 6 holds the reports.
+INSERT INTO DynamicFieldSection (ID, Name, Helptext) VALUES
+(1, 'Physical', 'Farm areas, production and stock numbers.'),
+(2, 'Financial', 'Income and expenses for the year.'),
+(3, 'Cash Flow', 'Monthly cash flow.'),
+(4, 'Analysis', 'Key ratios of the year.'),
+(5, 'Benchmarks', 'The year against its comparison years.'),
+(6, 'Reports', 'Printable reports.');
+
+-- Categories = top tabs. StockTypeID: 0 any, 1 dairy, 2 sheep, 3 beef, 4 other, 6 other2, 7 crop.
+-- 100 is the stock reconciliation category (shown with Use Stock Reconciliation).
+INSERT INTO DynamicFieldCategory (ID, SectionID, Category, StockTypeID, Order_) VALUES
+(1, 1, 'Farm', 0, 1),
+(2, 1, 'Dairy', 1, 2),
+(3, 1, 'Sheep', 2, 3),
+(4, 1, 'Beef', 3, 4),
+(100, 1, 'Stock Reconciliation', 0, 5),
+(20, 2, 'Income && Expenses', 0, 1),
+(30, 3, 'Cash Flow', 0, 1),
+(40, 4, 'Key Ratios', 0, 1),
+(50, 5, 'Benchmarks', 0, 1),
+(61, 6, 'Reports', 0, 1);
+
+-- Sub-categories = side tabs. Monthly ones show the twelve (thirteen) month columns.
+INSERT INTO DynamicFieldSubCategory (ID, CategoryID, Name, ReportName, Monthly, StockTypeID, Helptext, Order_) VALUES
+(10, 1, 'Areas', 'Farm Areas', 0, 0, 'Areas come from the year''s area details.', 1),
+(20, 2, 'Milk Production', 'Dairy Production', 0, 1, 'Cows, production per cow and milk price.', 1),
+(31, 3, 'Sheep Trading', 'Sheep Trading', 0, 2, NULL, 1),
+(41, 4, 'Beef Trading', 'Beef Trading', 0, 3, NULL, 1),
+(1001, 100, 'Dairy Stock Rec', 'Dairy Stock Reconciliation', 0, 1, 'Opening and closing numbers, sales, purchases and deaths.', 1),
+(201, 20, 'Income', 'Income', 0, 0, NULL, 1),
+(202, 20, 'Expenses', 'Expenses', 0, 0, NULL, 2),
+(301, 30, 'Cash Flow', 'Cash Flow', 1, 0, 'Receipts and payments by month.', 1),
+(401, 40, 'Ratios', 'Key Ratios', 0, 0, NULL, 1),
+(501, 50, 'Production', 'Production Benchmarks', 0, 1, NULL, 1),
+(6101, 61, 'Dairy Summary', 'Dairy Summary', 0, 1, NULL, 1);
+
+-- DynamicField: (ID, SubCategoryID, FieldName, DynamicFieldOrder_, DataType, StockTypeID, LocaleField,
+--   Heading, Calculated, Displayed, ToolTip, CalculationID, Calculation, MonthCalculation,
+--   Month12Calculation, Month13Calculation, ShowMonthlyPercentages, ValidationTypeID,
+--   HideLeftColumns, HideRightColumns, AllowMonth13Edit, TaxScalar, AreaScalar)
+INSERT INTO DynamicField VALUES
+-- Farm / Areas: the values the year header (YearControl) writes on save, shown locked.
+(300, 10, 'Farm details', 10, 'String', 0, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(306, 10, 'Farm name', 20, 'String', 0, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(309, 10, 'Year', 30, 'Integer', 0, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(312, 10, 'Dairy effective area (ha)', 40, 'Double', 1, NULL, 0, 1, 1, 'From the area details.', 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
+(317, 10, 'Dairy young stock area (ha)', 45, 'Double', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
+(319, 10, 'Sheep area (ha)', 50, 'Double', 2, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
+(322, 10, 'Beef area (ha)', 60, 'Double', 3, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
+(327, 10, 'Total area (ha)', 70, 'Double', 0, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(8666, 10, 'Pasture energy (MJ ME/kg DM)', 80, 'Double', 1, NULL, 0, 0, 1, 'Defaults to the locale''s value.', 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(11187, 10, 'Financial year start month', 90, 'Integer', 0, NULL, 0, 0, 1, '1 = January ... 12 = December', 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(22, 10, 'Currency conversion rate', 100, 'Double', 0, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2207, 10, 'ACC levy', 110, 'CurrencyLocaleSpecific', 0, 'NZ', 0, 0, 1, 'Shown for New Zealand farms only.', 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(328, 10, 'Other stock type', 900, 'Integer', 4, NULL, 0, 1, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(11352, 10, 'Licence type', 910, 'String', 0, NULL, 0, 1, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(100328, 10, 'Other 2 stock type', 920, 'Integer', 6, NULL, 0, 1, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(200328, 10, 'Crop type', 930, 'Integer', 7, NULL, 0, 1, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- Dairy / Milk Production: inputs, a picklist, and calculated fields.
+(2000, 20, 'Milk production', 10, 'String', 1, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2001, 20, 'Cows milked', 20, 'IntegerStockNo', 1, NULL, 0, 0, 1, 'Peak cows milked', 0, NULL, NULL, NULL, NULL, 0, 7, 0, 0, 0, NULL, NULL),
+(2002, 20, 'Milk solids per cow (kg)', 30, 'Double', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2003, 20, 'Total milk solids (kg)', 40, 'Double', 1, NULL, 0, 1, 1, 'Cows milked x milk solids per cow', 0, '2001*2002', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2004, 20, 'Milk solids per effective ha (kg)', 50, 'Double', 1, NULL, 0, 1, 1, NULL, 0, '2003/312', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2005, 20, 'Milk price ($/kg MS)', 60, 'Currency3', 1, NULL, 0, 0, 1, 'Defaults to the locale''s price.', 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2006, 20, 'Milk revenue', 70, 'Currency', 1, NULL, 0, 1, 1, NULL, 0, '2003*2005', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2007, 20, 'Main fertiliser product', 80, 'ComboFert', 1, NULL, 0, 0, 1, 'Pick from the fertiliser products', 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2008, 20, 'Replacement rate', 90, 'Percent', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- Sheep and beef trading: a pair of the same name and order (split by SheepBeefSplitIds_*).
+(3100, 31, 'Sheep trading', 10, 'String', 2, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(3101, 31, 'Stock sold', 20, 'IntegerStockNo', 2, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(3102, 31, 'Average sale price', 30, 'Currency', 2, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(3103, 31, 'Sheep sales', 40, 'Currency', 2, NULL, 0, 1, 1, NULL, 0, '3101*3102', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(4100, 41, 'Beef trading', 10, 'String', 3, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(4101, 41, 'Stock sold', 20, 'IntegerStockNo', 3, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(4102, 41, 'Average sale price', 30, 'Currency', 3, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(4103, 41, 'Beef sales', 40, 'Currency', 3, NULL, 0, 1, 1, NULL, 0, '4101*4102', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- Dairy stock reconciliation: sections by DynamicFieldOrder_ (10000 stock rec, 20000 sales,
+-- 30000 purchases, 40000 reproduction & deaths); records of one order form one grid row.
+(5000, 1001, 'Dairy Stock Reconciliation', 10000, 'StringStockRec', 1, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5001, 1001, 'Opening numbers', 10010, 'StringStockRec', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5002, 1001, 'Cows', 10010, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5003, 1001, 'Heifers', 10010, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5010, 1001, 'Sales', 20000, 'StringStockRec', 1, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5011, 1001, 'Numbers sold', 20010, 'StringStockRec', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5012, 1001, 'Cows', 20010, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5013, 1001, 'Heifers', 20010, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5020, 1001, 'Purchases', 30000, 'StringStockRec', 1, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5021, 1001, 'Numbers bought', 30010, 'StringStockRec', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5022, 1001, 'Cows', 30010, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5023, 1001, 'Heifers', 30010, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5030, 1001, 'Reproduction && Deaths', 40000, 'StringStockRec', 1, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5031, 1001, 'Deaths', 40010, 'StringStockRec', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5032, 1001, 'Cows', 40010, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(5033, 1001, 'Heifers', 40010, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- Income & Expenses.
+(2100, 201, 'Income', 10, 'String', 0, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2101, 201, 'Milk revenue', 20, 'Currency', 1, NULL, 0, 1, 1, NULL, 0, '2006', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2102, 201, 'Other income', 30, 'Currency', 0, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, 1, NULL),
+(2103, 201, 'Total income', 40, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '2101+2102', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2200, 202, 'Expenses', 10, 'String', 0, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2201, 202, 'Wages', 20, 'Currency', 0, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, 1, NULL),
+(2202, 202, 'Animal health', 30, 'Currency', 0, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, 1, NULL),
+(2204, 202, 'Total expenses', 40, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '2201+2202', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2205, 202, 'Operating profit', 50, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '2103-2204', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2206, 202, 'Expenses as a share of income', 60, 'Percent', 0, NULL, 0, 1, 1, NULL, 0, '2204/2103', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- Cash flow: monthly inputs and a monthly calculation.
+(7000, 301, 'Cash flow', 10, 'String', 0, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(7001, 301, 'Receipts', 20, 'Currency', 0, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 1, 0, 0, 0, 0, NULL, NULL),
+(7002, 301, 'Payments', 30, 'Currency', 0, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 1, 0, 0, 0, 0, NULL, NULL),
+(7003, 301, 'Net cash', 40, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '7001-7002', '7001-7002', NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- Key ratios and benchmarks.
+(4010, 401, 'Key ratios', 10, 'String', 0, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(4011, 401, 'Operating profit per ha', 20, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '2205/327', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(4012, 401, 'Milk revenue per cow', 30, 'Currency', 1, NULL, 0, 1, 1, NULL, 0, '2006/2001', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(9010, 501, 'Production', 10, 'String', 1, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(9011, 501, 'Milk solids per cow (kg)', 20, 'Double', 1, NULL, 0, 1, 1, NULL, 0, '2002', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(9012, 501, 'Cows per effective ha', 30, 'Double', 1, NULL, 0, 1, 1, NULL, 0, '2001/312', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- Reports / Dairy Summary.
+(6100, 6101, 'Dairy summary', 10, 'String', 1, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(6101, 6101, 'Total milk solids (kg)', 20, 'Double', 1, NULL, 0, 1, 1, NULL, 0, '2003', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(6102, 6101, 'Milk solids per effective ha (kg)', 30, 'Double', 1, NULL, 0, 1, 1, NULL, 0, '2004', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(6103, 6101, 'Operating profit', 40, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '2205', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL);
+
+-- (DynamicFieldID read by) -> AffectedDynamicFieldID; types '' standard, 'MONTHS' month formula.
+INSERT INTO DynamicFieldDependancy (DynamicFieldID, AffectedDynamicFieldID, DependancyType, AffectedDependancyType) VALUES
+(2001, 2003, '', ''), (2002, 2003, '', ''),
+(2003, 2004, '', ''), (312, 2004, '', ''),
+(2003, 2006, '', ''), (2005, 2006, '', ''),
+(3101, 3103, '', ''), (3102, 3103, '', ''),
+(4101, 4103, '', ''), (4102, 4103, '', ''),
+(2006, 2101, '', ''),
+(2101, 2103, '', ''), (2102, 2103, '', ''),
+(2201, 2204, '', ''), (2202, 2204, '', ''),
+(2103, 2205, '', ''), (2204, 2205, '', ''),
+(2103, 2206, '', ''), (2204, 2206, '', ''),
+(7001, 7003, '', ''), (7002, 7003, '', ''),
+(7001, 7003, 'MONTHS', 'MONTHS'), (7002, 7003, 'MONTHS', 'MONTHS'),
+(2205, 4011, '', ''), (327, 4011, '', ''), (2006, 4012, '', ''), (2001, 4012, '', ''),
+(2002, 9011, '', ''), (2001, 9012, '', ''), (312, 9012, '', ''),
+(2003, 6101, '', ''), (2004, 6102, '', ''), (2205, 6103, '', '');
+
+-- Formulas outside DynamicField: CalculationID 10 = a new year's default values; CalculationID =
+-- DynamicFieldID = lookup by locale (Constant = locale or 'Default'); CalculationID 1378 = the
+-- rollover fields (Sign = stock tab, Constant = heading format of Stock_PrimaryNumbers,
+-- DynamicFieldID_Operator = field whose value is carried over).
+INSERT INTO CalculationDynamicField (DynamicFieldID, CalculationID, Description, Sign, Constant, Order_, DynamicFieldID_Operator) VALUES
+(22, 10, '<1>', '+', 'Default', 1, 0),
+(11187, 10, '<7>', '+', 'Default', 2, 0),
+(2005, 10, '<7.5>', '+', 'Default', 3, 0),
+(2005, 2005, '<7.5>', '+', 'NZ', 1, 0),
+(2005, 2005, '<6>', '+', 'Default', 2, 0),
+(312, 1378, NULL, 'Dairy', 'H', 1, 312),
+(317, 1378, NULL, 'Dairy', '', 2, 317),
+(2001, 1378, NULL, 'Dairy', 'IP', 3, 2001),
+(319, 1378, NULL, 'Sheep', 'H', 1, 319),
+(3102, 1378, NULL, 'Sheep', '', 2, 3102),
+(3101, 1378, NULL, 'Sheep', 'IP', 3, 3101);
+
+INSERT INTO Locale (Name, Description, GroupTaxRate, OpportunityCostOfCapital, PastureMJperKilogramDM) VALUES
+('NZ', 'New Zealand', 0.28, 0.06, '11'),
+('AU', 'Australia', 0.30, 0.07, '10.5');
+
+INSERT INTO Location (Name, NoHotDays, EnergyHot, NoColdDays, EnergyCold) VALUES
+('Waikato', 10, 1.5, 20, 2),
+('Canterbury', 15, 1.5, 35, 2.5);
+
+INSERT INTO PicklistHeader (ID, PicklistName) VALUES (1, 'OPERATORSTATUS'), (2, 'OTHERFARMTYPE');
+INSERT INTO Picklist (PicklistID, GroupingID, PicklistEntry, PicklistOrder) VALUES
+(1, 1, 'Owner operator', 1), (1, 2, 'Sharemilker', 2), (1, 3, 'Lessee', 3),
+(2, 1, 'Deer', 1), (2, 2, 'Goats', 2), (2, 3, 'Alpacas', 3);
+
+INSERT INTO SalarySteps (Locale, Type, Order_, Step, Scalar, Cutoff) VALUES
+('Default', 'Dairy_Manager', 1, 200, 250, 0),
+('Default', 'Dairy_Manager', 2, -1, 150, 0);
+
+INSERT INTO FertiliserProducts (ID, Description, [Order], N, P, K, S, Mg, Ca) VALUES
+(1, 'Urea', 1, 46, 0, 0, 0, 0, 0),
+(2, 'Superphosphate', 2, 0, 9, 0, 11, 0, 20),
+(3, 'Potassic super', 3, 0, 6, 17, 8, 0, 14);
+
+INSERT INTO LicenseSettings (Locale, Amount, TaxRate, TaxDesc, Taxable, Currency) VALUES
+('New Zealand', '150', '0.15', 'GST', 1, 'NZD'),
+('Australia', '140', '0.1', 'GST', 1, 'AUD');
+
+-- 8 is the system account type (not offered for new groups).
+INSERT INTO GroupType (ID, Description) VALUES
+(1, 'Discussion Group'), (2, 'Consultant Clients'), (8, 'BrisaLin Account');
+
+INSERT INTO HelpText (Description, [Help Text]) VALUES
+('General Help Text', 'Enter the year''s areas, then work through the tabs from left to right.'),
+('Comparison Years Help Text', 'Move the years to compare into the right-hand list, in the order wanted.'),
+('Column Sizing', 'Drag a column edge to resize it; the width is kept for this screen.');
+
+INSERT INTO Token (Token, TextToSubstitute, CalculationId, IsOther2, Locale) VALUES
+('$', '$', 2, 0, 'NZ'),
+('$', 'A$', 2, 0, 'AU'),
+('<stock>', 'hinds', 3, 0, 'Deer'),
+('<stock>', 'does', 3, 1, 'Goats'),
+('<stock>', 'stock', 3, 0, 'Default');
