@@ -168,6 +168,12 @@ Public Class LineData
         End Set
     End Property
 
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As LineLimit
+        Get
+            Return _dataUsed(Index)
+        End Get
+    End Property
+
     Public Property DataUsed() As LineLimit()
         Get
             Return _dataUsed

@@ -61,11 +61,9 @@ Public Class MainLine
     End Sub
 #End Region
 
-    ''' <summary>
-    ''' Only sub lines are cleared. Values in the main definition are kept.
-    ''' </summary>
     Public Sub Clear()
         Dim i As Integer
+        _definition.Clear()
         For i = 0 To _subDefinitions.Length - 1
             _subDefinitions(i).Clear()
         Next
@@ -140,6 +138,12 @@ Public Class MainLine
         Set(ByVal Value As LineData)
             _subDefinitions(Index) = Value
         End Set
+    End Property
+
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As LineData
+        Get
+            Return _subDefinitions(Index)
+        End Get
     End Property
 
     Public Property SubDefinitions() As LineData()

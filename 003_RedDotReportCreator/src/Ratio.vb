@@ -173,7 +173,7 @@ Public Class Ratio
         End Set
     End Property
 
-    Public Property Data() As MainLine()
+    Public Property DataArray() As MainLine()
         Get
             Return _data
         End Get

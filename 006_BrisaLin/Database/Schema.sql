@@ -88,7 +88,7 @@ CREATE TABLE DynamicField (
 CREATE INDEX IX_DynamicField_SubCategory ON DynamicField(SubCategoryID, DynamicFieldOrder_);
 
 -- DependancyType / AffectedDependancyType: 'MONTHS', 'MONTH12', 'MONTH13' or '' (standard).
--- DynamicFieldID is the field read by AffectedDynamicFieldID's formula.
+-- DynamicFieldID is the calculated field, AffectedDynamicFieldID a field its formula reads.
 CREATE TABLE DynamicFieldDependancy (
     ID INTEGER PRIMARY KEY AUTOINCREMENT,
     DynamicFieldID INTEGER NOT NULL REFERENCES DynamicField(ID) ON DELETE CASCADE,

@@ -6,7 +6,8 @@
 -- Formulas (DynamicField.Calculation/MonthCalculation, CalculationDynamicField.Description) use
 -- the calculation engine's grammar (ClsCalculation): a bare whole number is a data field id (its
 -- value for the year, or for the month in a month formula), <n> is the constant n, with + - * / ^
--- and brackets. Every field a formula reads has a DynamicFieldDependancy row.
+-- and brackets; the word LookupCalculationByLocale takes the field's CalculationDynamicField row for
+-- the farm's locale (or 'Default'). Every field a formula reads has a DynamicFieldDependancy row.
 -- No licence is granted here: no licence types, expiry dates or privileged (Godmode) passwords.
 
 INSERT INTO Version (ID, Version) VALUES (1, '5.03.08');
@@ -98,6 +99,7 @@ INSERT INTO DynamicField VALUES
 (2006, 20, 'Milk revenue', 70, 'Currency', 1, NULL, 0, 1, 1, NULL, 0, '2003*2005', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (2007, 20, 'Main fertiliser product', 80, 'ComboFert', 1, NULL, 0, 0, 1, 'Pick from the fertiliser products', 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (2008, 20, 'Replacement rate', 90, 'Percent', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(2009, 20, 'District milk price ($/kg MS)', 100, 'Currency3', 1, NULL, 0, 1, 1, 'The locale''s reference price.', 2009, 'LookupCalculationByLocale', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 -- Sheep and beef trading: a pair of the same name and order (split by SheepBeefSplitIds_*).
 (3100, 31, 'Sheep trading', 10, 'String', 2, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (3101, 31, 'Stock sold', 20, 'IntegerStockNo', 2, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
@@ -154,8 +156,11 @@ INSERT INTO DynamicField VALUES
 (6102, 6101, 'Milk solids per effective ha (kg)', 30, 'Double', 1, NULL, 0, 1, 1, NULL, 0, '2004', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (6103, 6101, 'Operating profit', 40, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '2205', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL);
 
--- (DynamicFieldID read by) -> AffectedDynamicFieldID; types '' standard, 'MONTHS' month formula.
-INSERT INTO DynamicFieldDependancy (DynamicFieldID, AffectedDynamicFieldID, DependancyType, AffectedDependancyType) VALUES
+-- Each row: (the field a formula reads, the calculated field); types '' standard, 'MONTHS' month
+-- formula. In the table the calculated field is DynamicFieldID and the field it reads is
+-- AffectedDynamicFieldID (BuildDynamicFieldDataStructures: a changed field recalculates the fields
+-- it supports; a calculation waits for the fields it depends on).
+INSERT INTO DynamicFieldDependancy (AffectedDynamicFieldID, DynamicFieldID, AffectedDependancyType, DependancyType) VALUES
 (2001, 2003, '', ''), (2002, 2003, '', ''),
 (2003, 2004, '', ''), (312, 2004, '', ''),
 (2003, 2006, '', ''), (2005, 2006, '', ''),
@@ -180,8 +185,8 @@ INSERT INTO CalculationDynamicField (DynamicFieldID, CalculationID, Description,
 (22, 10, '<1>', '+', 'Default', 1, 0),
 (11187, 10, '<7>', '+', 'Default', 2, 0),
 (2005, 10, '<7.5>', '+', 'Default', 3, 0),
-(2005, 2005, '<7.5>', '+', 'NZ', 1, 0),
-(2005, 2005, '<6>', '+', 'Default', 2, 0),
+(2009, 2009, '<7.5>', '+', 'NZ', 1, 0),
+(2009, 2009, '<6>', '+', 'Default', 2, 0),
 (312, 1378, NULL, 'Dairy', 'H', 1, 312),
 (317, 1378, NULL, 'Dairy', '', 2, 317),
 (2001, 1378, NULL, 'Dairy', 'IP', 3, 2001),

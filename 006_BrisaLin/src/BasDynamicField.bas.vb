@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports ElriDor.clsGlobal
 <System.Runtime.InteropServices.ProgId("BasDynamicField_NET.BasDynamicField")>
-Module BasDynamicField
+Public Module BasDynamicField
     ''' <summary>
     ''' The values 1 to 4 are used directly as array indexes, and index 0 is left unused.
     ''' </summary>
@@ -284,7 +284,7 @@ calcstrerr:
 
     End Function
 
-    Public Function DoImmediateCalcs(ByRef ocalc As ClsCalculation, ByVal simmedcalcln As String, ByVal calctype As EmCalculationType, ByVal lskipdynfieldid As Integer, ByRef objcontrol As Control) As Boolean
+    Public Function DoImmediateCalcs(ByRef ocalc As ClsCalculation, ByVal simmedcalcln As String, ByVal calctype As EmCalculationType, ByVal lskipdynfieldid As Integer, Optional ByRef objcontrol As Control = Nothing) As Boolean
 
         On Error GoTo dicsaerr
 

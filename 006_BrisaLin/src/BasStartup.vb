@@ -395,11 +395,12 @@ PROC_ERR:
         frmM.SbStatusBar.Items(0).Text = TranslateIfNecessaryFallback("Connecting to local database...")
         frmM.SbStatusBar.Refresh()
 
-        If ConnectToDB(UpgradeSupport.ElriDorclsGlobal_definst.GsCommand.Contains("BrisaLinDev"), bcmdlineoptdev) = False Then
+        Dim bMessageShown As Boolean
+        If ConnectToDB(UpgradeSupport.ElriDorclsGlobal_definst.GsCommand.Contains("BrisaLinDev"), bMessageShown) = False Then
             If UpgradeSupport.ElriDorclsGlobal_definst.Settings.ShowSplash Then
                 objfrmsplash.Hide()
             End If
-            If Not bcmdlineoptdev Then
+            If Not bMessageShown Then
                 MessageBox.Show(TranslateIfNecessaryFallback("Could Not connect to the local database"), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
             End If
             Environment.Exit(0)

@@ -49,6 +49,11 @@ Imports ElriDor
 
     'Expression properties
     Private mvarToken As String
+    ' getToken's expression, read position and character sets, kept between calls
+    Private msTokenExpr As String = ""
+    Private miTokenPos As Integer
+    Private msTokenWhitespace As String = ""
+    Private msTokenDelimiters As String = ""
 
 
     'Stored from EvaluateMonth
@@ -199,7 +204,7 @@ ErrorRoutine:
 
     End Function
 
-    Public Function DoCalculation(ByVal bquick As Boolean, ByRef ucgrid As Control, ByVal bupdategrid As Boolean, Optional ByVal lskipdynfieldid As Integer = 0) As Boolean
+    Public Function DoCalculation(ByVal bquick As Boolean, Optional ByRef ucgrid As Control = Nothing, Optional ByVal bupdategrid As Boolean = False, Optional ByVal lskipdynfieldid As Integer = 0) As Boolean
 
         On Error GoTo ErrorRoutine
 
@@ -356,8 +361,8 @@ ErrorRoutine:
         ResetProgress()
 
         UpgradeSupport.ElriDorclsGlobal_definst.InCalculations = False
-        ' A completed run returns False.
-        DoCalculation = False
+        ' A completed run returns True; an error leaves False.
+        DoCalculation = True
 
 ExitRoutine:
 
@@ -1040,7 +1045,7 @@ ErrorRoutine:
 
     End Sub
 
-    Public Function SaveDynamicFieldData(ByVal lDynamicFieldId As Integer, ByVal dfieldValue As Double, ByVal bBatchUpdates As Boolean) As Boolean
+    Public Function SaveDynamicFieldData(ByVal lDynamicFieldId As Integer, ByVal dfieldValue As Double, Optional ByVal bBatchUpdates As Boolean = False) As Boolean
 
         ' The number is formatted with the saving culture so it parses back the same way it is
         ' read.
@@ -1050,7 +1055,7 @@ ErrorRoutine:
 
     End Function
 
-    Public Function SaveDynamicFieldData(ByVal lDynamicFieldId As Integer, ByVal sFieldValue As String, ByVal bBatchUpdates As Boolean) As Boolean
+    Public Function SaveDynamicFieldData(ByVal lDynamicFieldId As Integer, ByVal sFieldValue As String, Optional ByVal bBatchUpdates As Boolean = False) As Boolean
 
         Dim lsuccess As Boolean
 
@@ -1110,7 +1115,7 @@ ErrorRoutine:
 
 
     'BUG 1095
-    Public Function SaveDynamicFieldMonthData(ByVal ldynamicfieldid As Integer, ByVal dmonthtotals() As Double, ByVal bbatchupdates As Boolean) As Boolean
+    Public Function SaveDynamicFieldMonthData(ByVal ldynamicfieldid As Integer, ByVal dmonthtotals() As Double, Optional ByVal bbatchupdates As Boolean = False) As Boolean
 
         On Error GoTo ErrorRoutine
 
@@ -1226,7 +1231,7 @@ ErrorRoutine:
     End Function
 
     'BUG 1095
-    Public Function SaveDynamicFieldSingleMonth(ByVal ldynamicfieldid As Integer, ByVal imonth As Integer, ByVal dmonthtotal As Double, ByVal bbatchupdates As Boolean) As Boolean
+    Public Function SaveDynamicFieldSingleMonth(ByVal ldynamicfieldid As Integer, ByVal imonth As Integer, ByVal dmonthtotal As Double, Optional ByVal bbatchupdates As Boolean = False) As Boolean
 
         Dim lsuccess As Boolean
 
@@ -1964,7 +1969,7 @@ ErrorRoutine:
                     If bUpdateGrid = True Then
                         If TypeOf (ucgrid) Is PasswordGrid Then
 
-                            CType(ucgrid, PasswordGrid).UpdateOneCell(iDynamicFieldId, PasswordGrid.EnumPasswordGridInfoColumns.colMonth12, sSaveData)
+                            CType(ucgrid, PasswordGrid).UpdateOneCell(iDynamicFieldId, PasswordGrid.EnumPasswordGridInfoColumns.colEditableLast - 1, sSaveData)
 
                         Else
                             MessageBox.Show("Function oneCalculation() wasn't passed either a PasswordGrid or a FrmStockReconcil." _
@@ -2452,6 +2457,65 @@ ErrorRoutine:
         mvarToken = getToken(String.Empty, "", "")
 
     End Sub
+
+    ''' <summary>
+    ''' Returns the next token of the expression. A call with whitespace or delimiters given starts
+    ''' a new expression; later calls pass empty strings and read on. At the end it returns "".
+    ''' A token is one delimiter, a whole "&lt;...&gt;" constant, or a word. A whole number is a
+    ''' dynamic field ID and is returned as that field's value (its month value when a month is
+    ''' being evaluated); a word naming one of the lookup functions returns that lookup for the
+    ''' field being calculated; any other word is returned as it is.
+    ''' </summary>
+    Private Function getToken(ByVal expr As String, ByVal whitespace As String, ByVal delimiters As String) As String
+
+        Dim iStart As Integer
+        Dim lId As Integer
+        Dim sWord As String
+
+        If whitespace <> "" Or delimiters <> "" Then
+            msTokenExpr = expr & ""
+            msTokenWhitespace = whitespace
+            msTokenDelimiters = delimiters
+            miTokenPos = 0
+        End If
+
+        Do While miTokenPos < msTokenExpr.Length AndAlso msTokenWhitespace.IndexOf(msTokenExpr.Chars(miTokenPos)) >= 0
+            miTokenPos += 1
+        Loop
+        If miTokenPos >= msTokenExpr.Length Then Return ""
+
+        iStart = miTokenPos
+        If msTokenExpr.Chars(miTokenPos) = "<"c Then
+            miTokenPos = msTokenExpr.IndexOf(">"c, iStart)
+            If miTokenPos < 0 Then miTokenPos = msTokenExpr.Length - 1
+            miTokenPos += 1
+            Return msTokenExpr.Substring(iStart, miTokenPos - iStart)
+        ElseIf msTokenDelimiters.IndexOf(msTokenExpr.Chars(miTokenPos)) >= 0 Then
+            miTokenPos += 1
+            Return msTokenExpr.Substring(iStart, 1)
+        End If
+
+        Do While miTokenPos < msTokenExpr.Length AndAlso msTokenWhitespace.IndexOf(msTokenExpr.Chars(miTokenPos)) < 0 AndAlso msTokenDelimiters.IndexOf(msTokenExpr.Chars(miTokenPos)) < 0
+            miTokenPos += 1
+        Loop
+        sWord = msTokenExpr.Substring(iStart, miTokenPos - iStart)
+
+        If Integer.TryParse(sWord, Globalization.NumberStyles.None, ClsGlobal.ConstFormatProviderForSaving, lId) Then
+            If miMonth > 0 Then
+                Return DynamicFieldMonthValues(lId)(miMonth - 1).ToString(ClsGlobal.ConstFormatProviderForSaving)
+            End If
+            Return DynamicFieldValue(lId, True)
+        End If
+
+        Select Case sWord.ToUpperInvariant()
+            Case "LOOKUPCALCULATIONBYLOCALE" : Return LookupCalculationByLocale(mlDynamicFieldID)
+            Case "LOOKUPCALCULATIONBYYEAR" : Return LookupCalculationByYear(mlDynamicFieldID)
+            Case "LOOKUPCALCULATIONBYLOCALEYEAR" : Return LookupCalculationByLocaleYear(mlDynamicFieldID)
+        End Select
+
+        Return sWord
+
+    End Function
 
 #End Region
 

@@ -15,7 +15,7 @@ Public Class ClsCalculationIDS
 	''' Returns False without adding when the pair is already present, or on any error, which is
 	''' logged.
 	''' </summary>
-	Public Function Add(ByVal ldynamicfieldid As Integer, ByVal calctype As BasDynamicField.EmCalculationType, ByVal scalculation As String) As Boolean
+	Public Function Add(ByVal ldynamicfieldid As Integer, ByVal calctype As BasDynamicField.EmCalculationType, Optional ByVal scalculation As String = "") As Boolean
 		
 		On Error GoTo FailedAdd
 		

@@ -695,7 +695,7 @@ ERROR_Renamed:
 
 			' Mode must be set before this call. In add mode no record is picked and the name
 			' stays blank.
-			If Mode <> ElriDor.ClsGlobal.EmEditMode.emAdd Then
+			If Mode <> ElriDor.ClsGlobal.EmEditMode.emNew Then
 				.Filter = " id = " & lid
 				If Not .EOF Then
 					' Appending "" turns a Null name into an empty string.

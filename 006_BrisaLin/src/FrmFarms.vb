@@ -50,7 +50,7 @@ Friend Class FrmFarms
         mobjFarm = New FrmFarm
 
         With mobjFarm
-            .Mode = ElriDor.ClsGlobal.EmEditMode.ModeDelete
+            .Mode = ElriDor.ClsGlobal.EmEditMode.emDelete
             .LoadRecord(lOldID)
             .ShowDialog()
         End With
@@ -117,7 +117,7 @@ ERR_CmdDelete:
 
         mobjFarm = New FrmFarm
         With mobjFarm
-            .Mode = ElriDor.ClsGlobal.EmEditMode.ModeEdit
+            .Mode = ElriDor.ClsGlobal.EmEditMode.emEdit
             .LoadRecord(mId)
             .ShowDialog()
         End With
@@ -181,7 +181,7 @@ ERR_CmdEdit:
         Dim oFarmGroup As FrmFarmGroup
         oFarmGroup = New FrmFarmGroup
         With oFarmGroup
-            .Mode = ElriDor.ClsGlobal.EmEditMode.ModeEdit
+            .Mode = ElriDor.ClsGlobal.EmEditMode.emEdit
             .LoadRecord(mId)
             .ShowDialog()
         End With
@@ -207,7 +207,7 @@ ERR_CmdEdit:
         mobjFarm = New FrmFarm
 
         With mobjFarm
-            .Mode = ElriDor.ClsGlobal.EmEditMode.ModeNew
+            .Mode = ElriDor.ClsGlobal.EmEditMode.emNew
             .ShowDialog()
         End With
 

@@ -325,7 +325,7 @@ L0:
         Me.Text = Me.Text & " v" & String.Format("{0}.{1:00}.{2:00}", CInt(sversion(0)), CInt(sversion(1)), CInt(sversion(3)))
 
         If ElriDorclsGlobal_definst.Settings.DebugMode Then
-            Text = Me.Text + " Build Date: " & BasStartup.ExeDateTime
+            Text = Me.Text + " Build Date: " & BasStartup.ExeDateTime("")
         End If
 
         EnableMenus()

@@ -254,7 +254,7 @@ PROC_ERR:
                     ' without a dynamic field ID are skipped.
                     For lRow As Integer = 1 To 3
                         'check if the row contains a number
-                        If .ValueMatrixFixed(lRow, enumGrdCols.colDynamicFieldID) > 0 Then
+                        If .get_ValueMatrixFixed(lRow, enumGrdCols.colDynamicFieldID) > 0 Then
                             ' The heading format text after "!" is a comma list of dynamic field
                             ' IDs to scale by this row's percentage. For example "H!12,15" at 0.1
                             ' turns stored values 200 and 80 into 220 and 88. A non-numeric item
@@ -263,7 +263,7 @@ PROC_ERR:
                             If llPos > 0 Then
                                 astrArrayControls = .TextMatrix(lRow, enumGrdCols.colHeadingFormat).Substring(llPos).Split(New [Char]() {","c})
                                 If astrArrayControls.GetUpperBound(0) >= 0 Then
-                                    pctIncrease = .ValueMatrixFixed(lRow, enumGrdCols.colPercentIncrease)
+                                    pctIncrease = .get_ValueMatrixFixed(lRow, enumGrdCols.colPercentIncrease)
                                     ' A percentage of zero leaves the listed fields untouched.
                                     If pctIncrease <> 0 Then 'see if there is an increase 
                                         For iLoop As Integer = 0 To astrArrayControls.GetUpperBound(0)
@@ -281,44 +281,44 @@ PROC_ERR:
                 ' Rollover_ScalarUpdate takes the new year ID, the total stock percentage from row
                 ' 3, the area percentage from row 1 and the stock type, in that order. Percentages
                 ' are fractions, so 0.05 means 5%.
-                lDouble1 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
-                lDouble2 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
-                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.Dairy}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
+                lDouble1 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
+                lDouble2 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
+                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.estDairy}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
             End If
 
             If SheepPresent Then
                 TabStripTop_TabPageActivate("Sheep")
-                lDouble1 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
-                lDouble2 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
-                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.Sheep}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
+                lDouble1 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
+                lDouble2 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
+                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.estSheep}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
             End If
 
             If BeefPresent Then
                 TabStripTop_TabPageActivate("Beef")
-                lDouble1 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
-                lDouble2 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
-                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.Beef}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
+                lDouble1 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
+                lDouble2 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
+                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.estBeef}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
             End If
 
             If OtherPresent Then
                 TabStripTop_TabPageActivate(MsOtherName)
-                lDouble1 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
-                lDouble2 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
-                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.Other}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
+                lDouble1 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
+                lDouble2 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
+                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.estOther}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
             End If
 
             If Other2Present Then
                 TabStripTop_TabPageActivate(MsOther2Name)
-                lDouble1 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
-                lDouble2 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
-                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.Other2}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
+                lDouble1 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
+                lDouble2 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
+                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.estOther2}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
             End If
 
             If CropPresent Then
                 TabStripTop_TabPageActivate("Cropping")
-                lDouble1 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
-                lDouble2 = FlexStockAndArea.ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
-                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.Crop}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
+                lDouble1 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
+                lDouble2 = FlexStockAndArea.get_ValueMatrixFixed(enumGrdRows.rowEffectiveArea, enumGrdCols.colPercentIncrease)
+                .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.estCrop}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
             End If
 
             ' The Estimates call uses whole-farm ratios from workOutTotals, which cover every
@@ -328,7 +328,7 @@ PROC_ERR:
 
             lDouble2 = CDbl(MdblTotalAreaInc / If(MdblTotalArea <= 0, 1, MdblTotalArea))
 
-            .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.Estimates}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
+            .Execute(, New Object() {mlNewYearID, lDouble1, lDouble2, EstStockType.estAll}, ADODB.ExecuteOptionEnum.adExecuteNoRecords)
         End With
 PROC_EXIT:
 
@@ -348,17 +348,17 @@ PROC_ERR:
 
     Private Sub FlexStockAndArea_CellChanged(ByVal eventSender As System.Object, ByVal eventArgs As C1.Win.C1FlexGrid.RowColEventArgs) Handles FlexStockAndArea.CellChanged
         With FlexStockAndArea
-            If .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colDynamicFieldID) > 0 Then
+            If .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colDynamicFieldID) > 0 Then
                 ' Rows below the area row hold stock numbers shown as whole numbers. The area row
                 ' keeps one decimal.
                 If eventArgs.Row > enumGrdRows.rowEffectiveArea Then
-                    .TextMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease) = String.Format(ConstFormatProviderForDisplay, "{0:0}", .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease))
-                    .TextMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear) = String.Format(ConstFormatProviderForDisplay, "{0:0}", .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear))
-                    .TextMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear) = String.Format(ConstFormatProviderForDisplay, "{0:0}", .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear))
+                    .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease, String.Format(ConstFormatProviderForDisplay, "{0:0}", .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease)))
+                    .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear, String.Format(ConstFormatProviderForDisplay, "{0:0}", .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear)))
+                    .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear, String.Format(ConstFormatProviderForDisplay, "{0:0}", .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear)))
                 Else
-                    .TextMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease) = String.Format(ConstFormatProviderForDisplay, "{0:0.0}", .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease))
-                    .TextMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear) = String.Format(ConstFormatProviderForDisplay, "{0:0.0}", .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear))
-                    .TextMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear) = String.Format(ConstFormatProviderForDisplay, "{0:0.0}", .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear))
+                    .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease, String.Format(ConstFormatProviderForDisplay, "{0:0.0}", .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease)))
+                    .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear, String.Format(ConstFormatProviderForDisplay, "{0:0.0}", .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear)))
+                    .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear, String.Format(ConstFormatProviderForDisplay, "{0:0.0}", .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear)))
                 End If
             End If
         End With
@@ -386,16 +386,16 @@ PROC_ERR:
             .Cols = 12
             .Select(0, 0)
             .Rows = 1
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colOrder) = TranslateIfNecessary("Order")
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colStock) = TranslateIfNecessary("Stock")
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colDynamicFieldYearID) = TranslateIfNecessary("Dynamic Field Year ID")
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colDynamicFieldID) = TranslateIfNecessary("Dynamic Field ID")
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colCalcFieldName) = TranslateIfNecessary("Primary Amount/No.s")
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colOldYear) = TranslateIfNecessary("Old Year")
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colNewYear) = TranslateIfNecessary("Copy/Rollover Year")
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colIncrease) = TranslateIfNecessary("Increase")
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colPercentIncrease) = TranslateIfNecessary("% Increase")
-            .TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colHeadingFormat) = TranslateIfNecessary("Heading Format")
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colOrder, TranslateIfNecessary("Order"))
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colStock, TranslateIfNecessary("Stock"))
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colDynamicFieldYearID, TranslateIfNecessary("Dynamic Field Year ID"))
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colDynamicFieldID, TranslateIfNecessary("Dynamic Field ID"))
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colCalcFieldName, TranslateIfNecessary("Primary Amount/No.s"))
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colOldYear, TranslateIfNecessary("Old Year"))
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colNewYear, TranslateIfNecessary("Copy/Rollover Year"))
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colIncrease, TranslateIfNecessary("Increase"))
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colPercentIncrease, TranslateIfNecessary("% Increase"))
+            .set_TextMatrixFixed(enumGrdRows.rowHeader, enumGrdCols.colHeadingFormat, TranslateIfNecessary("Heading Format"))
             .ColHidden(enumGrdCols.colOrder) = True
             .ColHidden(enumGrdCols.colStock) = True
             .ColHidden(enumGrdCols.colDynamicFieldYearID) = True
@@ -648,7 +648,7 @@ PROC_ERR:
                     ' Cells containing "<" hold tokens that SubstituteTokens replaces using the
                     ' Other names.
                     If .TextMatrix(lRow, lCol).Contains("<") Then
-                        .TextMatrixFixed(lRow, lCol) = ElriDorclsGlobal_definst.SubstituteTokens(.TextMatrix(lRow, lCol), OtherName, Other2Name)
+                        .set_TextMatrixFixed(lRow, lCol, ElriDorclsGlobal_definst.SubstituteTokens(.TextMatrix(lRow, lCol), OtherName, Other2Name))
                     End If
 
                 Next lCol
@@ -681,18 +681,18 @@ PROC_ERR:
             ' with increase 5 gives 55 and 0.1. An old value of zero divides by 1 instead.
             If eventArgs.Col = enumGrdCols.colIncrease Then 'apply a specific Amount Increase to the New Year (LastYear)
                 'couldn't find a way to avoid literal below
-                .TextMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear) = .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear) + .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease)
+                .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear, .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear) + .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease))
                 ' Make sure you don't get divide by zero exception
-                dblArea = .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear)
-                .TextMatrixFixed(eventArgs.Row, enumGrdCols.colPercentIncrease) = .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease) / If(dblArea = 0, 1, dblArea)
+                dblArea = .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear)
+                .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colPercentIncrease, .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease) / If(dblArea = 0, 1, dblArea))
 
             ElseIf eventArgs.Col = enumGrdCols.colPercentIncrease Then 'apply a specific Amount Increase to the New Year (LastYear)
                 ' A percentage edit sets new = old * (1 + percentage) and increase = new - old.
                 ' Old 40 at 0.25 gives 50 and 10.
-                dblPctIncrease = .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colPercentIncrease)
-                .TextMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear) = .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear) * (1 + dblPctIncrease)
-                .TextMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease) = .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear) - .ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear)
-                .TextMatrixFixed(eventArgs.Row, enumGrdCols.colPercentIncrease) = dblPctIncrease ' because we disabled row below this on the tabpage used to edit this value
+                dblPctIncrease = .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colPercentIncrease)
+                .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear, .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear) * (1 + dblPctIncrease))
+                .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colIncrease, .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colNewYear) - .get_ValueMatrixFixed(eventArgs.Row, enumGrdCols.colOldYear))
+                .set_TextMatrixFixed(eventArgs.Row, enumGrdCols.colPercentIncrease, dblPctIncrease) ' because we disabled row below this on the tabpage used to edit this value
             End If
         End With
 
@@ -704,7 +704,7 @@ PROC_ERR:
         moCalculation.SaveDynamicFieldData(CInt(Val(FlexStockAndArea.TextMatrix(eventArgs.Row, enumGrdCols.colDynamicFieldID))), FlexStockAndArea.TextMatrix(eventArgs.Row, enumGrdCols.colNewYear), False)
 
         For i As Integer = enumGrdRows.rowblank2 To (FlexStockAndArea.Rows) - 1
-            If FlexStockAndArea.ValueMatrixFixed(i, enumGrdCols.colDynamicFieldID) > 0 Then
+            If FlexStockAndArea.get_ValueMatrixFixed(i, enumGrdCols.colDynamicFieldID) > 0 Then
                 moCalculation.SaveDynamicFieldData(CInt(Val(FlexStockAndArea.TextMatrix(i, enumGrdCols.colDynamicFieldID))), FlexStockAndArea.TextMatrix(i, enumGrdCols.colNewYear), False)
             End If
         Next i
@@ -760,7 +760,7 @@ PROC_ERR:
             End If
             ' Only the total stock row's percentage drives the detail rows. An edit on the area
             ' row does not change them.
-            dblPctIncrease = .ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
+            dblPctIncrease = .get_ValueMatrixFixed(enumGrdRows.rowTotalStock, enumGrdCols.colPercentIncrease)
             ' Detail rows start at rowblank2 (row 4). Each old value is scaled by the total stock
             ' percentage: old 300 at 0.05 gives increase 15 and new year 315, shown as whole
             ' numbers.
@@ -768,32 +768,32 @@ PROC_ERR:
 
                 'UPGRADE_WARNING: Couldn't resolve default property of object FlexStockAndArea(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Couldn't resolve default property of object FlexStockAndArea().Rows. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                If .ValueMatrixFixed(lRow, enumGrdCols.colDynamicFieldID) > 0 Then
+                If .get_ValueMatrixFixed(lRow, enumGrdCols.colDynamicFieldID) > 0 Then
                     'UPGRADE_WARNING: Couldn't resolve default property of object FlexStockAndArea(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     Dim dblGrowth As Double
                     Dim dblInc As Double
-                    Dim dblArea As Double = .ValueMatrixFixed(lRow, enumGrdCols.colOldYear)
+                    Dim dblArea As Double = .get_ValueMatrixFixed(lRow, enumGrdCols.colOldYear)
                     dblGrowth = dblPctIncrease * dblArea
                     dblInc = dblArea + dblGrowth
 
                     If lRow > enumGrdRows.rowEffectiveArea Then
                         'UPGRADE_WARNING: Couldn't resolve default property of object FlexStockAndArea().TextMatrix. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                        .TextMatrixFixed(lRow, enumGrdCols.colIncrease) = String.Format(ConstFormatProviderForDisplay, "{0:0}", dblGrowth)
+                        .set_TextMatrixFixed(lRow, enumGrdCols.colIncrease, String.Format(ConstFormatProviderForDisplay, "{0:0}", dblGrowth))
                         'UPGRADE_WARNING: Couldn't resolve default property of object FlexStockAndArea().TextMatrix. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                        .TextMatrixFixed(lRow, enumGrdCols.colNewYear) = String.Format(ConstFormatProviderForDisplay, "{0:0}", dblInc)
+                        .set_TextMatrixFixed(lRow, enumGrdCols.colNewYear, String.Format(ConstFormatProviderForDisplay, "{0:0}", dblInc))
                         ' The current row's percentage is not overwritten, so a value the user is
                         ' working on stays as typed.
                         If lRow = .Row Then
                             'Do nothing
                         Else
                             'UPGRADE_WARNING: Couldn't resolve default property of object FlexStockAndArea().TextMatrix. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                            .TextMatrixFixed(lRow, enumGrdCols.colPercentIncrease) = dblPctIncrease
+                            .set_TextMatrixFixed(lRow, enumGrdCols.colPercentIncrease, dblPctIncrease)
                         End If
                     Else
                         'UPGRADE_WARNING: Couldn't resolve default property of object FlexStockAndArea().TextMatrix. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                        .TextMatrixFixed(lRow, enumGrdCols.colIncrease) = String.Format(ConstFormatProviderForDisplay, "{0:0.0}", dblGrowth)
+                        .set_TextMatrixFixed(lRow, enumGrdCols.colIncrease, String.Format(ConstFormatProviderForDisplay, "{0:0.0}", dblGrowth))
                         'UPGRADE_WARNING: Couldn't resolve default property of object FlexStockAndArea().TextMatrix. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                        .TextMatrixFixed(lRow, enumGrdCols.colNewYear) = String.Format(ConstFormatProviderForDisplay, "{0:0.0}", dblInc)
+                        .set_TextMatrixFixed(lRow, enumGrdCols.colNewYear, String.Format(ConstFormatProviderForDisplay, "{0:0.0}", dblInc))
                     End If
 
                 End If

@@ -205,23 +205,23 @@ ErrLabl:
         For lrow = 0 To VsFlexStockRec.Rows - 1
             If (Not VsFlexStockRec.RowHidden(lrow)) Then
                 If dataType(lrow, 0).Contains("Highlight") Then
-                    X.TextMatrixFixed(lid, 0) = "-1"
-                    X.TextMatrixFixed(lid, 2) = "Highlight"
+                    X.set_TextMatrixFixed(lid, 0, "-1")
+                    X.set_TextMatrixFixed(lid, 2, "Highlight")
                 End If
                 For lcol = 0 To VsFlexStockRec.Cols - 1
                     ' A MergeDown cell is blanked because its value is also in the row below. A
                     ' MergeRight cell is blanked when it equals its right-hand neighbour, so a
                     ' merged run prints once.
                     If dataType(lrow, lcol).Contains("MergeDown") Then
-                        X.TextMatrixFixed(lid, lcol + 3) = ""
+                        X.set_TextMatrixFixed(lid, lcol + 3, "")
                     ElseIf dataType(lrow, lcol).Contains("MergeRight") Then
                         If VsFlexStockRec.TextMatrix(lrow, lcol) = VsFlexStockRec.TextMatrix(lrow, lcol + 1) Then
-                            X.TextMatrixFixed(lid, lcol + 3) = ""
+                            X.set_TextMatrixFixed(lid, lcol + 3, "")
                         Else
-                            X.TextMatrixFixed(lid, lcol + 3) = VsFlexStockRec.TextMatrix(lrow, lcol)
+                            X.set_TextMatrixFixed(lid, lcol + 3, VsFlexStockRec.TextMatrix(lrow, lcol))
                         End If
                     Else
-                        X.TextMatrixFixed(lid, lcol + 3) = VsFlexStockRec.TextMatrix(lrow, lcol)
+                        X.set_TextMatrixFixed(lid, lcol + 3, VsFlexStockRec.TextMatrix(lrow, lcol))
                     End If
                 Next
                 lid += 1
@@ -303,7 +303,7 @@ ErrLabl:
 
                 sLocaleField = .Fields("LocaleField").Value & ""
 				bIsLocaleSpecific = True
-				If sDataType.Contains("LocaleSpecific") Then
+				If (.Fields("DataType").Value & "").Contains("LocaleSpecific") Then
 					If msLocaleID <> sLocaleField Then
 						bIsLocaleSpecific = False
 					End If
@@ -527,7 +527,7 @@ ErrLabl:
             If (sdatatype.Contains("MergeUp")) Then
                 .MergeCol(lcol) = True
                 If sdatastring = "" Then sdatastring = " "
-                If .TextMatrix(lrow - 1, lcol) = "" Then .TextMatrixFixed(lrow - 1, lcol) = " "
+                If .TextMatrix(lrow - 1, lcol) = "" Then .set_TextMatrixFixed(lrow - 1, lcol, " ")
             ElseIf (sdatatype.Contains("MergeRight")) Then
                 .MergeRow(lrow) = True
             End If
@@ -538,7 +538,7 @@ ErrLabl:
             If sdatatype.Contains("ComboFert") Then
                 checkForCombo(lrow, lcol)
 			End If
-			.TextMatrixFixed(lrow, lcol) = sdatastring
+			.set_TextMatrixFixed(lrow, lcol, sdatastring)
 			'Alignment
 			If ElriDorclsGlobal_definst.DataTypeShouldBeRightAligned(sdatatype) Then
 				ICellPropertySettings += EnumCellPropertySettings.Alignment_Right
@@ -546,7 +546,7 @@ ErrLabl:
 
 			' Text colour
 			If sdatatype.Contains("Physical") Then
-				.TextMatrixFixed(lrow, 3) = mbFinancialOnly Or .TextMatrix(lrow, 3) <> "False"
+				.set_TextMatrixFixed(lrow, 3, mbFinancialOnly Or .TextMatrix(lrow, 3) <> "False")
 				' In financial-only mode every physical cell is blocked, so it is never given the
 				' editable colour.
 				blocked = blocked Or mbFinancialOnly
@@ -640,7 +640,7 @@ ErrLabl:
 			' changes.
 			If lrow >= 0 And lrow < .Rows And lcol > 0 And lcol < .Cols Then
 
-				.TextMatrixFixed(lrow, lcol) = ElriDorclsGlobal_definst.GetFormattedDataFromSavedNumber(sFieldValue, dataType(lrow, lcol))
+				.set_TextMatrixFixed(lrow, lcol, ElriDorclsGlobal_definst.GetFormattedDataFromSavedNumber(sFieldValue, dataType(lrow, lcol)))
 				.Redraw = RedrawSettings.flexRDDirect
 			End If
 		End With
@@ -670,8 +670,8 @@ ErrLabl:
 		' form with exactly that title, with its double space, is found open.
 		If Mode = EnumMode.eModFertNutBalance And mlSubCategoryID = FERT_SUBCATID And OperatingMode = EnumOperatingMode.emUserinteraction Then
 			bFertAppliedActive = False
-			lcount = 1
-			Do While lcount < Application.OpenForms.Count - 1 And Not bFertAppliedActive
+			lcount = 0
+			Do While lcount < Application.OpenForms.Count And Not bFertAppliedActive
 				If Application.OpenForms.Item(lcount).Text = "FERTILISER  APPLIED" Then
 					bFertAppliedActive = True
 				Else
@@ -959,7 +959,7 @@ ErrLabl:
                 ' rollback.
                 If msBeforeEdit = .TextMatrix(eventArgs.Row, eventArgs.Col) Then Exit Sub
                 ' A lone minus sign, left from an unfinished negative entry, is stored as zero.
-                If .TextMatrix(eventArgs.Row, eventArgs.Col) = "-" Then .TextMatrixFixed(eventArgs.Row, eventArgs.Col) = "0"
+                If .TextMatrix(eventArgs.Row, eventArgs.Col) = "-" Then .set_TextMatrixFixed(eventArgs.Row, eventArgs.Col, "0")
                 ' The save of the edited cell and every dependent total it writes share one
                 ' transaction. An error anywhere in them rolls the whole edit back.
                 ElriDorclsGlobal_definst.ADOGlobalConn.BeginTrans()
@@ -1029,10 +1029,10 @@ ErrLabl:
 				' MergeUp is tested first, so a cell typed with both MergeUp and MergeDown is only
 				' mirrored into the row above.
 				If dataT.Contains("MergeUp") Then
-					.TextMatrixFixed((row - 1), col) = .ValueMatrixFixed(row, col)
+					.set_TextMatrixFixed((row - 1), col, .get_ValueMatrixFixed(row, col))
 					Call dealWithDynamicFields(row - 1, col)
 				ElseIf dataT.Contains("MergeDown") Then
-					.TextMatrixFixed((row + 1), col) = .ValueMatrixFixed(row, col)
+					.set_TextMatrixFixed((row + 1), col, .get_ValueMatrixFixed(row, col))
 					Call dealWithDynamicFields(row + 1, col)
 				End If
 			End If
@@ -1095,13 +1095,13 @@ ErrLabl:
 				Select Case col
 					Case 1, 6
                         Dim total As Integer = totalRow - 1
-                        .TextMatrixFixed(totalRow, col) = mySum(col, total, 0)
+                        .set_TextMatrixFixed(totalRow, col, mySum(col, total, 0))
                         ' 'red' stock cost includes GST
                         total = totalRow - 1
                         ' The value total is the sum of count × price over the visible rows, taken
                         ' from this column and the one to its right. For example, 10 at 50 plus 4
                         ' at 25 gives 600.
-                        .TextMatrixFixed(totalRow, col + 1) = myMultiplierSum(col, total, 0)
+                        .set_TextMatrixFixed(totalRow, col + 1, myMultiplierSum(col, total, 0))
                         ' add note rows together
                         If col = 1 Then
                             anotenumber = 0
@@ -1109,26 +1109,26 @@ ErrLabl:
 							' their column 1 values are taken back out of the total.
 							For lRow = 0 To totalRow - 1
                                 If (Not .RowHidden(lRow) And .Cell(CellPropertySettings.flexcpBackColor, lRow, 2) <> System.Drawing.SystemColors.Window) Then ' Data
-                                    anotenumber += .ValueMatrixFixed(lRow, 1)
+                                    anotenumber += .get_ValueMatrixFixed(lRow, 1)
                                 End If
                             Next
-							.TextMatrixFixed(totalRow, col) = .ValueMatrixFixed(totalRow, col) - anotenumber
+							.set_TextMatrixFixed(totalRow, col, .get_ValueMatrixFixed(totalRow, col) - anotenumber)
 						End If
 
 						' The change row holds the closing total minus the opening total: column 6
 						' minus column 1 for numbers, and column 7 minus column 2 for value.
-						.TextMatrixFixed(lchangerow, 6) = .ValueMatrixFixed(totalRow, 6) - .ValueMatrixFixed(totalRow, 1)
+						.set_TextMatrixFixed(lchangerow, 6, .get_ValueMatrixFixed(totalRow, 6) - .get_ValueMatrixFixed(totalRow, 1))
 
 						Call dealWithDynamicFields(totalRow, col + 1)
 						Call dealWithDynamicFields(lchangerow, 6)
 
 					Case 3, 4, 5
-						.TextMatrixFixed(totalRow, col) = mySum(col, totalRow - 1, 0)
+						.set_TextMatrixFixed(totalRow, col, mySum(col, totalRow - 1, 0))
 					Case 2, 7
                         Dim total As Integer = totalRow - 1
-                        .TextMatrixFixed(totalRow, col) = myMultiplierSum(col - 1, total, 0)
+                        .set_TextMatrixFixed(totalRow, col, myMultiplierSum(col - 1, total, 0))
                         ' Don't forger the change between changes
-                        .TextMatrixFixed(lchangerow, 7) = .ValueMatrixFixed(totalRow, 7) - .ValueMatrixFixed(totalRow, 2)
+                        .set_TextMatrixFixed(lchangerow, 7, .get_ValueMatrixFixed(totalRow, 7) - .get_ValueMatrixFixed(totalRow, 2))
 						Call dealWithDynamicFields(lchangerow, 7)
 				End Select
 
@@ -1140,27 +1140,27 @@ ErrLabl:
                 ' Column 3 is column 1 + column 4 − column 5 − column 6. For example, 100 + 20 −
                 ' 10 − 5 = 105. Merged rows add column 1 of their partner rows, and the result is
                 ' copied to them.
-                .TextMatrixFixed(row, 3) = .ValueMatrixFixed(row, 1) + .ValueMatrixFixed(row, 4) - .ValueMatrixFixed(row, 5) - .ValueMatrixFixed(row, 6)
+                .set_TextMatrixFixed(row, 3, .get_ValueMatrixFixed(row, 1) + .get_ValueMatrixFixed(row, 4) - .get_ValueMatrixFixed(row, 5) - .get_ValueMatrixFixed(row, 6))
                 ' This test must come before the MergeUp and MergeDown tests. "MergeDownMergeUp"
                 ' also contains both of those words, so it would otherwise be handled as a
                 ' single-sided merge.
                 If (sdatatype.Contains("MergeDownMergeUp")) Then
-                    .TextMatrixFixed(row, 3) = .ValueMatrixFixed(row, 3) + .ValueMatrixFixed((row - 1), 1) + .ValueMatrixFixed((row + 1), 1)
-                    .TextMatrixFixed(row - 1, 3) = .ValueMatrixFixed(row, 3)
-                    .TextMatrixFixed(row + 1, 3) = .ValueMatrixFixed(row, 3)
+                    .set_TextMatrixFixed(row, 3, .get_ValueMatrixFixed(row, 3) + .get_ValueMatrixFixed((row - 1), 1) + .get_ValueMatrixFixed((row + 1), 1))
+                    .set_TextMatrixFixed(row - 1, 3, .get_ValueMatrixFixed(row, 3))
+                    .set_TextMatrixFixed(row + 1, 3, .get_ValueMatrixFixed(row, 3))
                     Call dealWithDynamicFields(row + 1, 3)
                     Call dealWithDynamicFields(row - 1, 3)
                 ElseIf (sdatatype.Contains("MergeUp")) Then
-                    .TextMatrixFixed(row, 3) = .ValueMatrixFixed(row, 3) + .ValueMatrixFixed((row - 1), 1)
-                    .TextMatrixFixed(row - 1, 3) = .ValueMatrixFixed(row, 3)
+                    .set_TextMatrixFixed(row, 3, .get_ValueMatrixFixed(row, 3) + .get_ValueMatrixFixed((row - 1), 1))
+                    .set_TextMatrixFixed(row - 1, 3, .get_ValueMatrixFixed(row, 3))
                     Call dealWithDynamicFields(row - 1, 3)
                 ElseIf (sdatatype.Contains("MergeDown")) Then
-                    .TextMatrixFixed(row, 3) = .ValueMatrixFixed(row, 3) + .ValueMatrixFixed((row + 1), 1)
-                    .TextMatrixFixed(row + 1, 3) = .ValueMatrixFixed(row, 3)
+                    .set_TextMatrixFixed(row, 3, .get_ValueMatrixFixed(row, 3) + .get_ValueMatrixFixed((row + 1), 1))
+                    .set_TextMatrixFixed(row + 1, 3, .get_ValueMatrixFixed(row, 3))
                     Call dealWithDynamicFields(row + 1, 3)
                 End If
                 Dim total1 As Integer = totalRow - 1
-                .TextMatrixFixed(totalRow, 3) = mySum(3, total1, 0)
+                .set_TextMatrixFixed(totalRow, 3, mySum(3, total1, 0))
 
 
                 Call dealWithDynamicFields(row, 3)
@@ -1169,7 +1169,7 @@ ErrLabl:
         End With
         Exit Sub
 ErrLabl:
-        RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & "GridCalcs_SalesAndPurchases" & vbCr & "Line Number: " & Erl(), MsgBoxStyle.Critical)
+        RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & "GridCalcs_StockReconcil" & vbCr & "Line Number: " & Erl(), MsgBoxStyle.Critical)
         Exit Sub
         Resume Next
     End Sub
@@ -1210,13 +1210,13 @@ ErrLabl:
                 If Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 4)))) > 0 Then
                     ' Rows below the change total divide column 3 by column 4 into column 5, and
                     ' the cell is blank when column 4 is not above 0.
-                    .TextMatrixFixed(row, 5) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 3)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 4))))
+                    .set_TextMatrixFixed(row, 5, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 3)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 4)))))
                 Else
-                    .TextMatrixFixed(row, 5) = ""
+                    .set_TextMatrixFixed(row, 5, "")
                 End If
                 ' The closing figure is opening − second + third − fourth, read two rows apart
                 ' below livetotal.
-                .TextMatrixFixed(livetotal + 8, 3) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal, 3)))) - Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal + 2, 3)))) + Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal + 4, 3)))) - Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal + 6, 3))))
+                .set_TextMatrixFixed(livetotal + 8, 3, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal, 3)))) - Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal + 2, 3)))) + Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal + 4, 3)))) - Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal + 6, 3)))))
                 Call dealWithDynamicFields(row, 5)
                 Call dealWithDynamicFields(livetotal + 8, 3)
             ElseIf row > totalRow Then
@@ -1233,54 +1233,53 @@ ErrLabl:
                         ' The summary two rows below the total is the sum of clip % × number
                         ' shorn. The per-head value and weight are then divided by that sum
                         ' instead of by the plain count.
-                        .TextMatrixFixed(meattotal + 2, col) = myMultiplierSum(col, meattotal - 1, lfirstrow, 0)
+                        .set_TextMatrixFixed(meattotal + 2, col, myMultiplierSum(col, meattotal - 1, lfirstrow, 0))
                         'high price
                         If Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal + 2, eWool.PercentAnnualClipCol)))) > 0 Then
-                            .TextMatrixFixed(meattotal + 2, eWool.PerHeadValCol) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalSalesCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal + 2, eWool.PercentAnnualClipCol))))
-                            .TextMatrixFixed(meattotal + 2, eWool.PerHeadWgtCol) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalWeightCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal + 2, eWool.PercentAnnualClipCol))))
+                            .set_TextMatrixFixed(meattotal + 2, eWool.PerHeadValCol, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalSalesCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal + 2, eWool.PercentAnnualClipCol)))))
+                            .set_TextMatrixFixed(meattotal + 2, eWool.PerHeadWgtCol, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalWeightCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal + 2, eWool.PercentAnnualClipCol)))))
 
                         Else
-                            .TextMatrixFixed(meattotal + 2, eWool.PerHeadValCol) = ""
-                            .TextMatrixFixed(meattotal + 2, eWool.PerHeadWgtCol) = ""
+                            .set_TextMatrixFixed(meattotal + 2, eWool.PerHeadValCol, "")
+                            .set_TextMatrixFixed(meattotal + 2, eWool.PerHeadWgtCol, "")
 
                         End If
-                        Call dealWithDynamicFields(meattotal + 2, 1)
                         Call dealWithDynamicFields(meattotal + 2, 1)
                     Case eWool.NumberShornCol, eWool.TotalSalesCol, eWool.TotalWeightCol
                         'high price
                         Call gridCalcs_WoolFibre(row, col - 1)
 
-                        .TextMatrixFixed(meattotal, col) = mySum(col, meattotal - 1, lfirstrow)
+                        .set_TextMatrixFixed(meattotal, col, mySum(col, meattotal - 1, lfirstrow))
 
                         If Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.NumberShornCol)))) > 0 Then
-                            .TextMatrixFixed(row, eWool.PerHeadValCol) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.TotalSalesCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.NumberShornCol))))
-                            .TextMatrixFixed(row, eWool.PerHeadWgtCol) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.TotalWeightCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.NumberShornCol))))
+                            .set_TextMatrixFixed(row, eWool.PerHeadValCol, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.TotalSalesCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.NumberShornCol)))))
+                            .set_TextMatrixFixed(row, eWool.PerHeadWgtCol, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.TotalWeightCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.NumberShornCol)))))
                         Else
-                            .TextMatrixFixed(row, eWool.PerHeadValCol) = ""
-                            .TextMatrixFixed(row, eWool.PerHeadWgtCol) = ""
+                            .set_TextMatrixFixed(row, eWool.PerHeadValCol, "")
+                            .set_TextMatrixFixed(row, eWool.PerHeadWgtCol, "")
                         End If
 
 						If Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.TotalWeightCol)))) > 0 Then
 							' Column 7 is sales ÷ weight. For example, 9000 ÷ 3000 = 3. It is
 							' blank when the weight is not above 0.
-							.TextMatrixFixed(row, 7) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 3)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.TotalWeightCol))))
+							.set_TextMatrixFixed(row, 7, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 3)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, eWool.TotalWeightCol)))))
 						Else
-							.TextMatrixFixed(row, 7) = ""
+							.set_TextMatrixFixed(row, 7, "")
 						End If
 
 						' low price
 						If Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.NumberShornCol)))) > 0 Then
-							.TextMatrixFixed(meattotal, eWool.PerHeadValCol) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalSalesCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.NumberShornCol))))
-							.TextMatrixFixed(meattotal, eWool.PerHeadWgtCol) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalWeightCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.NumberShornCol))))
+							.set_TextMatrixFixed(meattotal, eWool.PerHeadValCol, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalSalesCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.NumberShornCol)))))
+							.set_TextMatrixFixed(meattotal, eWool.PerHeadWgtCol, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalWeightCol)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.NumberShornCol)))))
 						Else
-							.TextMatrixFixed(meattotal, eWool.PerHeadValCol) = ""
-							.TextMatrixFixed(meattotal, eWool.PerHeadWgtCol) = ""
+							.set_TextMatrixFixed(meattotal, eWool.PerHeadValCol, "")
+							.set_TextMatrixFixed(meattotal, eWool.PerHeadWgtCol, "")
 
 						End If
 						If Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalWeightCol)))) > 0 Then
-							.TextMatrixFixed(meattotal, 7) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, 3)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalWeightCol))))
+							.set_TextMatrixFixed(meattotal, 7, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, 3)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(meattotal, eWool.TotalWeightCol)))))
 						Else
-							.TextMatrixFixed(meattotal, 7) = ""
+							.set_TextMatrixFixed(meattotal, 7, "")
 						End If
 
 
@@ -1288,16 +1287,16 @@ ErrLabl:
                         ' On the livetotal row the weight is stored one column to the left, in
                         ' column 4, which is why column 5 there is column 3 ÷ column 4.
                         If col = eWool.TotalWeightCol Then
-                            .TextMatrixFixed(livetotal, col - 1) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(totalRow, col)))) + Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lchangerow, col))))
+                            .set_TextMatrixFixed(livetotal, col - 1, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(totalRow, col)))) + Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lchangerow, col)))))
                             Call dealWithDynamicFields(livetotal, col - 1)
                         Else
-                            .TextMatrixFixed(livetotal, col) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(totalRow, col)))) + Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lchangerow, col))))
+                            .set_TextMatrixFixed(livetotal, col, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(totalRow, col)))) + Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lchangerow, col)))))
                             Call dealWithDynamicFields(livetotal, col)
                         End If
 
 
                         If Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal, 4)))) > 0 Then
-                            .TextMatrixFixed(livetotal, 5) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal, 3)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal, 4))))
+                            .set_TextMatrixFixed(livetotal, 5, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal, 3)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(livetotal, 4)))))
                             Call dealWithDynamicFields(livetotal, 5)
                         End If
 
@@ -1321,7 +1320,7 @@ ErrLabl:
 		Exit Sub
 
 ErrLabl:
-        RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & "GridCalcs_SalesAndPurchases" & vbCr & "Line Number: " & Erl(), MsgBoxStyle.Critical)
+        RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & "GridCalcs_WoolFibre" & vbCr & "Line Number: " & Erl(), MsgBoxStyle.Critical)
         Exit Sub
         Resume Next
     End Sub
@@ -1358,7 +1357,7 @@ ErrLabl:
 			lRow = lrowSub
 			For lcol = eFertApplied.ecolN To eFertApplied.ecolCa
 				' The sub-total row is the per-area figure two rows up × this row's area.
-				.TextMatrixFixed(lRow, lcol) = .ValueMatrixFixed(lRow - 2, lcol) * .ValueMatrixFixed(lRow, eFertApplied.ecolArea)
+				.set_TextMatrixFixed(lRow, lcol, .get_ValueMatrixFixed(lRow - 2, lcol) * .get_ValueMatrixFixed(lRow, eFertApplied.ecolArea))
 
 				Call dealWithDynamicFields(lRow, lcol)
 			Next
@@ -1373,7 +1372,7 @@ ErrLabl:
 		End With
 		Exit Sub
 ErrLabl:
-		RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & "GridCalcs_FertNutrientBal" & vbCr & "Line Number: " & Erl(), MsgBoxStyle.Critical)
+		RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & "GridCalcs_FertApplied" & vbCr & "Line Number: " & Erl(), MsgBoxStyle.Critical)
 		Exit Sub
 		Resume Next
 	End Sub
@@ -1402,7 +1401,7 @@ ErrLabl:
             Dim lTotalImportedtons As Double
             ' The total tonnes come from the second-last row in the last column. While this is not
             ' above 0 the per-tonne rows are blanked or left as they are.
-            lTotalImportedtons = .ValueMatrixFixed(.Rows - 2, .Cols - 1)
+            lTotalImportedtons = .get_ValueMatrixFixed(.Rows - 2, .Cols - 1)
 
             For lrow = lrowFirst(1) To lrowFirst(lrowFirstTotal - 2) Step 6
 
@@ -1410,13 +1409,13 @@ ErrLabl:
 					' Each block total is the amount two rows up × the quantity in column 7. The
 					' row below then gets total × 1000 ÷ total tonnes. For example, 80 × 1000 ÷
 					' 400 = 200.
-					.TextMatrixFixed(lrow, lcol) = .ValueMatrixFixed(lrow - 2, lcol) * .ValueMatrixFixed(lrow - 2, 7)
+					.set_TextMatrixFixed(lrow, lcol, .get_ValueMatrixFixed(lrow - 2, lcol) * .get_ValueMatrixFixed(lrow - 2, 7))
 					Call dealWithDynamicFields(lrow, lcol)
                     'do the next row
                     If lTotalImportedtons > 0 Then
-                        .TextMatrixFixed(lrow + 2, lcol) = (.ValueMatrixFixed(lrow, lcol) * 1000 / lTotalImportedtons)
+                        .set_TextMatrixFixed(lrow + 2, lcol, (.get_ValueMatrixFixed(lrow, lcol) * 1000 / lTotalImportedtons))
                     Else
-                        .TextMatrixFixed(lrow + 2, lcol) = ""
+                        .set_TextMatrixFixed(lrow + 2, lcol, "")
                     End If
                     Call dealWithDynamicFields(lrow + 2, lcol)
                 Next lcol
@@ -1425,9 +1424,9 @@ ErrLabl:
             'Dealing with imported and exported fertiliser totals.
             lrow = lrowFirst(lrowFirstTotal - 1)
             For lcol = 1 To 6
-                .TextMatrixFixed(lrow, lcol) = "0"
+                .set_TextMatrixFixed(lrow, lcol, "0")
                 For lMax = 1 To lrowFirstTotal - 2
-                    .TextMatrixFixed(lrow, lcol) = .ValueMatrixFixed(lrow, lcol) + .ValueMatrixFixed(lrowFirst(lMax), lcol)
+                    .set_TextMatrixFixed(lrow, lcol, .get_ValueMatrixFixed(lrow, lcol) + .get_ValueMatrixFixed(lrowFirst(lMax), lcol))
                 Next
                 Call dealWithDynamicFields(lrow, lcol)
             Next lcol
@@ -1436,7 +1435,7 @@ ErrLabl:
             For lcol = 1 To 6
                 'do the next row
                 If lTotalImportedtons > 0 Then
-                    .TextMatrixFixed(lrow, lcol) = (.ValueMatrixFixed(lrow - 2, lcol) * 1000 / lTotalImportedtons)
+                    .set_TextMatrixFixed(lrow, lcol, (.get_ValueMatrixFixed(lrow - 2, lcol) * 1000 / lTotalImportedtons))
                     Call dealWithDynamicFields(lrow, lcol)
                 End If
             Next
@@ -1445,7 +1444,7 @@ ErrLabl:
         Exit Sub
 
 ErrLabl:
-        RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & "GridCalcs_FertNutrientBal" & vbCr & "Line Number: " & Erl(), MsgBoxStyle.Critical)
+        RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & "GridCalcs_FertImportedExported" & vbCr & "Line Number: " & Erl(), MsgBoxStyle.Critical)
         Exit Sub
         Resume Next
     End Sub
@@ -1468,46 +1467,46 @@ ErrLabl:
                 Call divideByAndSave((row), eNutrientBalance.ecolRateperArea, row, eNutrientBalance.ecolTotalTonnes, row, eNutrientBalance.ecolAreaApplied, 1000)
                 Call divideByAndSave((row), eNutrientBalance.ecolCostPerTonne, row, eNutrientBalance.ecolTotalCost, row, eNutrientBalance.ecolTotalTonnes)
                 'sum and save the total of the tonnage column
-                .TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolTotalTonnes) = mySum(1, lrowFirstTotal - 1)
+                .set_TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolTotalTonnes, mySum(1, lrowFirstTotal - 1))
                 Call dealWithDynamicFields(lrowFirstTotal, eNutrientBalance.ecolTotalTonnes)
                 'sum and save the total of the area column
-                .TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolAreaApplied) = mySum(2, lrowFirstTotal - 1)
+                .set_TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolAreaApplied, mySum(2, lrowFirstTotal - 1))
                 Call dealWithDynamicFields(lrowFirstTotal, eNutrientBalance.ecolAreaApplied)
                 'sum and save the total of the cost column
-                .TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolTotalCost) = mySum(6, lrowFirstTotal - 1)
+                .set_TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolTotalCost, mySum(6, lrowFirstTotal - 1))
                 Call dealWithDynamicFields(lrowFirstTotal, eNutrientBalance.ecolTotalCost)
 
                 Call divideByAndSave((lrowFirstTotal), eNutrientBalance.ecolRateperArea, lrowFirstTotal, eNutrientBalance.ecolTotalTonnes, lrowFirstTotal, eNutrientBalance.ecolAreaApplied, 1000.0#)
                 Call divideByAndSave((lrowFirstTotal), eNutrientBalance.ecolCostPerTonne, lrowFirstTotal, eNutrientBalance.ecolTotalCost, lrowFirstTotal, eNutrientBalance.ecolTotalTonnes, 1)
                 'get the kgN per tonne
-                .TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolN) = myMultiplierSum(eNutrientBalance.ecolN, lrowFirstTotal - 4, 0, 1) + .ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolN)
+                .set_TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolN, myMultiplierSum(eNutrientBalance.ecolN, lrowFirstTotal - 4, 0, 1) + .get_ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolN))
                 Call dealWithDynamicFields(lrowFirstTotal, eNutrientBalance.ecolN)
                 'get the kgP per tonne
-                .TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolP) = myMultiplierSum(eNutrientBalance.ecolP, lrowFirstTotal - 4, 0, 1) + .ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolP)
+                .set_TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolP, myMultiplierSum(eNutrientBalance.ecolP, lrowFirstTotal - 4, 0, 1) + .get_ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolP))
                 Call dealWithDynamicFields(lrowFirstTotal, eNutrientBalance.ecolP)
                 'get the kgK per tonne
-                .TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolK) = myMultiplierSum(eNutrientBalance.ecolK, lrowFirstTotal - 4, 0, 1) + .ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolK)
+                .set_TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolK, myMultiplierSum(eNutrientBalance.ecolK, lrowFirstTotal - 4, 0, 1) + .get_ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolK))
                 Call dealWithDynamicFields(lrowFirstTotal, eNutrientBalance.ecolK)
                 'get the kgS per tonne
-                .TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolS) = myMultiplierSum(eNutrientBalance.ecolS, lrowFirstTotal - 4, 0, 1) + .ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolS)
+                .set_TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolS, myMultiplierSum(eNutrientBalance.ecolS, lrowFirstTotal - 4, 0, 1) + .get_ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolS))
                 Call dealWithDynamicFields(lrowFirstTotal, eNutrientBalance.ecolS)
                 'get the kgMg per tonne
-                .TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolM) = myMultiplierSum(eNutrientBalance.ecolM, lrowFirstTotal - 4, 0, 1) + .ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolM)
+                .set_TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolM, myMultiplierSum(eNutrientBalance.ecolM, lrowFirstTotal - 4, 0, 1) + .get_ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolM))
                 Call dealWithDynamicFields(lrowFirstTotal, eNutrientBalance.ecolM)
                 'get the kgCa per tonne
-                .TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolCa) = myMultiplierSum(eNutrientBalance.ecolCa, lrowFirstTotal - 4, 0, 1) + .ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolCa)
+                .set_TextMatrixFixed(lrowFirstTotal, eNutrientBalance.ecolCa, myMultiplierSum(eNutrientBalance.ecolCa, lrowFirstTotal - 4, 0, 1) + .get_ValueMatrixFixed(lrowFirstTotal - 2, eNutrientBalance.ecolCa))
                 Call dealWithDynamicFields(lrowFirstTotal, eNutrientBalance.ecolCa)
             End If
             'total nutrient imported
             lrow = lrowFirstTotal + 8
             ' The imported total is first − second + third − fourth, read two rows apart in column
             ' 6.
-            .TextMatrixFixed(lrow, 6) = .ValueMatrixFixed(lrow - 8, 6) - .ValueMatrixFixed(lrow - 6, 6) + .ValueMatrixFixed(lrow - 4, 6) - .ValueMatrixFixed(lrow - 2, 6)
+            .set_TextMatrixFixed(lrow, 6, .get_ValueMatrixFixed(lrow - 8, 6) - .get_ValueMatrixFixed(lrow - 6, 6) + .get_ValueMatrixFixed(lrow - 4, 6) - .get_ValueMatrixFixed(lrow - 2, 6))
             Call dealWithDynamicFields(lrow, 6)
             'totals
-            .TextMatrixFixed(lrowFirstTotal + 4, 8) = .ValueMatrixFixed(lrowFirstTotal, 8) * .ValueMatrixFixed(lrowFirstTotal + 2, 8)
+            .set_TextMatrixFixed(lrowFirstTotal + 4, 8, .get_ValueMatrixFixed(lrowFirstTotal, 8) * .get_ValueMatrixFixed(lrowFirstTotal + 2, 8))
             Call dealWithDynamicFields(lrowFirstTotal + 4, 8)
-            .TextMatrixFixed(lrowFirstTotal + 6, 8) = .ValueMatrixFixed(lrowFirstTotal, 6) - .ValueMatrixFixed(lrowFirstTotal + 4, 8)
+            .set_TextMatrixFixed(lrowFirstTotal + 6, 8, .get_ValueMatrixFixed(lrowFirstTotal, 6) - .get_ValueMatrixFixed(lrowFirstTotal + 4, 8))
             Call dealWithDynamicFields(lrowFirstTotal + 6, 8)
         End With
         Exit Sub
@@ -1597,32 +1596,32 @@ ErrLabl:
 					End If
 					' The row two above receives the saved value of its own field minus this
 					' entry. For example, 50 − 20 = 30.
-					.TextMatrixFixed(row - 2, col) = ElriDorclsGlobal_definst.GetFormattedData(moCalc.DynamicFieldValueAsDouble(dynamicFieldID(row - 2, col), False) - .ValueMatrixFixed(row, col), dataType(row, col))
+					.set_TextMatrixFixed(row - 2, col, ElriDorclsGlobal_definst.GetFormattedData(moCalc.DynamicFieldValueAsDouble(dynamicFieldID(row - 2, col), False) - .get_ValueMatrixFixed(row, col), dataType(row, col)))
 				End If
 
-                .TextMatrixFixed(ltotalRow, col) = mySum(col, ltotalRow - 1)
-                If .ValueMatrixFixed(row, 1) > 0 Then
+                .set_TextMatrixFixed(ltotalRow, col, mySum(col, ltotalRow - 1))
+                If .get_ValueMatrixFixed(row, 1) > 0 Then
 
                     ' Averages are column 2 ÷ column 1 and column 4 ÷ column 1. Column 6 is column
                     ' 2 ÷ column 4, and it is blank while column 4 is not above 0.
-                    .TextMatrixFixed(row, 3) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 1))))
-                    .TextMatrixFixed(row, 5) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 4)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 1))))
+                    .set_TextMatrixFixed(row, 3, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 1)))))
+                    .set_TextMatrixFixed(row, 5, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 4)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 1)))))
 
-                    If .ValueMatrixFixed(row, 4) > 0 Then
-                        .TextMatrixFixed(row, 6) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 4))))
+                    If .get_ValueMatrixFixed(row, 4) > 0 Then
+                        .set_TextMatrixFixed(row, 6, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row, 4)))))
                     Else
-                        .TextMatrixFixed(row, 6) = ""
+                        .set_TextMatrixFixed(row, 6, "")
                     End If
 
                     If row >= 5 Then
-                        If .ValueMatrixFixed((row - 2), 1) > 0 Then
-                            .TextMatrixFixed((row - 2), 3) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 1))))
-                            .TextMatrixFixed((row - 2), 5) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 4)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 1))))
+                        If .get_ValueMatrixFixed((row - 2), 1) > 0 Then
+                            .set_TextMatrixFixed((row - 2), 3, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 1)))))
+                            .set_TextMatrixFixed((row - 2), 5, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 4)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 1)))))
 
-                            If .ValueMatrixFixed(row - 2, 4) > 0 Then
-                                .TextMatrixFixed((row - 2), 6) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 4))))
+                            If .get_ValueMatrixFixed(row - 2, 4) > 0 Then
+                                .set_TextMatrixFixed((row - 2), 6, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(row - 2, 4)))))
                             Else
-                                .TextMatrixFixed((row - 2), 6) = ""
+                                .set_TextMatrixFixed((row - 2), 6, "")
                             End If
                         End If
                         Call dealWithDynamicFields(row - 2, 3)
@@ -1631,22 +1630,22 @@ ErrLabl:
                     End If
 
                     If Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 1)))) > 0 Then
-                        .TextMatrixFixed(ltotalRow, 3) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 1))))
-                        .TextMatrixFixed(ltotalRow, 5) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 4)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 1))))
+                        .set_TextMatrixFixed(ltotalRow, 3, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 1)))))
+                        .set_TextMatrixFixed(ltotalRow, 5, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 4)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 1)))))
                     Else
-                        .TextMatrixFixed(ltotalRow, 3) = ""
-                        .TextMatrixFixed(ltotalRow, 5) = ""
+                        .set_TextMatrixFixed(ltotalRow, 3, "")
+                        .set_TextMatrixFixed(ltotalRow, 5, "")
                     End If
 
-                    If .ValueMatrixFixed(ltotalRow, 4) > 0 Then
-                        .TextMatrixFixed(ltotalRow, 6) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 4))))
+                    If .get_ValueMatrixFixed(ltotalRow, 4) > 0 Then
+                        .set_TextMatrixFixed(ltotalRow, 6, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 2)))) / Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(ltotalRow, 4)))))
                     Else
-                        .TextMatrixFixed(ltotalRow, 6) = ""
+                        .set_TextMatrixFixed(ltotalRow, 6, "")
                     End If
                 Else
-                    .TextMatrixFixed(row, 3) = ""
-                    .TextMatrixFixed(row, 5) = ""
-                    .TextMatrixFixed(row, 6) = ""
+                    .set_TextMatrixFixed(row, 3, "")
+                    .set_TextMatrixFixed(row, 5, "")
+                    .set_TextMatrixFixed(row, 6, "")
 
                 End If
 
@@ -1665,7 +1664,7 @@ ErrLabl:
 
             ' Closing = opening − second + third − fourth, each eight, six, four and two rows
             ' above. For example, 100 − 20 + 30 − 10 = 100.
-            .TextMatrixFixed(lclosingStockrow, 2) = Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lclosingStockrow - 8, 2)))) - Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lclosingStockrow - 6, 2)))) + Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lclosingStockrow - 4, 2)))) - Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lclosingStockrow - 2, 2))))
+            .set_TextMatrixFixed(lclosingStockrow, 2, Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lclosingStockrow - 8, 2)))) - Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lclosingStockrow - 6, 2)))) + Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lclosingStockrow - 4, 2)))) - Val(ElriDorclsGlobal_definst.FixedFormat((.TextMatrix(lclosingStockrow - 2, 2)))))
 
             Call dealWithDynamicFields(lclosingStockrow, 2)
 
@@ -1692,50 +1691,50 @@ ErrLabl:
 
 			If row < ltotalRow Then
 
-                .TextMatrixFixed(ltotalRow, col) = mySum(col, ltotalRow - 1)
+                .set_TextMatrixFixed(ltotalRow, col, mySum(col, ltotalRow - 1))
                 ' Net return is sales − estimated costs, and per area it is divided by column 1.
                 ' For example, 5000 − 3000 = 2000, and over 40 it is 50.
-                .TextMatrixFixed(row, 8) = -.ValueMatrixFixed(row, 7) + .ValueMatrixFixed(row, 2)
-                If .ValueMatrixFixed(row, 1) > 0 Then
+                .set_TextMatrixFixed(row, 8, -.get_ValueMatrixFixed(row, 7) + .get_ValueMatrixFixed(row, 2))
+                If .get_ValueMatrixFixed(row, 1) > 0 Then
 
-                    .TextMatrixFixed(row, 9) = .ValueMatrixFixed(row, 8) / .ValueMatrixFixed(row, 1)
+                    .set_TextMatrixFixed(row, 9, .get_ValueMatrixFixed(row, 8) / .get_ValueMatrixFixed(row, 1))
                 Else
-                    .TextMatrixFixed(row, 9) = ""
+                    .set_TextMatrixFixed(row, 9, "")
                 End If
-                .TextMatrixFixed(ltotalRow, 8) = -.ValueMatrixFixed(ltotalRow, 7) + .ValueMatrixFixed(ltotalRow, 2)
-                If .ValueMatrixFixed(ltotalRow, 1) > 0 Then
+                .set_TextMatrixFixed(ltotalRow, 8, -.get_ValueMatrixFixed(ltotalRow, 7) + .get_ValueMatrixFixed(ltotalRow, 2))
+                If .get_ValueMatrixFixed(ltotalRow, 1) > 0 Then
 
-                    .TextMatrixFixed(ltotalRow, 9) = .ValueMatrixFixed(ltotalRow, 8) / .ValueMatrixFixed(ltotalRow, 1)
+                    .set_TextMatrixFixed(ltotalRow, 9, .get_ValueMatrixFixed(ltotalRow, 8) / .get_ValueMatrixFixed(ltotalRow, 1))
                 Else
-                    .TextMatrixFixed(ltotalRow, 9) = ""
+                    .set_TextMatrixFixed(ltotalRow, 9, "")
                 End If
 
-				If .ValueMatrixFixed(row, 1) > 0 Then
+				If .get_ValueMatrixFixed(row, 1) > 0 Then
 
-					.TextMatrixFixed(row, 3) = .ValueMatrixFixed(row, 2) / .ValueMatrixFixed(row, 1)
-                    .TextMatrixFixed(row, 5) = .ValueMatrixFixed(row, 4) / .ValueMatrixFixed(row, 1)
-                    If .ValueMatrixFixed(row, 4) > 0 Then
-                        .TextMatrixFixed(row, 6) = .ValueMatrixFixed(row, 2) / .ValueMatrixFixed(row, 4)
+					.set_TextMatrixFixed(row, 3, .get_ValueMatrixFixed(row, 2) / .get_ValueMatrixFixed(row, 1))
+                    .set_TextMatrixFixed(row, 5, .get_ValueMatrixFixed(row, 4) / .get_ValueMatrixFixed(row, 1))
+                    If .get_ValueMatrixFixed(row, 4) > 0 Then
+                        .set_TextMatrixFixed(row, 6, .get_ValueMatrixFixed(row, 2) / .get_ValueMatrixFixed(row, 4))
                     Else
-                        .TextMatrixFixed(row, 6) = ""
+                        .set_TextMatrixFixed(row, 6, "")
                     End If
-                    If .ValueMatrixFixed(ltotalRow, 1) > 0 Then
+                    If .get_ValueMatrixFixed(ltotalRow, 1) > 0 Then
 
-                        .TextMatrixFixed(ltotalRow, 3) = .ValueMatrixFixed(ltotalRow, 2) / .ValueMatrixFixed(ltotalRow, 1)
-                        .TextMatrixFixed(ltotalRow, 5) = .ValueMatrixFixed(ltotalRow, 4) / .ValueMatrixFixed(ltotalRow, 1)
+                        .set_TextMatrixFixed(ltotalRow, 3, .get_ValueMatrixFixed(ltotalRow, 2) / .get_ValueMatrixFixed(ltotalRow, 1))
+                        .set_TextMatrixFixed(ltotalRow, 5, .get_ValueMatrixFixed(ltotalRow, 4) / .get_ValueMatrixFixed(ltotalRow, 1))
                     Else
-                        .TextMatrixFixed(ltotalRow, 3) = ""
-                        .TextMatrixFixed(ltotalRow, 5) = ""
+                        .set_TextMatrixFixed(ltotalRow, 3, "")
+                        .set_TextMatrixFixed(ltotalRow, 5, "")
                     End If
-                    If .ValueMatrixFixed(ltotalRow, 4) > 0 Then
-                        .TextMatrixFixed(ltotalRow, 6) = .ValueMatrixFixed(ltotalRow, 2) / .ValueMatrixFixed(ltotalRow, 4)
+                    If .get_ValueMatrixFixed(ltotalRow, 4) > 0 Then
+                        .set_TextMatrixFixed(ltotalRow, 6, .get_ValueMatrixFixed(ltotalRow, 2) / .get_ValueMatrixFixed(ltotalRow, 4))
                     Else
-                        .TextMatrixFixed(ltotalRow, 6) = ""
+                        .set_TextMatrixFixed(ltotalRow, 6, "")
                     End If
                 Else
-                    .TextMatrixFixed(row, 3) = ""
-                    .TextMatrixFixed(row, 5) = ""
-                    .TextMatrixFixed(row, 6) = ""
+                    .set_TextMatrixFixed(row, 3, "")
+                    .set_TextMatrixFixed(row, 5, "")
+                    .set_TextMatrixFixed(row, 6, "")
 
                 End If
 
@@ -1756,15 +1755,15 @@ ErrLabl:
             'Now for the closing row.
             Dim lclosingStockrow As Integer
             lclosingStockrow = .Rows - 2
-            .TextMatrixFixed(lclosingStockrow, 2) = .ValueMatrixFixed(lclosingStockrow - 8, 2) - .ValueMatrixFixed(lclosingStockrow - 6, 2) + .ValueMatrixFixed(lclosingStockrow - 4, 2) - .ValueMatrixFixed(lclosingStockrow - 2, 2)
+            .set_TextMatrixFixed(lclosingStockrow, 2, .get_ValueMatrixFixed(lclosingStockrow - 8, 2) - .get_ValueMatrixFixed(lclosingStockrow - 6, 2) + .get_ValueMatrixFixed(lclosingStockrow - 4, 2) - .get_ValueMatrixFixed(lclosingStockrow - 2, 2))
 
-            If .ValueMatrixFixed(lclosingStockrow - 2, 3) > 0 Then
+            If .get_ValueMatrixFixed(lclosingStockrow - 2, 3) > 0 Then
 
-                .TextMatrixFixed(lclosingStockrow - 2, 4) = .ValueMatrixFixed(lclosingStockrow - 2, 2) / .ValueMatrixFixed(lclosingStockrow - 2, 3)
+                .set_TextMatrixFixed(lclosingStockrow - 2, 4, .get_ValueMatrixFixed(lclosingStockrow - 2, 2) / .get_ValueMatrixFixed(lclosingStockrow - 2, 3))
             End If
-            If .ValueMatrixFixed(lclosingStockrow - 4, 3) > 0 Then
+            If .get_ValueMatrixFixed(lclosingStockrow - 4, 3) > 0 Then
 
-                .TextMatrixFixed(lclosingStockrow - 4, 4) = .ValueMatrixFixed(lclosingStockrow - 4, 2) / .ValueMatrixFixed(lclosingStockrow - 4, 3)
+                .set_TextMatrixFixed(lclosingStockrow - 4, 4, .get_ValueMatrixFixed(lclosingStockrow - 4, 2) / .get_ValueMatrixFixed(lclosingStockrow - 4, 3))
             End If
 
             Call dealWithDynamicFields(lclosingStockrow, 2)
@@ -1791,49 +1790,49 @@ ErrLabl:
 
                     ' When row 10 is hidden, its count is left out of the base for row 12.
                     If .RowHidden(10) Then
-                        .TextMatrixFixed(12, 1) = "0"
+                        .set_TextMatrixFixed(12, 1, "0")
                     Else
                         ' reposed to add lamb loss for snters too.
-                        .TextMatrixFixed(12, 1) = .ValueMatrixFixed(6, 1)
-                        If .ValueMatrixFixed(8, 1) > 0 Then
-                            .TextMatrixFixed(10, 1) = 100 * .ValueMatrixFixed(6, 1) / .ValueMatrixFixed(8, 1)
+                        .set_TextMatrixFixed(12, 1, .get_ValueMatrixFixed(6, 1))
+                        If .get_ValueMatrixFixed(8, 1) > 0 Then
+                            .set_TextMatrixFixed(10, 1, 100 * .get_ValueMatrixFixed(6, 1) / .get_ValueMatrixFixed(8, 1))
                         Else
-                            .TextMatrixFixed(10, 1) = 0
+                            .set_TextMatrixFixed(10, 1, 0)
                         End If
                         Call dealWithDynamicFields(10, 1)
                     End If
-                    .TextMatrixFixed(12, 1) = .ValueMatrixFixed(12, 1) + .ValueMatrixFixed(2, 1) - .ValueMatrixFixed(4, 1)
+                    .set_TextMatrixFixed(12, 1, .get_ValueMatrixFixed(12, 1) + .get_ValueMatrixFixed(2, 1) - .get_ValueMatrixFixed(4, 1))
                     Call dealWithDynamicFields(12, 1)
 
-                    .TextMatrixFixed(18, 1) = .ValueMatrixFixed(14, 1) + .ValueMatrixFixed(16, 1)
+                    .set_TextMatrixFixed(18, 1, .get_ValueMatrixFixed(14, 1) + .get_ValueMatrixFixed(16, 1))
                     Call dealWithDynamicFields(18, 1)
                     'Figure out weaning rate
 
-                    If .ValueMatrixFixed(12, 1) > 0 Then
+                    If .get_ValueMatrixFixed(12, 1) > 0 Then
                         ' Weaning rate is row 18 ÷ row 12, formatted as a percentage, and it is
                         ' blank while row 12 is not above 0.
-                        .TextMatrixFixed(20, 1) = ElriDorclsGlobal_definst.GetFormattedData(.ValueMatrixFixed(18, 1) / .ValueMatrixFixed(12, 1), "Percent")
+                        .set_TextMatrixFixed(20, 1, ElriDorclsGlobal_definst.GetFormattedData(.get_ValueMatrixFixed(18, 1) / .get_ValueMatrixFixed(12, 1), "Percent"))
                     Else
-                        .TextMatrixFixed(20, 1) = ""
+                        .set_TextMatrixFixed(20, 1, "")
                     End If
                     Call dealWithDynamicFields(20, 1)
 
                 Case Else
-                    .TextMatrixFixed(32, 1) = .ValueMatrixFixed(26, 1) + .ValueMatrixFixed(28, 1) - .ValueMatrixFixed(30, 1)
+                    .set_TextMatrixFixed(32, 1, .get_ValueMatrixFixed(26, 1) + .get_ValueMatrixFixed(28, 1) - .get_ValueMatrixFixed(30, 1))
 
                     Call dealWithDynamicFields(32, 1)
 
-                    If .ValueMatrixFixed(32, 1) > 0 Then
-                        .TextMatrixFixed(36, 1) = ElriDorclsGlobal_definst.GetFormattedData(.ValueMatrixFixed(34, 1) / .ValueMatrixFixed(32, 1), dataType(36, 1))
+                    If .get_ValueMatrixFixed(32, 1) > 0 Then
+                        .set_TextMatrixFixed(36, 1, ElriDorclsGlobal_definst.GetFormattedData(.get_ValueMatrixFixed(34, 1) / .get_ValueMatrixFixed(32, 1), dataType(36, 1)))
                     Else
-                        .TextMatrixFixed(36, 1) = ""
+                        .set_TextMatrixFixed(36, 1, "")
                     End If
                     Call dealWithDynamicFields(36, 1)
                     If .Rows >= 46 Then
-                        If .ValueMatrixFixed(42, 1) > 0 Then
-                            .TextMatrixFixed(46, 1) = .ValueMatrixFixed(44, 1) / .ValueMatrixFixed(42, 1) * 100
+                        If .get_ValueMatrixFixed(42, 1) > 0 Then
+                            .set_TextMatrixFixed(46, 1, .get_ValueMatrixFixed(44, 1) / .get_ValueMatrixFixed(42, 1) * 100)
                         Else
-                            .TextMatrixFixed(46, 1) = ""
+                            .set_TextMatrixFixed(46, 1, "")
                         End If
                         Call dealWithDynamicFields(46, 1)
                     End If
@@ -1866,16 +1865,16 @@ ErrLabl:
 				' If the normalised text equals the value from before the edit, the original text
 				' is put back and nothing is saved or queued for recalculation.
 				If msBeforeEdit = sappW And sappW <> "" Then
-					.TextMatrixFixed(row, col) = msBeforeEdit
+					.set_TextMatrixFixed(row, col, msBeforeEdit)
 					If .MergeRow(row) Then
 						If Not dataType(row, col).Contains("MergeRightMergeLeft") Then
 							If col < .Cols - 1 And col > 0 Then
 								If ((.TextMatrix(row, col)) = (.TextMatrix(row, col - 1))) Then
-									.TextMatrixFixed(row, col) = " " & ElriDorclsGlobal_definst.GetFormattedDataFromDisplayNumber(.TextMatrix(row, col), dataType(row, col))
+									.set_TextMatrixFixed(row, col, " " & ElriDorclsGlobal_definst.GetFormattedDataFromDisplayNumber(.TextMatrix(row, col), dataType(row, col)))
 									Exit Sub
 								End If 'Actually best to check whether the right hand side value (if present) is the same too. So call RIGHT_FILL on the LEFT_FILL cell if the value, text etc the same on the RIGHT_FILL cell.
 								If ((.TextMatrix(row, col)) = (.TextMatrix(row, col + 1))) Then
-									.TextMatrixFixed(row, col) = " " & ElriDorclsGlobal_definst.GetFormattedDataFromDisplayNumber(.TextMatrix(row, col), dataType(row, col))
+									.set_TextMatrixFixed(row, col, " " & ElriDorclsGlobal_definst.GetFormattedDataFromDisplayNumber(.TextMatrix(row, col), dataType(row, col)))
 								End If
 							End If
 						End If
@@ -1931,9 +1930,9 @@ ErrLabl:
 			Dim sperc As Boolean = (dataType(row, col).Substring(0, Math.Min(dataType(row, col).Length, 3)) = "Per")
 			If sperc Then
 				lNewRate = lNewRate / 100
-				.TextMatrixFixed(row, col) = ElriDorclsGlobal_definst.GetFormattedData(lNewRate, dataType(row, col)) 'Stops the leading zeros problem.
+				.set_TextMatrixFixed(row, col, ElriDorclsGlobal_definst.GetFormattedData(lNewRate, dataType(row, col))) 'Stops the leading zeros problem.
 			Else
-				.TextMatrixFixed(row, col) = ElriDorclsGlobal_definst.GetFormattedData(lNewRate, dataType(row, col))
+				.set_TextMatrixFixed(row, col, ElriDorclsGlobal_definst.GetFormattedData(lNewRate, dataType(row, col)))
 			End If
 
 			mbDirty = mbDirty Or moCalc.SaveDynamicFieldData(lDynFldId, lNewRate, False)
@@ -1972,7 +1971,7 @@ ErrLabl:
 			For lRow = lzerorow To lmaxrow
                 ' Only shows visible MAIN GRID.
                 If Not .RowHidden(lRow) And Not dataType(lRow, col).Contains("MergeUp") Then
-                    lsum = lsum + .ValueMatrixFixed(lRow, col)
+                    lsum = lsum + .get_ValueMatrixFixed(lRow, col)
                 End If
             Next
         End With
@@ -1996,7 +1995,7 @@ ErrLabl:
                 ' Only shows visible MAIN GRID !!!
                 If Not .RowHidden(lRow) And Not dataType(lRow, col).Contains("MergeUp") Then
                     ' number times area (placed in the column to the right.
-                    lsum = lsum + .ValueMatrixFixed(lRow, lmultipliercol) * .ValueMatrixFixed(lRow, col)
+                    lsum = lsum + .get_ValueMatrixFixed(lRow, lmultipliercol) * .get_ValueMatrixFixed(lRow, col)
                 End If
             Next
         End With
@@ -2105,7 +2104,7 @@ ErrLabl:
                         .YearID = mlYearID
                         .LocaleID = msLocaleID
                         .CalculationIDs = mcolDynFieldIDsToCalc
-                        .DoCalculation(bjustswitch, Me, False, 0)
+                        bOK = .DoCalculation(bjustswitch, Me, False, 0)
                         If Not bOK Then
                                 Exit Function
                         End If
@@ -2313,12 +2312,12 @@ ErrLabl:
                 If Not oCmd.EOF Then
                     ' Columns 8 to 13 are N, P, K, S, Mg and Ca as in FertCol. Each one is saved
                     ' as its own field.
-                    VsFlexStockRec.TextMatrixFixed(lRow, 8) = Val(oCmd.Fields("N").Value & "")
-                    VsFlexStockRec.TextMatrixFixed(lRow, 9) = Val(oCmd.Fields("P").Value & "")
-                    VsFlexStockRec.TextMatrixFixed(lRow, 10) = Val(oCmd.Fields("K").Value & "")
-                    VsFlexStockRec.TextMatrixFixed(lRow, 11) = Val(oCmd.Fields("S").Value & "")
-                    VsFlexStockRec.TextMatrixFixed(lRow, 12) = Val(oCmd.Fields("Mg").Value & "")
-                    VsFlexStockRec.TextMatrixFixed(lRow, 13) = Val(oCmd.Fields("Ca").Value & "")
+                    VsFlexStockRec.set_TextMatrixFixed(lRow, 8, Val(oCmd.Fields("N").Value & ""))
+                    VsFlexStockRec.set_TextMatrixFixed(lRow, 9, Val(oCmd.Fields("P").Value & ""))
+                    VsFlexStockRec.set_TextMatrixFixed(lRow, 10, Val(oCmd.Fields("K").Value & ""))
+                    VsFlexStockRec.set_TextMatrixFixed(lRow, 11, Val(oCmd.Fields("S").Value & ""))
+                    VsFlexStockRec.set_TextMatrixFixed(lRow, 12, Val(oCmd.Fields("Mg").Value & ""))
+                    VsFlexStockRec.set_TextMatrixFixed(lRow, 13, Val(oCmd.Fields("Ca").Value & ""))
                     For findval = 8 To 13
                         dealWithDynamicFields(lRow, findval)
                     Next
@@ -2333,10 +2332,10 @@ ErrLabl:
     Private Sub divideByAndSave(ByVal lrowresultant As Integer, ByVal lcolresultant As Integer, ByVal lrowdividend As Integer, ByVal lcoldividend As Integer, ByVal lrowdivisor As Integer, ByVal lcoldivisor As Integer, Optional ByVal dblmult As Double = 1)
         With VsFlexStockRec
             ' The result is blank when the divisor is not above 0, and it is always saved.
-            If .ValueMatrixFixed(lrowdivisor, lcoldivisor) > 0 Then
-                .TextMatrixFixed(lrowresultant, lcolresultant) = dblmult * .ValueMatrixFixed(lrowdividend, lcoldividend) / .ValueMatrixFixed(lrowdivisor, lcoldivisor)
+            If .get_ValueMatrixFixed(lrowdivisor, lcoldivisor) > 0 Then
+                .set_TextMatrixFixed(lrowresultant, lcolresultant, dblmult * .get_ValueMatrixFixed(lrowdividend, lcoldividend) / .get_ValueMatrixFixed(lrowdivisor, lcoldivisor))
             Else
-                .TextMatrixFixed(lrowresultant, lcolresultant) = ""
+                .set_TextMatrixFixed(lrowresultant, lcolresultant, "")
             End If
             Call dealWithDynamicFields(lrowresultant, lcolresultant)
         End With

@@ -152,7 +152,7 @@ PROC_ERR:
                 ' The key is grid index, top-tab index and side-tab caption joined with no
                 ' separator. For example, grid 2, top tab 3 and caption "Sales" give
                 ' "23Sales".
-                msGridName = Me.Item(htTabID(Index.ToString & TabStripTop(Index).SelectedIndex.ToString & TabStripSide(Index).TabPages(mlUserResizedTabNumber).Text))
+                msGridName = GridTempSettingsPath(htTabID(Index.ToString & TabStripTop(Index).SelectedIndex.ToString & TabStripSide(Index).TabPages(mlUserResizedTabNumber).Text))
             End If
         End If
 PROC_EXIT:

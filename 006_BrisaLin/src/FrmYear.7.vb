@@ -413,7 +413,7 @@ ErrHandler:
         lcurMousePointer = Me.Cursor
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-        strQuery = get_GridQuery(mlSubCategoryID)
+        strQuery = GridTempSettingsPath(mlSubCategoryID)
         UcPasswordGrid(index).LoadGrid(strQuery)
         ' True only when LoadGrid returned without raising an error.
         loadGridSettings = True
@@ -452,7 +452,7 @@ ErrHandler:
         ' and must match the format added in setSubCategoryTabCaptions.
         If msGridName = "" Then
             ' just set grid name in a generic way so we still get different settings for different temperatures
-            msGridName = get_GridName(htTabID(index.ToString & TabStripTop(index).SelectedIndex.ToString & TabStripSide(index).TabPages(mnUserResizedGrid_Index).Text))
+            msGridName = GridTempSettingsPath(htTabID(index.ToString & TabStripTop(index).SelectedIndex.ToString & TabStripSide(index).TabPages(mnUserResizedGrid_Index).Text))
 
         End If
 
@@ -527,7 +527,7 @@ ErrHandler:
         ' load all the generic year settings
 
 
-        strSQL = get_YearSQL(iYearId)
+        strSQL = YearSQL(iYearId)
 
         'UPGRADE_WARNING: Couldn't resolve default property of object mADOrs. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         mADOrs = New Recordset
@@ -540,7 +540,7 @@ ErrHandler:
                 ' IsLoading stays True while the year control is filled, and is cleared again at
                 ' the end.
                 .IsLoading = True
-                .Mode = EmEditMode.emExisting
+                .Mode = EmEditMode.emEdit
                 'UPGRADE_WARNING: Couldn't resolve default property of object mADOrs. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 .YearRecord = mADOrs
                 'UPGRADE_WARNING: Couldn't resolve default property of object mADOrs.Fields . Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'

@@ -289,10 +289,10 @@ PErr1:
                 'As the opening balance value sets the value of the monthly change cells on the grid
                 'we have to run the the opening balance category before the monthly change category
                 'The opening balances calculations are labelled on the Dynamic_fields table as Calculation1 which equals 6960
-                .CalculationIDs.Add(6960, BasDynamicField.EmCalculationType.emStandard, BasDynamicField.xDynoFields.Item(BasDynamicField.xMap.Item(6960)).Calculation(1))
-                .CalculationIDs.Add(6960, BasDynamicField.EmCalculationType.emMonths, BasDynamicField.xDynoFields.Item(BasDynamicField.xMap.Item(6960)).Calculation(2))
-                .CalculationIDs.Add(6960, BasDynamicField.EmCalculationType.emMonth12, BasDynamicField.xDynoFields.Item(BasDynamicField.xMap.Item(6960)).Calculation(3))
-                .CalculationIDs.Add(6960, BasDynamicField.EmCalculationType.emMonth13, BasDynamicField.xDynoFields.Item(BasDynamicField.xMap.Item(6960)).Calculation(4))
+                .CalculationIDs.Add(6960, BasDynamicField.EmCalculationType.emStandard, BasDynamicField.xDynoFields(BasDynamicField.xMap(6960)).Calculation(1))
+                .CalculationIDs.Add(6960, BasDynamicField.EmCalculationType.emMonths, BasDynamicField.xDynoFields(BasDynamicField.xMap(6960)).Calculation(2))
+                .CalculationIDs.Add(6960, BasDynamicField.EmCalculationType.emMonth12, BasDynamicField.xDynoFields(BasDynamicField.xMap(6960)).Calculation(3))
+                .CalculationIDs.Add(6960, BasDynamicField.EmCalculationType.emMonth13, BasDynamicField.xDynoFields(BasDynamicField.xMap(6960)).Calculation(4))
                 .DoCalculation(False, UcPasswordGrid(index), False, 0)
             End With
 
@@ -326,9 +326,9 @@ PErr1:
 
             With oCalc
                 .UpdateAll()
-                .CalculationIDs.Add(6871, BasDynamicField.EmCalculationType.emMonths, BasDynamicField.xDynoFields.Item(BasDynamicField.xMap.Item(6871)).Calculation(2))
-                .CalculationIDs.Add(6871, BasDynamicField.EmCalculationType.emMonth12, BasDynamicField.xDynoFields.Item(BasDynamicField.xMap.Item(6871)).Calculation(3))
-                .CalculationIDs.Add(6871, BasDynamicField.EmCalculationType.emMonth13, BasDynamicField.xDynoFields.Item(BasDynamicField.xMap.Item(6871)).Calculation(4))
+                .CalculationIDs.Add(6871, BasDynamicField.EmCalculationType.emMonths, BasDynamicField.xDynoFields(BasDynamicField.xMap(6871)).Calculation(2))
+                .CalculationIDs.Add(6871, BasDynamicField.EmCalculationType.emMonth12, BasDynamicField.xDynoFields(BasDynamicField.xMap(6871)).Calculation(3))
+                .CalculationIDs.Add(6871, BasDynamicField.EmCalculationType.emMonth13, BasDynamicField.xDynoFields(BasDynamicField.xMap(6871)).Calculation(4))
                 .DoCalculation(False, UcPasswordGrid(index))
             End With
 

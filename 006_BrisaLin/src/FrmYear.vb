@@ -73,6 +73,8 @@ Partial Friend Class FrmYear
     Private Const GST_MONTH_RETURN_DYNFLD_ID As Integer = 11190
     Private Const TAX_MONTH_RETURN_DYNFLD_ID As Integer = 11197
     Private Const TAX_MONTH_PERCENT_DYNFLD_ID As Integer = 11198
+    ' Month 13 has no tax return: the 13th slot is saved blank (0), as the GST months do.
+    Private Const TAX_BLANK_VAL As Double = 0.0#
 
     Private Const GENERAL_FRAME As Integer = 5
     Private mrsGridData As ADODB.Recordset

@@ -8,7 +8,6 @@ Partial Friend Class FrmYearAreaDetail
 	Inherits System.Windows.Forms.Form
 
 	
-	Private Const C_SHEEPBeef As Short = 14
 	
 	
 	Public Enum editMode

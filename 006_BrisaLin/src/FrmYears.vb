@@ -288,7 +288,7 @@ ErrHand:
 
         frm = New FrmYearAdd
         With frm
-            .Mode = ElriDor.ClsGlobal.EmEditMode.emAdd
+            .Mode = ElriDor.ClsGlobal.EmEditMode.emNew
             ' The current mId is passed in. Only when the dialog is not cancelled does mId take
             ' the new year's ID.
             .YearID = mId

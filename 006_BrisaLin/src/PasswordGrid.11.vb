@@ -72,7 +72,7 @@ Partial Public Class PasswordGrid
                     If Not filename.EndsWith(".pdf") Then filename &= ".pdf"
                     Dim filepath As String = IO.Path.Combine(reportSaveLocation, filename)
                     If System.IO.File.Exists(filepath) Then
-                        If filenameClashHandlingMethod = CalroMex.FrmPrintMultiple.eFilenameClashHandlingMethod.auto_increment Then
+                        If filenameClashHandlingMethod = CalroMex.FrmPrintMultiple.eFilenameClashHandlingMethod.efldAddNumber Then
                             'auto increment
                             Dim filenameIncrement As Integer = 2
                             ' The counter starts at 2 and rises until no file has that name. If
@@ -84,7 +84,7 @@ Partial Public Class PasswordGrid
                                 uniqueFileName = filepath.Replace(".pdf", "_" & filenameIncrement.ToString & ".pdf")
                             End While
                             filepath = uniqueFileName
-                        ElseIf filenameClashHandlingMethod = CalroMex.FrmPrintMultiple.eFilenameClashHandlingMethod.prompt Then
+                        ElseIf filenameClashHandlingMethod = CalroMex.FrmPrintMultiple.eFilenameClashHandlingMethod.efldPrompt Then
                             'asks the user to either overwrite the existing file with the same filename or to proceed with a different filename.
                             MessageBox.Show(String.Format(TranslationHelper.TranslateIfNecessary("The following file already exists: {0}"), filename) & Environment.NewLine & Environment.NewLine & TranslationHelper.TranslateIfNecessary("Please select a new filename or confirm the file overwriting within the next dialog."),
                                             TranslationHelper.TranslateIfNecessary("BrisaLin Reports"),

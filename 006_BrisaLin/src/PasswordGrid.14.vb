@@ -475,7 +475,7 @@ ErrHand:
                         .YearID = mlYearID
                         .LocaleID = msLocaleID
                         .CalculationIDs = mcolDynFieldIDsToCalc
-                        .DoCalculation(bJustSwitch, Me, False, 0)
+                        bValid = .DoCalculation(bJustSwitch, Me, False, 0)
                         If Not bValid Then
                             GoTo ExitHere ' Something went wrong don't want to be tampering with the data
                         End If

@@ -1,4 +1,3 @@
-#If Not CONFIG = "GST" Then
 Imports C1.Win.C1FlexGrid.Classic
 Imports Microsoft.Office.Interop
 Imports ElriDor.ClsGlobal
@@ -497,4 +496,3 @@ ErrorTrap:
     End Property
 #End Region
 End Class
-#End If

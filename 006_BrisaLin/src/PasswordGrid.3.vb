@@ -767,7 +767,7 @@ PROC_ERR:
               'Loop through, checking the validation setting
               For lCount = 1 To Me.VSFlexGrid1.Rows - 1
                 With objValidate
-                  .ValidateType = Val(CStr(Me.VSFlexGrid1.get_TextMatrix(lCount, PasswordGrid.EnumPasswordGridInfoColumns.info_colValidate) & vbNullString))
+                  .ValidateType = Val(CStr(Me.VSFlexGrid1.get_TextMatrix(lCount, PasswordGrid.EnumPasswordGridInfoColumns.colValidationTypeID) & vbNullString))
                   .YearID = Me.mlYearID
                   ' Only validation types 1 to 99 are checked. A blank cell reads as 0 through Val
                   ' and is skipped, as is any value of 100 or more.
@@ -775,7 +775,7 @@ PROC_ERR:
                     .Title = "Edit Year"
                     ' The validator reads the dynamic field ID of the row being checked from the
                     ' grid's Tag.
-                    Me.VSFlexGrid1.Tag = Me.VSFlexGrid1.get_TextMatrix(lCount, PasswordGrid.EnumPasswordGridInfoColumns.info_DynamicFieldID)
+                    Me.VSFlexGrid1.Tag = Me.VSFlexGrid1.get_TextMatrix(lCount, PasswordGrid.EnumPasswordGridInfoColumns.colDynamicFieldID)
 
                     .Control = Me.VSFlexGrid1
                     ' A row that passes still forces a requery and a grid reload before the loop
@@ -787,9 +787,9 @@ PROC_ERR:
                     Else
                       Me.VSFlexGrid1.TopRow = 1
                       ' Highlights the failing row from the dynamic field ID column across to the
-                      ' red dot ID column. Validation then stops at this first failure and
+                      ' first entry column. Validation then stops at this first failure and
                       ' Validate returns False.
-                      Me.VSFlexGrid1.Select(lCount, PasswordGrid.EnumPasswordGridInfoColumns.info_DynamicFieldID, lCount, PasswordGrid.EnumPasswordGridInfoColumns.info_RedDotID)
+                      Me.VSFlexGrid1.Select(lCount, PasswordGrid.EnumPasswordGridInfoColumns.colDynamicFieldID, lCount, PasswordGrid.EnumPasswordGridInfoColumns.coleditable)
 
                       Me.mrsGridData.Requery()
                       SubCategoryID(Me.mlSubCategoryID, Me.mlCategoryID, True)
@@ -883,8 +883,8 @@ PROC_ERR:
     Dim lBottom As Integer
     If Me.VSFlexGrid1.Visible Then
       ' Cut does nothing when the grid is locked, the licence has expired, or the current row's
-      ' stock difference column reads "True".
-      If Not (Me.mbLocked Or Me.mbLicenseExpired Or Me.VSFlexGrid1.get_TextMatrix(Me.VSFlexGrid1.Row, PasswordGrid.EnumPasswordGridInfoColumns.info_StockDiff) = "True") Then
+      ' heading column (0) reads "True", as Paste does.
+      If Not (Me.mbLocked Or Me.mbLicenseExpired Or Me.VSFlexGrid1.get_TextMatrix(Me.VSFlexGrid1.Row, PasswordGrid.EnumPasswordGridInfoColumns.colHeading) = "True") Then
         If Me.VSFlexGrid1.Clip <> "" Then My.Computer.Clipboard.SetText(Me.VSFlexGrid1.Clip)
         ' Only the cursor cell is emptied, even when the clipboard received a wider selection.
         Me.VSFlexGrid1.set_Cell(C1.Win.C1FlexGrid.Classic.CellPropertySettings.flexcpText, Me.VSFlexGrid1.Row, Me.VSFlexGrid1.Col, "")

@@ -37,10 +37,6 @@ Partial Public Class PasswordGrid
 		
 	End Function
 	
-	Event CloseButton As CloseButtonEventHandler
-	Event Finished As FinishedEventHandler
-	Event ChangePassword As ChangePasswordEventHandler
-	Event ComparisonYearsChanged As ComparisonYearsChangedEventHandler
 	
 	''' <summary>
 	''' Gathers the calculation strings for rows lrow1 to lrow2, runs them in one batch, then

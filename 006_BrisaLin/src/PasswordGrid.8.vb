@@ -413,7 +413,7 @@ ErrHandler:
         End If
         ' If only format was edited then restore original value and format!
         If ElriDorclsGlobal_definst.FixedFormat(msBeforeEdit) = Content Then
-            ExtensionMethods.TextMatrixFixed(VSFlexGrid1, eventArgs.Row, eventArgs.Col) = msBeforeEdit
+            ExtensionMethods.set_TextMatrixFixed(VSFlexGrid1, eventArgs.Row, eventArgs.Col, msBeforeEdit)
             GoTo CleanAfterError
         End If
 
@@ -447,7 +447,7 @@ ErrHandler:
             If Double.TryParse(Content.Trim.Substring(0, Math.Min(Content.Trim.Length(), 1)), System.Globalization.NumberStyles.Number, formatProv, dTest) Then 'If first character is a number than it it is possibly a negative number
                 bPercent = True
             Else
-                ExtensionMethods.TextMatrixFixed(VSFlexGrid1, eventArgs.Row, eventArgs.Col) = msBeforeEdit
+                ExtensionMethods.set_TextMatrixFixed(VSFlexGrid1, eventArgs.Row, eventArgs.Col, msBeforeEdit)
                 GoTo CleanAfterError
             End If
         Else
@@ -461,27 +461,27 @@ ErrHandler:
 
             If VSFlexGrid1.TextMatrix(eventArgs.Row, 2).IndexOf("_SBPercSplit") >= 0 Then
                 ' if new -2nd- Sheep/Beef field edited then update percent split field 1st as we have 1 link to update both other paired fields!
-                Dim iID As Integer = CInt(ExtensionMethods.ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8))
+                Dim iID As Integer = CInt(ExtensionMethods.get_ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8))
                 ' Splits the entered total using the sheep/beef percentage. With SheepBeefPercent
                 ' 60 and 1000 entered, lVal becomes 600 and the paired field from column 8 is
                 ' saved as 400.
                 lVal = Me.SheepBeefPercent * lVal / 100
                 dTmp2 = ClsGlobal.DoubleParse(Content, 0) - lVal
                 mbDirty = mbDirty Or objCalc.SaveDynamicFieldData(iID, dTmp2)
-                UpdateOneEditableCell(CInt(ExtensionMethods.ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8)), dTmp2.ToString(formatProv))
+                UpdateOneEditableCell(CInt(ExtensionMethods.get_ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8)), dTmp2.ToString(formatProv))
                 mcolDynFieldIDsToCalc.Add(iID, BasDynamicField.EmCalculationType.emStandard, "")
             ElseIf VSFlexGrid1.TextMatrix(eventArgs.Row, 2).IndexOf("_SBEqual") >= 0 Then
                 ' if new -1st- col of pairs then force update to related 2nd (equal and opposite) pair fields
-                Dim iID As Integer = CInt(ExtensionMethods.ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8))
+                Dim iID As Integer = CInt(ExtensionMethods.get_ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8))
                 ' IndexOf returns -1 when "Perc" is absent, so adding 1 gives 0 (False). Any
                 ' match, including at position 0, is True. Percentage pairs are stored divided by
                 ' 100, so 25 becomes 0.25.
                 If VSFlexGrid1.TextMatrix(eventArgs.Row, 2).IndexOf("Perc") + 1 Then
-                    mbDirty = mbDirty Or objCalc.SaveDynamicFieldData(CInt(ExtensionMethods.ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8)), lVal / 100)
+                    mbDirty = mbDirty Or objCalc.SaveDynamicFieldData(CInt(ExtensionMethods.get_ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8)), lVal / 100)
                 Else
-                    mbDirty = mbDirty Or objCalc.SaveDynamicFieldData(CInt(ExtensionMethods.ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8)), lVal)
+                    mbDirty = mbDirty Or objCalc.SaveDynamicFieldData(CInt(ExtensionMethods.get_ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8)), lVal)
                 End If
-                UpdateOneEditableCell(CInt(ExtensionMethods.ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8)), lVal.ToString(formatProv))
+                UpdateOneEditableCell(CInt(ExtensionMethods.get_ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 8)), lVal.ToString(formatProv))
                 mcolDynFieldIDsToCalc.Add(iID, BasDynamicField.EmCalculationType.emStandard, "")
             End If
         End If
@@ -490,7 +490,7 @@ ErrHandler:
             Dim iID As Integer
             If VSFlexGrid1.TextMatrix(eventArgs.Row, 2).IndexOf("_To4Yr") >= 0 Then
                 ' if one of pairs edited then update related other pair field
-                iID = CInt(ExtensionMethods.ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 4))
+                iID = CInt(ExtensionMethods.get_ValueMatrixFixed(VSFlexGrid1, eventArgs.Row, 4))
                 mbDirty = mbDirty Or objCalc.SaveDynamicFieldData(iID, lVal)
                 UpdateOneEditableCell(iID, lVal.ToString(formatProv))
                 mcolDynFieldIDsToCalc.Add(iID, BasDynamicField.EmCalculationType.emStandard, "")
@@ -503,9 +503,9 @@ ErrHandler:
         If strShortMonth Then
             lVal = lVal / 100
             'truncate long percentages
-            ExtensionMethods.TextMatrixFixed(VSFlexGrid1, eventArgs.Row, eventArgs.Col) = ElriDorclsGlobal_definst.GetFormattedData(lVal, VSFlexGrid1.TextMatrix(eventArgs.Row, 2))
+            ExtensionMethods.set_TextMatrixFixed(VSFlexGrid1, eventArgs.Row, eventArgs.Col, ElriDorclsGlobal_definst.GetFormattedData(lVal, VSFlexGrid1.TextMatrix(eventArgs.Row, 2)))
         ElseIf Not bPercent Then
-            ExtensionMethods.TextMatrixFixed(VSFlexGrid1, eventArgs.Row, eventArgs.Col) = ElriDorclsGlobal_definst.GetFormattedData(lVal, VSFlexGrid1.TextMatrix(eventArgs.Row, 2))
+            ExtensionMethods.set_TextMatrixFixed(VSFlexGrid1, eventArgs.Row, eventArgs.Col, ElriDorclsGlobal_definst.GetFormattedData(lVal, VSFlexGrid1.TextMatrix(eventArgs.Row, 2)))
         End If
 
         ' In yearly mode the calculation string comes from column 9 and the type is always

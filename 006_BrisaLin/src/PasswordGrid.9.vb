@@ -14,7 +14,6 @@ Partial Public Class PasswordGrid
 
 #Region "Declarations"
 
-    Public Event AfterUserResize As AfterUserResizeEventHandler
 
 #End Region
 
@@ -47,7 +46,7 @@ vsFlexGrid1_AfterUserResizeExit:
 
 vsFlexGrid1_AfterUserResizeErr:
         Cursor.Current = System.Windows.Forms.Cursors.Default
-        RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
+        ClsGlobal.RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
         Resume vsFlexGrid1_AfterUserResizeExit
 
     End Sub
@@ -104,7 +103,7 @@ vsFlexGrid1_StartEditExit:
 
 VSFlexGrid1_StartEditerr:
         Cursor.Current = System.Windows.Forms.Cursors.Default
-        RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
+        ClsGlobal.RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
         Resume vsFlexGrid1_StartEditExit
         Resume Next
 
@@ -247,7 +246,7 @@ vsFlexGrid1_KeyDownExit:
 
 VSFlexGrid1_KeyDownErr:
         Cursor.Current = System.Windows.Forms.Cursors.Default
-        RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
+        ClsGlobal.RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
         Resume vsFlexGrid1_KeyDownExit
 
     End Sub
@@ -258,7 +257,7 @@ VSFlexGrid1_KeyDownErr:
         ' Rows whose column 2 contains "String" accept any key. All other rows pass each key
         ' through NumericKey, and a rejected key is swallowed by setting Handled.
         If VSFlexGrid1.TextMatrix(eventArgs.Row, 2).Contains("String") Then Exit Sub
-        eventArgs.Handled = Not NumericKey(eventArgs.KeyChar, VSFlexGrid1.EditText, VSFlexGrid1.EditSelStart, VSFlexGrid1.EditSelText)
+        eventArgs.Handled = Not ClsGlobal.NumericKey(eventArgs.KeyChar, VSFlexGrid1.EditText, VSFlexGrid1.EditSelStart, VSFlexGrid1.EditSelText)
 
 vsFlexGrid1_KeyPressEditExit:
 
@@ -266,7 +265,7 @@ vsFlexGrid1_KeyPressEditExit:
 
 VSFlexGrid1_KeyPressEditerr:
         Cursor.Current = System.Windows.Forms.Cursors.Default
-        RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
+        ClsGlobal.RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
         Resume vsFlexGrid1_KeyPressEditExit
 
     End Sub
@@ -349,7 +348,7 @@ vsFlexGrid1_MouseDownExit:
 
 VSFlexGrid1_MouseDownErr:
         Cursor.Current = System.Windows.Forms.Cursors.Default
-        RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
+        ClsGlobal.RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
         Resume vsFlexGrid1_MouseDownExit
 
     End Sub
@@ -395,7 +394,7 @@ vsFlexGrid1_RowColChangeExit:
 
 VSFlexGrid1_RowColChangeErr:
         Cursor.Current = System.Windows.Forms.Cursors.Default
-        RecordError(Err.Description & vbNewLine & "VSFlexGrid1_RowColChange - Source: " & Err.Source, MsgBoxStyle.Critical)
+        ClsGlobal.RecordError(Err.Description & vbNewLine & "VSFlexGrid1_RowColChange - Source: " & Err.Source, MsgBoxStyle.Critical)
         ' Unlike the other handlers, this one resumes at the statement after the failure instead
         ' of leaving.
         Resume Next
@@ -427,7 +426,7 @@ VSFlexGrid1_RowColChangeErr:
             ' Column 18 shows the row's column 1 text with the other names substituted. An empty
             ' result skips translation and splitting and clears the tooltip.
             sNewToolTip = ElriDorclsGlobal_definst.SubstituteTokens(VSFlexGrid1.TextMatrix(VSFlexGrid1.MouseRow, 1), msOtherName, msOther2Name)
-            If sNewToolTip.Length > 0 Then sNewToolTip = SplitToolTip(ElriDor.TranslationHelper.TranslateIfNecessary(sNewToolTip))
+            If sNewToolTip.Length > 0 Then sNewToolTip = ClsGlobal.SplitToolTip(ElriDor.TranslationHelper.TranslateIfNecessary(sNewToolTip))
 
             If sNewToolTip <> ToolTip1.GetToolTip(VSFlexGrid1) Then
                 ToolTip1.Active = False
@@ -484,7 +483,7 @@ userControl_InitializeExit:
 
 UserControl_Initializeerr:
         Cursor.Current = System.Windows.Forms.Cursors.Default
-        RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
+        ClsGlobal.RecordError(Err.Description & vbNewLine & "Source: " & Err.Source, MsgBoxStyle.Critical)
         Resume userControl_InitializeExit
         Resume Next
 

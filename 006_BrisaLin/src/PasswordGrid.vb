@@ -10,13 +10,6 @@ Imports Microsoft.Office.Interop.Excel
 Partial Public Class PasswordGrid
     Inherits System.Windows.Forms.UserControl
 
-    Friend WithEvents CmdPrintAll As System.Windows.Forms.Button
-    Friend WithEvents C1PrintPreviewControl1 As C1.Win.C1Preview.C1PrintPreviewControl
-    ''' <summary>
-    ''' The same WithEvents rule applies here: report events reach this control only while this
-    ''' field holds the instance.
-    ''' </summary>
-    Friend WithEvents redDot As RedDotReportCreator.CreateReport
 
 #Region "constants"
 

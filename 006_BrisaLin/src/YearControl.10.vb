@@ -57,7 +57,7 @@ Partial Public Class YearControl
 		
 		' Everything up to CommitTrans runs inside one transaction, so any error jumps to the
 		' handler, which rolls the update back.
-		ADOGlobalConn.BeginTrans()
+		ElriDorclsGlobal_definst.ADOGlobalConn.BeginTrans()
 		
 		Dim clsc As New clsCalculation
 		clsc.YEARid = Me.YearID
@@ -80,7 +80,7 @@ Partial Public Class YearControl
 		marrdata(11) = clsc.DynamicFieldValueAsDouble(327, True)
 		
 		Dim cmdUpdate As New ADODB.Command
-		cmdUpdate.ActiveConnection = ADOGlobalConn
+		cmdUpdate.ActiveConnection = ElriDorclsGlobal_definst.ADOGlobalConn
 		cmdUpdate.CommandType = CommandTypeEnum.adCmdText
 		cmdUpdate.CommandText = "Update [Year] " & _
 							  "Set AreaDairy              = ?, " & _
@@ -111,10 +111,10 @@ Partial Public Class YearControl
 		cmdUpdate.Execute()
 		
 		clsc = Nothing
-		ADOGlobalConn.CommitTrans()
+		ElriDorclsGlobal_definst.ADOGlobalConn.CommitTrans()
 		' The recordset is closed and reopened only after the commit.
 		mADOrs.Close()
-		mADOrs.Open(Me(mlYearID), ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdTableDirect)
+		mADOrs.Open(Me(mlYearID), ElriDorclsGlobal_definst.ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdTableDirect)
 		
 		Exit Function
 		
@@ -124,7 +124,7 @@ setYearFieldsFromCopiedDynFlds_err:
 		' Errors are suppressed here so that a failing rollback does not raise again from inside
 		' the error handler.
 		On Error Resume Next
-		ADOGlobalConn.RollbackTrans()
+		ElriDorclsGlobal_definst.ADOGlobalConn.RollbackTrans()
 	End Function
 	
 	Private Sub YearControl_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Resize
@@ -172,7 +172,7 @@ setYearFieldsFromCopiedDynFlds_err:
 		' Empty input is treated as not a number, and the box is reset to the current rate.
 		If String.IsNullOrEmpty(strValuePostConversion) Then
 			txtbCurrencyRate.Text = Me.CurrencyConversionRate.ToString("0.0000", culture)
-			MessageBox.Show(TranslateIfNecessary("Value entered for currency conversion was not a number"), TranslateIfNecessary("New Currency Conversion Rate"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+			MessageBox.Show(TranslationHelper.TranslateIfNecessary("Value entered for currency conversion was not a number"), TranslationHelper.TranslateIfNecessary("New Currency Conversion Rate"), MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Exit Sub
 		End If
 		strValuePostConversion = strValuePostConversion.Trim
@@ -181,18 +181,18 @@ setYearFieldsFromCopiedDynFlds_err:
 		Dim newDecimalValue As Decimal
 		
 		illegal = Not Decimal.TryParse(strValuePostConversion, newDecimalValue)
-		If illegal Then MessageBox.Show(TranslateIfNecessary("Value entered for currency conversion was not a number"), TranslateIfNecessary("New Currency Conversion Rate"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+		If illegal Then MessageBox.Show(TranslationHelper.TranslateIfNecessary("Value entered for currency conversion was not a number"), TranslationHelper.TranslateIfNecessary("New Currency Conversion Rate"), MessageBoxButtons.OK, MessageBoxIcon.Error)
 		
 		' Zero and negative rates are rejected. The message is shown and the rate is left
 		' unchanged.
-		If Not illegal AndAlso newDecimalValue <= Decimal.Zero Then MessageBox.Show(TranslateIfNecessary("Value entered for currency conversion needs to be a positive, non-zero number"), TranslateIfNecessary("New Currency Conversion Rate"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+		If Not illegal AndAlso newDecimalValue <= Decimal.Zero Then MessageBox.Show(TranslationHelper.TranslateIfNecessary("Value entered for currency conversion needs to be a positive, non-zero number"), TranslationHelper.TranslateIfNecessary("New Currency Conversion Rate"), MessageBoxButtons.OK, MessageBoxIcon.Error)
 		
 		'only if the value has been changed
 		If Not illegal AndAlso newDecimalValue <> Me.CurrencyConversionRate AndAlso newDecimalValue > 0 Then
 			' A rate of 1 is applied without confirmation. Any other rate needs OK, and Cancel
 			' keeps the old rate.
 			If newDecimalValue <> 1 Then
-				If MessageBox.Show(TranslateIfNecessary("Entering any number other than 1.0000 will result in all reported financial results being adjusted to the new currency value.  Please confirm you do wish to make this change."), TranslateIfNecessary("New Currency Conversion Rate"), MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
+				If MessageBox.Show(TranslationHelper.TranslateIfNecessary("Entering any number other than 1.0000 will result in all reported financial results being adjusted to the new currency value.  Please confirm you do wish to make this change."), TranslationHelper.TranslateIfNecessary("New Currency Conversion Rate"), MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = DialogResult.OK Then
 					Me.CurrencyConversionRate = newDecimalValue
 					mbCurrencyConversionRateChanged = True
 					mbChangeFlag = True

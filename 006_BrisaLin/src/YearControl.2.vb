@@ -354,7 +354,7 @@ TxtPassword_TextChanged_Error:
     Private Sub UserControl_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         On Error GoTo UserControl_Show_Error
 
-        If mEditMode = ElriDor.ClsGlobal.EmEditMode.emModeNone Or mEditMode = ElriDor.ClsGlobal.EmEditMode.emModeFunctional Then
+        If mEditMode = ElriDor.ClsGlobal.EmEditMode.emNone Or mEditMode = ElriDor.ClsGlobal.EmEditMode.emModeFunctional Then
             ChkCheckboxes(3).Visible = False
             LblLabels(10).Visible = False
             TxtFields(5).Visible = False

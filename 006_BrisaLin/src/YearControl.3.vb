@@ -13,11 +13,6 @@ Imports ADODB
 Partial Class YearControl
 	Inherits System.Windows.Forms.UserControl
 	
-    ''' <summary>
-    ''' Because of the LEFT JOIN, a header with no entries still returns one row, with null
-    ''' GroupingID and PicklistEntry.
-    ''' </summary>
-    Private Const CSQL As String = "SELECT Picklist.GroupingID, Picklist.PicklistEntry FROM PicklistHeader LEFT JOIN Picklist ON PicklistHeader.ID = Picklist.PicklistID Where PicklistHeader.PicklistName = 'OPERATORSTATUS' ORDER BY Picklist.PicklistOrder; "
 
     Private Sub ChkCheckboxes_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _chkCheckboxes_4.CheckStateChanged, _chkCheckboxes_5.CheckStateChanged, _chkCheckboxes_6.CheckStateChanged, _chkCheckboxes_7.CheckStateChanged, _chkCheckboxes_0.CheckStateChanged, _chkCheckboxes_8.CheckStateChanged, _chkCheckboxes_3.CheckStateChanged, _chkCheckboxes_1.CheckStateChanged, _chkCheckboxes_2.CheckStateChanged
         ' The index is the position in ChkCheckboxes, so the array order must match the case

@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-#If Not BUDGET_ONLY Then
 Imports ElriDor
 Imports ElriDor.ClsGlobal
 Imports BrisaLin.BasDynamicField
@@ -9,42 +8,6 @@ Imports adodb
 Partial Public Class YearControl
 	Inherits System.Windows.Forms.UserControl
 	
-	Friend WithEvents FraLicense As System.Windows.Forms.GroupBox
-	Friend WithEvents CboCFYearStart As System.Windows.Forms.ComboBox
-	Friend WithEvents CboOperator As System.Windows.Forms.ComboBox
-	Friend WithEvents UpYear As System.Windows.Forms.NumericUpDown
-	Friend WithEvents Animation1 As System.Windows.Forms.PictureBox
-	Friend WithEvents LblProgress As System.Windows.Forms.Label
-	Friend WithEvents FraAnimation As System.Windows.Forms.GroupBox
-	Friend CboFields() As System.Windows.Forms.ComboBox
-	Friend ChkCheckboxes() As System.Windows.Forms.CheckBox
-	Friend CmdArea() As System.Windows.Forms.Button
-	Friend FraFrames() As System.Windows.Forms.GroupBox
-	Friend OptActual() As System.Windows.Forms.RadioButton
-	Friend OptPhysFinancial() As System.Windows.Forms.RadioButton
-	Friend TxtArea() As System.Windows.Forms.TextBox
-	Friend TxtFields() As System.Windows.Forms.TextBox
-	
-	Const MAX_TEXT_FIELD_LENGTH As Integer = 50
-	Dim mbConvertThisToActual As Boolean
-	Dim mbAdjustActual As Boolean
-	Dim mbCurrencyConversionRateChanged As Boolean
-	Dim mADOrs As ADODB.Recordset
-	Dim mbChangeFlag As Boolean
-	Dim msLocaleID As String
-	Dim mlYearID As Integer
-	Dim mlFarmID As Integer
-	Dim mbAreasmbChangeFlag As Boolean
-	
-	''' <summary>
-	''' Values copied into the Year record by FillFarmOrYearFieldsWithArray.
-	''' </summary>
-	Dim marrdata() As Double
-	Dim mdLicenseExpiryDate As Date
-	
-	Dim mbInSaveRecord As Boolean
-	
-	Public Synchronised As Boolean
 	
 	Public Function SaveRoutine() As Boolean
 		'saves record, returns success status
@@ -518,7 +481,7 @@ ErrRoutine:
 						' ID, so the field values below go onto a freshly read record.
 						mADOrs.UpdateBatch() 'to fire the validation events
 						mADOrs.Close()
-						mADOrs.Open(Me.Item(mlYearID), ElriDorclsGlobal_definst.ADOGlobalConn, adodb.CursorTypeEnum.adOpenKeyset, adodb.LockTypeEnum.adLockBatchOptimistic, adodb.CommandTypeEnum.adCmdTableDirect)
+						mADOrs.Open(YearSQL(mlYearID), ElriDorclsGlobal_definst.ADOGlobalConn, adodb.CursorTypeEnum.adOpenKeyset, adodb.LockTypeEnum.adLockBatchOptimistic, adodb.CommandTypeEnum.adCmdTableDirect)
 					End If
 					.Fields("Modified").Value = ElriDorclsGlobal_definst.GetServerTime
 					' Appending vbNullString turns the text into a String value, never Nothing.
@@ -650,4 +613,3 @@ ErrRoutine:
 		Resume Next
 	End Sub
 End Class
-#End If

@@ -111,7 +111,7 @@ Partial Public Class YearControl
 
             ' The pasture energy constant is copied into four fields only on first entry, so later
             ' saves keep any edited values.
-            If Mode = ElriDor.ClsGlobal.EmEditMode.emFirstTime Then
+            If Mode = ElriDor.ClsGlobal.EmEditMode.emNew Then
                 strData = ElriDorclsGlobal_definst.FetchConstant("PastureMJperKilogramDM", msLocaleID)
                 .SaveDynamicFieldData(8666, strData, True)
                 .SaveDynamicFieldData(8756, strData, True)
@@ -119,7 +119,7 @@ Partial Public Class YearControl
                 .SaveDynamicFieldData(8938, strData, True)
             End If
 
-            If Mode = ElriDor.ClsGlobal.EmEditMode.emFirstTime Then
+            If Mode = ElriDor.ClsGlobal.EmEditMode.emNew Then
                 rsDefaults = New ADODB.Recordset
                 ' The default expression for each field is read from the Description column and
                 ' evaluated before it is saved.

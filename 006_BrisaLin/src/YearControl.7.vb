@@ -206,7 +206,7 @@ ErrHandler:
         copyYear = True
 
         ' After a copy, the control is in add mode for the new year.
-        Mode = ElriDor.ClsGlobal.EmEditMode.emAdd
+        Mode = ElriDor.ClsGlobal.EmEditMode.emNew
 
         ' Fault 9881
         ElriDorclsGlobal_definst.LoadDynamicFieldYearValues(lNewYearID)
@@ -426,7 +426,7 @@ ErrHandler:
         'UPGRADE_WARNING: Couldn't resolve default property of object ocalculation.DoCalculation. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         ocalculation.DoCalculation(False, Nothing, False, 0)
 
-        strSQL = Me.Item(mlYearID)
+        strSQL = YearSQL(mlYearID)
         With mADOrs
             .Close()
             ' adCmdTableDirect makes ADO treat the text from Item as a table name. With batch

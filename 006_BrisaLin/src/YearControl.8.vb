@@ -45,7 +45,7 @@ Partial Public Class YearControl
 		calcYearStart = 7 'Default July 7
 
 		With mADOrs
-			If Mode <> EmEditMode.AddYear Then
+			If Mode <> EmEditMode.emNew Then
 				If Not .EOF Then
 					TxtFields(0).Text = TranslationHelper.TranslateIfNecessary(.Fields("Name").Value & "")
 					' The string is converted to Decimal. A year outside the spinner's Minimum and
@@ -445,7 +445,7 @@ ErrHand:
 			' Registration needs a calculated year or a new year, plus an allowance at least equal
 			' to the years used. For example, an allowance of 3 with 3 used is registered, but
 			' with 4 used it is not.
-			If Me.ChkCheckboxes(1).CheckState = System.Windows.Forms.CheckState.Checked Or Mode = EmEditMode.AddYear Then
+			If Me.ChkCheckboxes(1).CheckState = System.Windows.Forms.CheckState.Checked Or Mode = EmEditMode.emNew Then
 				mbValidExpiry = True
 				mbRegisteredFlag = adors.Fields("FreeAreaAllowance").Value >= adors.Fields("FreeAreaYearsUsed").Value
 			End If
@@ -491,7 +491,7 @@ ErrHand:
 	Private Function whichAreaDetails() As areaDetailLocation
 
 		On Error GoTo ErrHand
-		If Mode = EmEditMode.AddYear Then
+		If Mode = EmEditMode.emNew Then
 			whichAreaDetails = areaDetailLocation.eAreaLocFarm
 		Else
 			whichAreaDetails = areaDetailLocation.eAreaLocYear

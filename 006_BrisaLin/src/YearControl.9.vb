@@ -194,7 +194,7 @@ ErrHandler:
         Set(ByVal Value As EmEditMode)
             mEditMode = Value
             Select Case mEditMode
-                Case EmEditMode.Add
+                Case EmEditMode.emNew
                     ' Only Add loads a record, with ID 0. Other modes are just stored.
                     LoadRecord(0)
             End Select

@@ -50,7 +50,7 @@ Friend Class FrmGroups
 		
 		mobjGroup = New FrmGroup
 		With mobjGroup
-			.Mode = ElriDor.ClsGlobal.EmEditMode.EditDelete
+			.Mode = ElriDor.ClsGlobal.EmEditMode.emDelete
 			Call .LoadRecord((mId))
 			.ShowDialog()
 		End With
@@ -107,7 +107,7 @@ Error_Renamed:
 		
 		mobjGroup = New FrmGroup
 		With mobjGroup
-			.Mode = ElriDor.ClsGlobal.EmEditMode.Edit
+			.Mode = ElriDor.ClsGlobal.EmEditMode.emEdit
 			Call .LoadRecord((mId))
 			.ShowDialog()
 		End With
@@ -135,7 +135,7 @@ Error_Renamed:
 		
 		mobjGroup = New FrmGroup
 		With mobjGroup
-			.Mode = ElriDor.ClsGlobal.EmEditMode.Add
+			.Mode = ElriDor.ClsGlobal.EmEditMode.emNew
 			.ShowDialog()
 		End With        
         RefreshGrid()

@@ -73,7 +73,7 @@ Partial Class FrmYearAdd
         Me.UcYearControl.HasCombined4YearMarket = False
         Me.UcYearControl.HasSheepBeef = False
         Me.UcYearControl.Location = New System.Drawing.Point(0, -5)
-        Me.UcYearControl.Mode = ElriDor.ClsGlobal.EmEditMode.emAdd
+        Me.UcYearControl.Mode = ElriDor.ClsGlobal.EmEditMode.emNew
         Me.UcYearControl.Name = "UcYearControl"
         Me.UcYearControl.Other2Name = "Other2"
         Me.UcYearControl.OtherName = "Other"

@@ -21,7 +21,7 @@ Friend Class FrmYearAdd
 		Me.Visible = False
 		Dim frm As System.Windows.Forms.Form
 		For Each frm In System.Windows.Forms.Application.OpenForms
-			If frm.Name = "frmYears" Then
+			If frm.Name = "FrmYears" Then
                 FrmYears.Id = mlYearID
 			End If
 		Next frm
@@ -80,7 +80,7 @@ L1:
 	Private Sub Form_Initialize_Renamed()
         Dim lsSQL As String = ""
 		
-		If mEditMode = ElriDor.ClsGlobal.EmEditMode.emAdd Then
+		If mEditMode = ElriDor.ClsGlobal.EmEditMode.emNew Then
 			mADOrs = New ADODB.Recordset
 			Dim lsYear As String
 			lsYear = CStr(Date.Now.Year)
@@ -176,7 +176,7 @@ L1:
 			
 			'UPGRADE_WARNING: Couldn't resolve default property of object mEditMode. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			Select Case mEditMode
-				Case ElriDor.ClsGlobal.EmEditMode.emAdd
+				Case ElriDor.ClsGlobal.EmEditMode.emNew
 					
 					Me.Text = "New "
 					
@@ -185,7 +185,7 @@ L1:
 					
 					With UcYearControl
 						.IsLoading = True
-						.Mode = ElriDor.ClsGlobal.EmEditMode.emAdd
+						.Mode = ElriDor.ClsGlobal.EmEditMode.emNew
 						.YearRecord = mADOrs
 						.HasChanged = False
 						.IsLoading = False

@@ -48,6 +48,8 @@ Partial Public Class FrmPrintMultiple
         efldOverwrite
         efldAddNumber
         efldPrompt
+        auto_increment = efldAddNumber
+        prompt = efldPrompt
     End Enum
 
     Private mADOrs As ADODB.Recordset

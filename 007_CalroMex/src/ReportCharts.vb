@@ -36,6 +36,19 @@ Public Class ReportCharts
 
     Public Sub New(ByRef glob As ClsGlobal)
         MyBase.New(glob)
+        SetUp()
+    End Sub
+
+    ''' <summary>
+    ''' Skips the global and the logos: the document is made with the given format.
+    ''' </summary>
+    Friend Sub New(ByVal format As ClsFormat)
+        MyBase.New()
+        moFormatObj = format
+        SetUp()
+    End Sub
+
+    Private Sub SetUp()
         ' The starting font sizes are captured here so that CleanUp can undo the one-point
         ' reductions MakeDoc makes when a layout does not fit.
         _initialHeaderFontSize = Formatting.RPHdrFontSize
@@ -496,7 +509,7 @@ Public Class ReportCharts
         ' Series colours start at index 1, so _colors(0) is never given to a series. With five
         ' entries this allows at most four series per chart.
         iCounter = 1
-        For lineNum = 0 To Grid.Rows - 1
+        For lineNum = 1 To Grid.Rows - 1
             If (Grid.ValueMatrixFixed(lineNum, 7) >= lowOrder) And (Grid.ValueMatrixFixed(lineNum, 7) <= highOrder) Then
                 so = New SeriesOption()
                 so.Color = _colors(iCounter)
