@@ -326,12 +326,20 @@ Public Class ClsSynchronise
         If Not TableExists(mServer, table) OrElse Not TableExists(mLocal, table) Then Exit Sub
         rows = Query(mServer, "Select * From [" & table & "]")
         mLocal.BeginTrans()
-        mLocal.Execute("Delete From [" & table & "]")
-        Do While Not rows.EOF
-            InsertRow(mLocal, table, rows, Nothing, 0, keepID:=True)
-            rows.MoveNext()
-        Loop
-        mLocal.CommitTrans()
+        Try
+            ' The rows that refer to this table (categories to sections, groups to group types)
+            ' are checked at the commit, once the rows are back under the same IDs.
+            mLocal.Execute("PRAGMA defer_foreign_keys = ON")
+            mLocal.Execute("Delete From [" & table & "]")
+            Do While Not rows.EOF
+                InsertRow(mLocal, table, rows, Nothing, 0, keepID:=True)
+                rows.MoveNext()
+            Loop
+            mLocal.CommitTrans()
+        Catch
+            mLocal.RollbackTrans()
+            Throw
+        End Try
     End Sub
 
     ' Farms ticked for the sync whose licence has run out need licences bought from the server.

@@ -43,7 +43,7 @@ Partial Public Class YearControl
 				LblProgress.Text = TranslationHelper.TranslateIfNecessary("Deleting...")
 
 				FraAnimation.Visible = True
-				Animation1.Image = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\cogs.gif")
+				Animation1.Image = System.Drawing.Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, "Images", "cogs.gif"))
 				' Lets the progress label and animation paint before the blocking save starts.
 				Application.DoEvents()
 			ElseIf Mode = EmEditMode.emNew Then 
@@ -52,7 +52,7 @@ Partial Public Class YearControl
 				LblProgress.Text = TranslationHelper.TranslateIfNecessary("Creating New Year...")
 
 				FraAnimation.Visible = True
-				Animation1.Image = System.Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\cogs.gif")
+				Animation1.Image = System.Drawing.Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, "Images", "cogs.gif"))
 				Application.DoEvents()
 				
 				' A new row is added here so that saveRecord fills it in like an edited row.

@@ -368,12 +368,12 @@ ErrHandler:
 
         FraFrames(5).Visible = False
         FraLicense.Visible = False
-        ' The animation image is loaded from images\cogs.gif under the application folder. If the
+        ' The animation image is loaded from Images/cogs.gif under the application folder. If the
         ' file is missing, loading it raises an error and the transaction is rolled back.
         FraAnimation.Visible = True
 
         'UPGRADE_WARNING: App property App.Path has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
-        Animation1.Image = Drawing.Image.FromFile(My.Application.Info.DirectoryPath & "\images\cogs.gif")
+        Animation1.Image = Drawing.Image.FromFile(IO.Path.Combine(My.Application.Info.DirectoryPath, "Images", "cogs.gif"))
 
         Application.DoEvents()
 

@@ -75,6 +75,7 @@ namespace ADOR
             mSource = text;
             mParams = prms;
             LockType = lockType;
+            mFilter = 0; mFilterExpr = null;
             var result = conn.Db.Run(text, prms, out affected);
             Load(result);
             if (mState == 1) conn.Register(this);

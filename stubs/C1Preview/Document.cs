@@ -11,7 +11,7 @@ using System.Windows.Forms;
 namespace C1.C1Preview
 {
     /// <summary>A document of render objects, laid out on pages by Generate.</summary>
-    public class C1PrintDocument : IDisposable
+    public class C1PrintDocument
     {
         private RenderBody _body;
         private Style _style;
@@ -22,7 +22,6 @@ namespace C1.C1Preview
         public C1PrintDocument()
         {
             ResolvedUnit = UnitTypeEnum.Twip;
-            DefaultUnit = UnitTypeEnum.Inch;
             Reset();
         }
 
@@ -44,11 +43,8 @@ namespace C1.C1Preview
         public PageLayouts PageLayouts { get { return _pageLayouts; } }
         /// <summary>The layout of the pages (the same as PageLayouts.Default).</summary>
         public PageLayout PageLayout { get { return _pageLayouts.Default; } set { _pageLayouts.Default = value; } }
-        public UnitTypeEnum DefaultUnit { get; set; }
         /// <summary>The unit of sizes returned by CalcSize (twips unless set).</summary>
         public UnitTypeEnum ResolvedUnit { get; set; }
-        public string DocumentName { get; set; }
-        public bool IsGenerated { get { return _generated; } }
         public PageCollection Pages { get { EnsureGenerated(); return new PageCollection(_pages.Count); } }
 
         /// <summary>Removes all content and goes back to the default page layout.</summary>
@@ -90,7 +86,6 @@ namespace C1.C1Preview
         {
             EnsureGenerated();
             var pd = new PrintDocument();
-            pd.DocumentName = string.IsNullOrEmpty(DocumentName) ? "Document" : DocumentName;
             int next = 0;
             pd.BeginPrint += (s, e) => { next = 0; };
             pd.QueryPageSettings += (s, e) =>
@@ -102,33 +97,15 @@ namespace C1.C1Preview
                 if (_pages.Count == 0) { e.HasMorePages = false; return; }
                 var g = e.Graphics;
                 var state = g.Save();
-                g.PageUnit = GraphicsUnit.Point;
-                if (!pd.PrintController.IsPreview)
-                {
-                    // The printer's graphics start at its printable area; move back to the paper's corner.
-                    g.TranslateTransform(-e.PageSettings.HardMarginX * 0.72f, -e.PageSettings.HardMarginY * 0.72f);
-                }
-                Painter.PaintPage(this, _pages[next], new GdiCanvas(g));
+                // The printer's graphics start at its printable area: the hard margins move back to the paper's corner.
+                double ox = pd.PrintController.IsPreview ? 0 : -e.PageSettings.HardMarginX / 100.0 * g.DpiX;
+                double oy = pd.PrintController.IsPreview ? 0 : -e.PageSettings.HardMarginY / 100.0 * g.DpiY;
+                Painter.PaintPage(this, _pages[next], new GdiCanvas(g, g.DpiX / 72.0, g.DpiY / 72.0, ox, oy));
                 g.Restore(state);
                 next++;
                 e.HasMorePages = next < _pages.Count;
             };
             return pd;
-        }
-
-        /// <summary>Prints on the default printer.</summary>
-        public void Print()
-        {
-            using (var pd = MakePrintDocument()) pd.Print();
-        }
-
-        public void Print(PrinterSettings printerSettings)
-        {
-            using (var pd = MakePrintDocument())
-            {
-                if (printerSettings != null) pd.PrinterSettings = printerSettings;
-                pd.Print();
-            }
         }
 
         /// <summary>Asks for a printer and prints; returns False when the user cancels.</summary>
@@ -154,10 +131,6 @@ namespace C1.C1Preview
             if (ext != ".pdf") throw new NotSupportedException("Only PDF export is available: " + fileName);
             PdfWriter.Write(this, fileName);
         }
-
-        public void Export(string fileName, bool showOptions) { Export(fileName); }
-
-        public void Dispose() { }
     }
 
     /// <summary>The pages of a generated document (only their number is kept here).</summary>

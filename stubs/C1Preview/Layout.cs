@@ -92,7 +92,7 @@ namespace C1.C1Preview
         private double MeasureContent(RenderObject o, double width, Font font, Color color)
         {
             if (o is RenderText)
-                return TextLines(((RenderText)o).Text, font, width, o.Style.WordWrap).Count * Measure.LineHeight(font);
+                return TextLines(((RenderText)o).Text, font, width).Count * Measure.LineHeight(font);
             if (o is RenderImage)
                 return ImageSize((RenderImage)o, width).Height;
             if (o is RenderTable)
@@ -111,13 +111,13 @@ namespace C1.C1Preview
 
         // ---- text ----
 
-        internal static List<string> TextLines(string text, Font font, double width, bool wrap)
+        internal static List<string> TextLines(string text, Font font, double width)
         {
             var lines = new List<string>();
             string[] paras = (text ?? "").Replace("\r\n", "\n").Replace('\r', '\n').Split('\n');
             foreach (string para in paras)
             {
-                if (!wrap || width <= 0 || Measure.TextWidth(para, font) <= width) { lines.Add(para); continue; }
+                if (width <= 0 || Measure.TextWidth(para, font) <= width) { lines.Add(para); continue; }
                 string line = "";
                 foreach (string word in para.Split(' '))
                 {
@@ -181,7 +181,23 @@ namespace C1.C1Preview
             public List<TableCell> Cells = new List<TableCell>();
         }
 
-        private static Style CellStyleOf(RenderTable t, TableCell c) { return c.OwnStyle ?? t.CellStyle; }
+        /// <summary>The table's CellStyle with what the cell's own style sets laid over it.</summary>
+        private static Style CellStyleOf(RenderTable t, TableCell c)
+        {
+            Style own = c.OwnStyle;
+            if (own == null) return t.CellStyle;
+            Style s = t.CellStyle.Clone();
+            if (own.Font != null) s.Font = own.Font;
+            if (!own.TextColor.IsEmpty) s.TextColor = own.TextColor;
+            if (!own.BackColor.IsEmpty) s.BackColor = own.BackColor;
+            if (own.TextAlignHorz != AlignHorzEnum.Left) s.TextAlignHorz = own.TextAlignHorz;
+            if (own.TextAlignVert != AlignVertEnum.Top) s.TextAlignVert = own.TextAlignVert;
+            if (!own.Padding.Top.IsEmpty) s.Padding.Top = own.Padding.Top;
+            if (!own.Padding.Bottom.IsEmpty) s.Padding.Bottom = own.Padding.Bottom;
+            if (!own.Padding.Left.IsEmpty) s.Padding.Left = own.Padding.Left;
+            if (!own.Padding.Right.IsEmpty) s.Padding.Right = own.Padding.Right;
+            return s;
+        }
 
         internal TableLayout TableLayoutOf(RenderTable t, double width, Font font, Color color)
         {
@@ -323,7 +339,8 @@ namespace C1.C1Preview
             if (g.Horz != null) for (int r = r0 + 1; r <= r1; r++) cv.DrawLine(g.Horz, left, rowTop[r], right, rowTop[r]);
             if (g.Left != null) cv.DrawLine(g.Left, left, top, left, bottom);
             if (g.Right != null) cv.DrawLine(g.Right, right, top, right, bottom);
-            if (g.Top != null && r0 == 0) cv.DrawLine(g.Top, left, top, right, top);
+            LineDef topLine = r0 == 0 ? g.Top : g.Horz;
+            if (topLine != null) cv.DrawLine(topLine, left, top, right, top);
             if (g.Bottom != null && r1 == L.Rows - 1) cv.DrawLine(g.Bottom, left, bottom, right, bottom);
         }
 
@@ -361,7 +378,7 @@ namespace C1.C1Preview
             {
                 double lh = Measure.LineHeight(font);
                 double ly = y;
-                foreach (string line in TextLines(Substitute(text.Text, ctx), font, w, o.Style.WordWrap))
+                foreach (string line in TextLines(Substitute(text.Text, ctx), font, w))
                 {
                     PaintLine(line, o.Style.TextAlignHorz, cv, x, ly, w, font, color);
                     ly += lh;
@@ -448,7 +465,7 @@ namespace C1.C1Preview
             else if (plain && text != null && text.Text.IndexOf('[') < 0)
             {
                 double lh = Measure.LineHeight(f);
-                foreach (string line in TextLines(text.Text, f, iw, o.Style.WordWrap))
+                foreach (string line in TextLines(text.Text, f, iw))
                 {
                     string l = line;
                     bands.Add(new Band { Height = lh, Paint = (cv, x, y, ctx) => PaintLine(l, o.Style.TextAlignHorz, cv, x, y, iw, f, col) });
@@ -519,7 +536,21 @@ namespace C1.C1Preview
             {
                 o.FirstFragment = null;
                 o.LastFragment = null;
-                foreach (Band b in BandsOf(o, BodyWidth(page), font, color))
+                List<Band> bands = BandsOf(o, BodyWidth(page), font, color);
+                // An object that fits on a page is kept together: when the rest of this page is too short it
+                // starts on the next page. Only an object taller than a page is split across pages.
+                double total = bands.Sum(b => b.Height);
+                if (page.Bands.Count > 0 && y + total > page.Height - page.Bottom - page.FooterHeight + 0.01)
+                {
+                    PageInfo next = NewPage(pages.Count);
+                    if (total <= next.Height - next.Bottom - next.FooterHeight - next.Top - next.HeaderHeight + 0.01)
+                    {
+                        page = next;
+                        pages.Add(page);
+                        y = page.Top + page.HeaderHeight;
+                    }
+                }
+                foreach (Band b in bands)
                 {
                     double bottom = page.Height - page.Bottom - page.FooterHeight;
                     bool pageEmpty = page.Bands.Count == 0;
@@ -557,12 +588,14 @@ namespace C1.C1Preview
         }
     }
 
-    /// <summary>Text measurement in points through GDI+.</summary>
+    /// <summary>Text measurement in points through GDI+. Fonts are used in pixel units of the size of their points
+    /// (libgdiplus measures point-sized fonts as if the screen had 96 dpi whatever the graphics; pixel fonts it takes as given).</summary>
     internal static class Measure
     {
         private static readonly object _lock = new object();
         private static Graphics _g;
         private static readonly StringFormat _format = MakeFormat();
+        private static readonly Dictionary<Tuple<Font, float>, Font> _fonts = new Dictionary<Tuple<Font, float>, Font>();
 
         private static StringFormat MakeFormat()
         {
@@ -573,16 +606,30 @@ namespace C1.C1Preview
 
         internal static StringFormat Format { get { return _format; } }
 
+        /// <summary>The font in pixel units, sized points × pixelsPerPoint.</summary>
+        internal static Font PixelFont(Font font, float pixelsPerPoint)
+        {
+            var key = Tuple.Create(font, pixelsPerPoint);
+            lock (_lock)
+            {
+                Font f;
+                if (!_fonts.TryGetValue(key, out f))
+                {
+                    f = new Font(font.FontFamily, Math.Max(0.1f, font.SizeInPoints * pixelsPerPoint), font.Style, GraphicsUnit.Pixel);
+                    _fonts[key] = f;
+                }
+                return f;
+            }
+        }
+
         private static Graphics G
         {
             get
             {
                 if (_g == null)
                 {
-                    var bmp = new Bitmap(1, 1);
-                    bmp.SetResolution(72, 72);
-                    _g = Graphics.FromImage(bmp);
-                    _g.PageUnit = GraphicsUnit.Point;
+                    _g = Graphics.FromImage(new Bitmap(1, 1));
+                    _g.PageUnit = GraphicsUnit.Pixel;
                 }
                 return _g;
             }
@@ -591,12 +638,12 @@ namespace C1.C1Preview
         public static double TextWidth(string s, Font font)
         {
             if (string.IsNullOrEmpty(s)) return 0;
-            lock (_lock) return G.MeasureString(s, font, PointF.Empty, _format).Width;
+            lock (_lock) return G.MeasureString(s, PixelFont(font, 1f), PointF.Empty, _format).Width;
         }
 
         public static double LineHeight(Font font)
         {
-            lock (_lock) return font.GetHeight(G);
+            lock (_lock) return PixelFont(font, 1f).GetHeight(G);
         }
     }
 }

@@ -16,8 +16,6 @@ namespace C1.C1Preview
     /// <summary>A line: width, colour and dash style.</summary>
     public class LineDef
     {
-        public LineDef() : this(new Unit(1, UnitTypeEnum.Point), Color.Black, DashStyle.Solid) { }
-        public LineDef(Color color) : this(new Unit(1, UnitTypeEnum.Point), color, DashStyle.Solid) { }
         public LineDef(Unit width, Color color) : this(width, color, DashStyle.Solid) { }
         public LineDef(Unit width, Color color, DashStyle dashStyle) { Width = width; Color = color; DashStyle = dashStyle; }
         public Unit Width { get; set; }
@@ -68,7 +66,6 @@ namespace C1.C1Preview
         public Color BackColor { get; set; }
         public AlignHorzEnum TextAlignHorz { get; set; }
         public AlignVertEnum TextAlignVert { get; set; }
-        public bool WordWrap { get; set; } = true;
         public Spacing Padding { get { return _padding; } }
         public Borders Borders { get { return _borders; } }
         public TableBorders GridLines { get { return _gridLines; } }
@@ -180,23 +177,11 @@ namespace C1.C1Preview
             return _list.Count - 1;
         }
 
-        public void Insert(int index, RenderObject obj) { obj.Parent = _owner; _list.Insert(index, obj); }
-
         public void Remove(RenderObject obj)
         {
             if (_list.Remove(obj)) obj.Parent = null;
         }
 
-        public void RemoveAt(int index) { _list[index].Parent = null; _list.RemoveAt(index); }
-
-        public void Clear()
-        {
-            foreach (var o in _list) o.Parent = null;
-            _list.Clear();
-        }
-
-        public bool Contains(RenderObject obj) { return _list.Contains(obj); }
-        public int IndexOf(RenderObject obj) { return _list.IndexOf(obj); }
         public IEnumerator GetEnumerator() { return _list.GetEnumerator(); }
         internal List<RenderObject> Items { get { return _list; } }
     }
@@ -206,8 +191,6 @@ namespace C1.C1Preview
     {
         public RenderText() { Text = ""; }
         public RenderText(string text) { Text = text ?? ""; }
-        public RenderText(string text, Font font) : this(text) { Style.Font = font; }
-        public RenderText(string text, AlignHorzEnum textAlignHorz) : this(text) { Style.TextAlignHorz = textAlignHorz; }
         public string Text { get; set; }
     }
 
@@ -215,7 +198,6 @@ namespace C1.C1Preview
     public class RenderParagraph : RenderText
     {
         public RenderParagraph() { }
-        public RenderParagraph(string text) : base(text) { }
     }
 
     /// <summary>An image; drawn at its own size, scaled down to the width it has.</summary>
@@ -242,12 +224,8 @@ namespace C1.C1Preview
     /// <summary>A rectangle with an outline and an optional fill.</summary>
     public class RenderRectangle : RenderObject
     {
-        public RenderRectangle() { }
-        public RenderRectangle(Unit width, Unit height) { Width = width; Height = height; }
-        public RenderRectangle(Unit width, Unit height, LineDef lineDef) : this(width, height) { LineDef = lineDef; }
-        public RenderRectangle(Unit width, Unit height, LineDef lineDef, Color fillColor) : this(width, height, lineDef) { FillColor = fillColor; }
-        public RenderRectangle(Unit x, Unit y, Unit width, Unit height, LineDef lineDef) : this(width, height, lineDef) { X = x; Y = y; }
-        public RenderRectangle(Unit x, Unit y, Unit width, Unit height, LineDef lineDef, Color fillColor) : this(x, y, width, height, lineDef) { FillColor = fillColor; }
+        public RenderRectangle(Unit width, Unit height, LineDef lineDef, Color fillColor) { Width = width; Height = height; LineDef = lineDef; FillColor = fillColor; }
+        public RenderRectangle(Unit x, Unit y, Unit width, Unit height, LineDef lineDef) { X = x; Y = y; Width = width; Height = height; LineDef = lineDef; }
         public LineDef LineDef { get; set; }
         public Color FillColor { get; set; }
     }
@@ -321,8 +299,8 @@ namespace C1.C1Preview
         public int SpanRows { get; set; }
         public int SpanCols { get; set; }
 
-        /// <summary>The cell's own style; when never asked for, the table's CellStyle applies.</summary>
-        public Style Style { get { if (_style == null) _style = _table.CellStyle.Clone(); return _style; } }
+        /// <summary>The cell's own style; what it does not set comes from the table's CellStyle.</summary>
+        public Style Style { get { if (_style == null) _style = new Style(); return _style; } }
         internal Style OwnStyle { get { return _style; } }
         internal void CopyStyle(TableCell other) { _style = other._style == null ? null : other._style.Clone(); }
 
@@ -336,26 +314,12 @@ namespace C1.C1Preview
                 if (_obj != null) _obj.Parent = _table;
             }
         }
-
-        /// <summary>Shortcut: the text of the cell (a RenderText).</summary>
-        public string Text
-        {
-            get { var t = _obj as RenderText; return t == null ? "" : t.Text; }
-            set
-            {
-                var t = _obj as RenderText;
-                if (t == null) RenderObject = new RenderText(value); else t.Text = value;
-            }
-        }
     }
 
     /// <summary>A table column or row: its size (Auto when not set).</summary>
     public class TableVector
     {
         public Unit Size { get; set; }
-        public Unit Width { get { return Size; } set { Size = value; } }
-        public Unit Height { get { return Size; } set { Size = value; } }
-        public Style Style { get; } = new Style();
     }
 
     /// <summary>The columns or rows of a table, made on first use.</summary>
@@ -372,7 +336,7 @@ namespace C1.C1Preview
             }
         }
 
-        public int Count { get { return _list.Count; } set { while (_list.Count < value) _list.Add(new TableVector()); if (_list.Count > value) _list.RemoveRange(value, _list.Count - value); } }
+        public int Count { get { return _list.Count; } }
 
         internal TableVector Get(int index) { return index < _list.Count ? _list[index] : null; }
 
@@ -442,8 +406,6 @@ namespace C1.C1Preview
         public RenderObject PageFooter { get; set; }
         /// <summary>Drawn under the page content, from the page's top left corner.</summary>
         public RenderObject Watermark { get; set; }
-        /// <summary>Drawn over the page content, from the page's top left corner.</summary>
-        public RenderObject Overlay { get; set; }
 
         /// <summary>A deep copy: its header, footer and watermark can be changed without touching this one.</summary>
         public PageLayout Clone()
@@ -453,7 +415,6 @@ namespace C1.C1Preview
             c.PageHeader = PageHeader == null ? null : PageHeader.CloneTree();
             c.PageFooter = PageFooter == null ? null : PageFooter.CloneTree();
             c.Watermark = Watermark == null ? null : Watermark.CloneTree();
-            c.Overlay = Overlay == null ? null : Overlay.CloneTree();
             return c;
         }
     }

@@ -24,7 +24,7 @@ namespace C1.C1Preview
 
     internal static class Painter
     {
-        /// <summary>Watermark, header, footer, body bands, overlay.</summary>
+        /// <summary>Watermark, header, footer, body bands.</summary>
         public static void PaintPage(C1PrintDocument doc, PageInfo page, ICanvas cv)
         {
             var engine = new LayoutEngine(doc);
@@ -39,7 +39,6 @@ namespace C1.C1Preview
             if (layout != null && layout.PageFooter != null)
                 engine.PaintOuter(layout.PageFooter, cv, page.Left, page.Height - page.Bottom - page.FooterHeight, bw, page.FooterHeight, font, color, ctx);
             foreach (PlacedBand b in page.Bands) b.Band.Paint(cv, b.X, b.Y, ctx);
-            if (layout != null && layout.Overlay != null) PaintWholePage(engine, layout.Overlay, page, cv, font, color, ctx);
         }
 
         private static void PaintWholePage(LayoutEngine engine, RenderObject o, PageInfo page, ICanvas cv, Font font, Color color, PageContext ctx)
@@ -51,42 +50,52 @@ namespace C1.C1Preview
         }
     }
 
-    /// <summary>Draws on GDI+ graphics whose page unit is the point.</summary>
+    /// <summary>Draws on GDI+ graphics in pixels: points × scale, from an origin (the page unit is set to Pixel).</summary>
     internal class GdiCanvas : ICanvas
     {
         private readonly Graphics _g;
-        public GdiCanvas(Graphics g) { _g = g; }
+        private readonly float _sx, _sy, _ox, _oy;
+
+        public GdiCanvas(Graphics g, double scaleX, double scaleY, double originX, double originY)
+        {
+            _g = g;
+            _g.PageUnit = GraphicsUnit.Pixel;
+            _sx = (float)scaleX; _sy = (float)scaleY; _ox = (float)originX; _oy = (float)originY;
+        }
+
+        private float X(double x) { return _ox + (float)x * _sx; }
+        private float Y(double y) { return _oy + (float)y * _sy; }
 
         public void DrawText(string text, Font font, Color color, double x, double y)
         {
-            using (var b = new SolidBrush(color)) _g.DrawString(text, font, b, (float)x, (float)y, Measure.Format);
+            using (var b = new SolidBrush(color)) _g.DrawString(text, Measure.PixelFont(font, _sy), b, X(x), Y(y), Measure.Format);
         }
 
         public void DrawImage(Image image, double x, double y, double width, double height)
         {
-            _g.DrawImage(image, (float)x, (float)y, (float)width, (float)height);
+            _g.DrawImage(image, X(x), Y(y), (float)width * _sx, (float)height * _sy);
         }
 
         public void FillRect(Color color, double x, double y, double width, double height)
         {
-            using (var b = new SolidBrush(color)) _g.FillRectangle(b, (float)x, (float)y, (float)width, (float)height);
+            using (var b = new SolidBrush(color)) _g.FillRectangle(b, X(x), Y(y), (float)width * _sx, (float)height * _sy);
         }
 
-        private static Pen PenOf(LineDef l)
+        private Pen PenOf(LineDef l)
         {
-            var p = new Pen(l.Color, (float)Math.Max(0.1, l.Width.Points));
+            var p = new Pen(l.Color, (float)Math.Max(1.0, l.Width.Points * _sx));
             p.DashStyle = l.DashStyle == DashStyle.Custom ? DashStyle.Solid : l.DashStyle;
             return p;
         }
 
         public void DrawRect(LineDef line, double x, double y, double width, double height)
         {
-            using (var p = PenOf(line)) _g.DrawRectangle(p, (float)x, (float)y, (float)width, (float)height);
+            using (var p = PenOf(line)) _g.DrawRectangle(p, X(x), Y(y), (float)width * _sx, (float)height * _sy);
         }
 
         public void DrawLine(LineDef line, double x1, double y1, double x2, double y2)
         {
-            using (var p = PenOf(line)) _g.DrawLine(p, (float)x1, (float)y1, (float)x2, (float)y2);
+            using (var p = PenOf(line)) _g.DrawLine(p, X(x1), Y(y1), X(x2), Y(y2));
         }
     }
 
@@ -164,7 +173,6 @@ namespace C1.C1Preview
             List<PageInfo> pages = doc.GeneratedPages;
             using (var pdf = new PdfDocument())
             {
-                if (!string.IsNullOrEmpty(doc.DocumentName)) pdf.Info.Title = doc.DocumentName;
                 var images = new Dictionary<Image, XImage>();
                 foreach (PageInfo p in pages)
                 {

@@ -193,9 +193,7 @@ namespace C1.Win.C1Preview
                 g.Clear(Color.White);
                 g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias;
                 g.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias;
-                g.PageUnit = GraphicsUnit.Point;
-                g.ScaleTransform((float)z, (float)z);
-                Painter.PaintPage(_doc, p, new GdiCanvas(g));
+                Painter.PaintPage(_doc, p, new GdiCanvas(g, z * 96 / 72, z * 96 / 72, 0, 0));
             }
             _cache[index] = bmp;
             return bmp;

@@ -24,8 +24,6 @@ namespace C1.C1Preview
 
         public Unit(double value, UnitTypeEnum units) : this(value, units, 1) { }
 
-        public Unit(string str) { this = Parse(str); }
-
         public double Value { get { return _value; } }
         public UnitTypeEnum Units { get { return _units; } }
         public bool IsAuto { get { return _kind == 2; } }
@@ -63,7 +61,7 @@ namespace C1.C1Preview
         }
 
         /// <summary>Reads "auto", "8" (inches), or a number with a suffix: doc, in, mm, cm, pt, pc, pix, tw, inhs, dsp.</summary>
-        public static Unit Parse(string str)
+        internal static Unit Parse(string str)
         {
             if (str == null) throw new ArgumentNullException("str");
             string s = str.Trim().ToLowerInvariant();

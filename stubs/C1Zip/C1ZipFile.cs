@@ -24,13 +24,17 @@ namespace C1.C1Zip
             using (var archive = ZipFile.OpenRead(fileName))
             {
                 foreach (var e in archive.Entries)
-                    list.Add(new C1ZipEntry(e.FullName, e.CompressedLength, e.Length, e.LastWriteTime.DateTime));
+                {
+                    // a folder entry holds no data, whatever its compressor wrote
+                    bool folder = e.FullName.EndsWith("/");
+                    list.Add(new C1ZipEntry(e.FullName, folder ? 0 : e.CompressedLength));
+                }
             }
             _fileName = Path.GetFullPath(fileName);
             _entries = new C1ZipEntryCollection(this, list);
         }
 
-        public string FileName { get { return _fileName; } }
+        internal string FileName { get { return _fileName; } }
 
         public C1ZipEntryCollection Entries
         {
@@ -40,8 +44,6 @@ namespace C1.C1Zip
                 return _entries;
             }
         }
-
-        public void Close() { _entries = null; _fileName = null; }
     }
 
     /// <summary>The entries of an open zip file.</summary>
@@ -53,24 +55,6 @@ namespace C1.C1Zip
         internal C1ZipEntryCollection(C1ZipFile owner, List<C1ZipEntry> list) { _owner = owner; _list = list; }
 
         public int Count { get { return _list.Count; } }
-
-        public C1ZipEntry this[int index] { get { return _list[index]; } }
-
-        public C1ZipEntry this[string name]
-        {
-            get
-            {
-                int i = IndexOf(name);
-                return i < 0 ? null : _list[i];
-            }
-        }
-
-        public int IndexOf(string name)
-        {
-            for (int i = 0; i < _list.Count; i++)
-                if (string.Equals(_list[i].FileName, name, StringComparison.OrdinalIgnoreCase)) return i;
-            return -1;
-        }
 
         public IEnumerator GetEnumerator() { return _list.GetEnumerator(); }
 
@@ -85,6 +69,12 @@ namespace C1.C1Zip
         public void Extract(string entryName, string destFileName)
         {
             destFileName = ZipPath.Local(destFileName);
+            if (entryName.EndsWith("/"))
+            {
+                // a folder entry: make the folder
+                Directory.CreateDirectory(destFileName);
+                return;
+            }
             using (var archive = ZipFile.OpenRead(_owner.FileName))
             {
                 ZipArchiveEntry found = archive.GetEntry(entryName);
@@ -104,19 +94,15 @@ namespace C1.C1Zip
     /// <summary>One entry of a zip file.</summary>
     public class C1ZipEntry
     {
-        internal C1ZipEntry(string fileName, long sizeCompressed, long sizeUncompressed, DateTime date)
+        internal C1ZipEntry(string fileName, long sizeCompressed)
         {
             FileName = fileName;
             SizeCompressed = sizeCompressed;
-            SizeUncompressed = sizeUncompressed;
-            Date = date;
         }
 
         /// <summary>Entry path with '/' separators (a folder entry ends with '/').</summary>
         public string FileName { get; private set; }
         public long SizeCompressed { get; private set; }
-        public long SizeUncompressed { get; private set; }
-        public DateTime Date { get; private set; }
     }
 
     internal static class ZipPath

@@ -63,8 +63,6 @@ namespace Microsoft.Office.Interop.Access
             DatabasePath = path;
         }
 
-        public void CloseCurrentDatabase() { DatabasePath = null; }
-
         public void Quit(AcQuitOption option = AcQuitOption.acQuitSaveAll) { DatabasePath = null; }
 
         internal SqliteConnection Connect()

@@ -28,7 +28,6 @@ namespace Microsoft.Office.Interop.Excel
 
         public bool DisplayAlerts { get; set; }
         public bool Visible { get; set; }
-        public bool ScreenUpdating { get; set; } = true;
         public Workbooks Workbooks { get; private set; }
         public Workbook ActiveWorkbook { get; internal set; }
         public Window ActiveWindow { get; private set; }
@@ -50,8 +49,6 @@ namespace Microsoft.Office.Interop.Excel
         public Range Columns { get { return Sheet.Columns; } }
 
         public Range Range(object Cell1, object Cell2 = null) { return Sheet.Range(Cell1, Cell2); }
-
-        public void Quit() { foreach (Workbook wb in Workbooks.List.ToList()) wb.Close(false); }
     }
 
     public class Workbooks : IEnumerable
@@ -91,18 +88,9 @@ namespace Microsoft.Office.Interop.Excel
         }
 
         public string FullName { get; private set; }
-        public string Name { get { return Path.GetFileName(FullName); } }
         public Worksheet ActiveSheet { get; internal set; }
 
         public void Save() { Xlsx.Save(Book, FullName); }
-
-        public void Close(object SaveChanges = null)
-        {
-            if (SaveChanges is bool && (bool)SaveChanges) Save();
-            _app.Workbooks.List.Remove(this);
-            if (_app.ActiveWorkbook == this) { _app.ActiveWorkbook = _app.Workbooks.List.LastOrDefault(); _app.Selection = null; }
-            Book.Dispose();
-        }
     }
 
     public class Worksheet
@@ -118,7 +106,6 @@ namespace Microsoft.Office.Interop.Excel
             Names = new Names(this);
         }
 
-        public string Name { get { return Sheet.Name; } set { Sheet.Name = value; } }
         public Names Names { get; private set; }
 
         public Range Cells { get { return new Range(this, 1, 1, MaxRows, MaxCols, RangeKind.Cells); } }
@@ -279,11 +266,6 @@ namespace Microsoft.Office.Interop.Excel
 
         public Range EntireColumn { get { return new Range(_ws, 1, C1, Worksheet.MaxRows, C2, RangeKind.Columns); } }
         public Range EntireRow { get { return new Range(_ws, R1, 1, R2, Worksheet.MaxCols, RangeKind.Rows); } }
-
-        public int Row { get { return R1; } }
-        public int Column { get { return C1; } }
-
-        public string Address { get { return AddressLocal; } }
 
         /// <summary>"$A$1" or "$A$1:$F$20".</summary>
         public string AddressLocal

@@ -29,7 +29,6 @@ namespace Microsoft.Vbe.Interop
     public class VBComponent
     {
         internal VBComponent() { CodeModule = new CodeModule(); }
-        public string Name { get; set; }
         public CodeModule CodeModule { get; private set; }
     }
 
