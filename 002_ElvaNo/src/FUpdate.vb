@@ -387,7 +387,8 @@ Public Class FUpdate
         Dim info As ProcessStartInfo = New ProcessStartInfo()
         info.WindowStyle = ProcessWindowStyle.Hidden
         info.CreateNoWindow = True
-        info.FileName = batFilename
+        info.FileName = "cmd.exe"
+        info.Arguments = "/C """ & batFilename & """"
         startProcess(info)
     End Sub
 

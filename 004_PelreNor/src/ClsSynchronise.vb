@@ -24,6 +24,9 @@ Public Class ClsSynchronise
     ' The tables that hang off a year, copied whole with it.
     Private Shared ReadOnly YearTables As String() = {"DynamicFieldCategoryYear", "DynamicFieldSubCategoryYear"}
 
+    ' The licence values of a farm are the server's: they come down, they are never sent.
+    Private Shared ReadOnly ServerOwned As String() = {"LicenseExpiry", "FreeAreaAllowance"}
+
     Private mParent As Form
     Private mLocal As ADODB.Connection
     Private mServer As ADODB.Connection
@@ -255,6 +258,9 @@ Public Class ClsSynchronise
             Case -1
                 CopyYearData(mServer, serverID, mLocal, localID)
         End Select
+        ' Years_get shows LSModified as the year's last synchronisation.
+        Execute(mLocal, "Update [Year] Set LSModified = ? Where ID = ?", Now, localID)
+        Execute(mServer, "Update [Year] Set LSModified = ? Where ID = ?", Now, serverID)
     End Sub
 
     ' Replaces the year's data on the destination with the source's.
@@ -427,7 +433,7 @@ Public Class ClsSynchronise
 
     ' The columns of the destination table that the source row also holds, with their values;
     ' the parent columns take the destination's ids.
-    Private Shared Function RowValues(ByVal conn As ADODB.Connection, ByVal table As String, ByVal source As ADODB.Recordset, ByVal keepID As Boolean, ByVal parents As Dictionary(Of String, Object)) As Dictionary(Of String, Object)
+    Private Function RowValues(ByVal conn As ADODB.Connection, ByVal table As String, ByVal source As ADODB.Recordset, ByVal keepID As Boolean, ByVal parents As Dictionary(Of String, Object)) As Dictionary(Of String, Object)
         Dim values As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
         Dim columns As ADODB.Recordset = Query(conn, "Select * From [" & table & "] Where 1 = 0")
         Dim name As String
@@ -435,7 +441,7 @@ Public Class ClsSynchronise
             name = columns.Fields(i).Name
             If parents.ContainsKey(name) Then
                 values(name) = parents(name)
-            ElseIf (keepID OrElse String.Compare(name, "ID", True) <> 0) AndAlso HasField(source, name) Then
+            ElseIf (keepID OrElse String.Compare(name, "ID", True) <> 0) AndAlso HasField(source, name) AndAlso Not (conn Is mServer AndAlso ServerOwned.Contains(name, StringComparer.OrdinalIgnoreCase)) Then
                 values(name) = source.Fields(name).Value
             End If
         Next
@@ -450,7 +456,7 @@ Public Class ClsSynchronise
     End Function
 
     ' Inserts the source row into the table and returns the new row's ID.
-    Private Shared Function InsertRow(ByVal conn As ADODB.Connection, ByVal table As String, ByVal source As ADODB.Recordset, ByVal parentColumn As String, ByVal parentID As Integer, Optional ByVal parent2Column As String = Nothing, Optional ByVal parent2ID As Integer = 0, Optional ByVal keepID As Boolean = False) As Integer
+    Private Function InsertRow(ByVal conn As ADODB.Connection, ByVal table As String, ByVal source As ADODB.Recordset, ByVal parentColumn As String, ByVal parentID As Integer, Optional ByVal parent2Column As String = Nothing, Optional ByVal parent2ID As Integer = 0, Optional ByVal keepID As Boolean = False) As Integer
         Dim values As Dictionary(Of String, Object) = RowValues(conn, table, source, keepID, Parents(parentColumn, parentID, parent2Column, parent2ID))
         Dim newID As ADODB.Recordset
         Execute(conn, "Insert Into [" & table & "] ([" & String.Join("], [", values.Keys) & "]) Values (" & String.Join(", ", values.Keys.Select(Function(k) "?")) & ")", values.Values.ToArray())
@@ -459,7 +465,7 @@ Public Class ClsSynchronise
         Return CInt(newID.Fields(0).Value)
     End Function
 
-    Private Shared Sub UpdateRow(ByVal conn As ADODB.Connection, ByVal table As String, ByVal id As Integer, ByVal source As ADODB.Recordset, ByVal parentColumn As String, ByVal parentID As Integer, Optional ByVal parent2Column As String = Nothing, Optional ByVal parent2ID As Integer = 0)
+    Private Sub UpdateRow(ByVal conn As ADODB.Connection, ByVal table As String, ByVal id As Integer, ByVal source As ADODB.Recordset, ByVal parentColumn As String, ByVal parentID As Integer, Optional ByVal parent2Column As String = Nothing, Optional ByVal parent2ID As Integer = 0)
         Dim values As Dictionary(Of String, Object) = RowValues(conn, table, source, False, Parents(parentColumn, parentID, parent2Column, parent2ID))
         Dim args As New List(Of Object)(values.Values)
         args.Add(id)

@@ -161,7 +161,7 @@ Friend Class FrmSynchronise
         If Dir(ElriDorclsGlobal_definst.AppPath & "\Images\Connect.gif") = "" Then
             ElriDor.ClsGlobal.RecordError("File '" & ElriDorclsGlobal_definst.AppPath & "\Images\Connect.gif' not found. Please locate and place in the BrisaLin Images Folder.", vbInformation + MsgBoxStyle.ApplicationModal + MsgBoxStyle.OkOnly)
         End If
-        Animation1.Image = Image.FromFile(ElriDorclsGlobal_definst.AppPath & "\Images\Connect.gif")
+        Animation1.Image = Image.FromFile(IO.Path.Combine(ElriDorclsGlobal_definst.AppPath, "Images", "Connect.gif"))
 
         SaveCursor = Me.Cursor
         ' In these texts, "&&" shows as a single "&" because the label treats a lone "&" as a

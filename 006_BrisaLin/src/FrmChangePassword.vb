@@ -38,7 +38,6 @@ Friend Class FrmChangePassword
 
 	Private Sub CmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdCancel.Click
 		OK = False
-		Me.Hide()
 	End Sub
 
 	Private Sub CmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdOK.Click
@@ -52,7 +51,7 @@ Friend Class FrmChangePassword
 		End If
 		msPassword = TxtPassword.Text
 		OK = True
-		Me.Hide()
+		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 		Exit Sub
 ErrHandler:
 		Me.Cursor = System.Windows.Forms.Cursors.Default

@@ -265,6 +265,8 @@ Error_Handler2:
     ''' </summary>
     Private Sub CmdYears_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdYears.Click
         Me.Hide()
+        ' Under Mono, hiding a modal dialog ends it but leaves the forms it disabled disabled.
+        For Each frm As Form In Application.OpenForms : frm.Enabled = True : Next
         fY = New FrmYears
         fY.ImportMode = True
         fY.ImportForm = Me

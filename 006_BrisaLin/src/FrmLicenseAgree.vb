@@ -23,11 +23,10 @@ Friend Class FrmLicenseAgree
 
 	Private Sub CmdAgree_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdAgree.Click
 		GbCancelLicense = False
-		Me.Hide()
+		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 	End Sub
 
 	Private Sub CmdDisagree_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdDisagree.Click
 		GbCancelLicense = True
-		Me.Hide()
 	End Sub
 End Class

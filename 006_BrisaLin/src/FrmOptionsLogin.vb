@@ -31,7 +31,7 @@ Public Class FrmOptionsLogin
         ChkRemember.CheckState = System.Windows.Forms.CheckState.Unchecked
         UserLogin = False
         GroupsLogin = False
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel ' Hide would leave the caller disabled under Mono
 ExitSub:
         Me.Cursor = VBOldCursor
         Exit Sub
@@ -74,7 +74,7 @@ ErrHandler:
             ChkRemember.CheckState = System.Windows.Forms.CheckState.Unchecked
             UserLogin = False
             GroupsLogin = False
-            Me.Hide()
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Else
             MessageBox.Show(TranslateIfNecessary("Invalid Password, try again!"), TranslateIfNecessary("Login"))
             TxtPassword.Focus()

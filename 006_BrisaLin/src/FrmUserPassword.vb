@@ -10,10 +10,6 @@ Imports ElriDor.TranslationHelper
 Friend Class FrmUserPassword
 	Inherits System.Windows.Forms.Form
 
-	Private Sub CmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdCancel.Click
-		Me.Hide()
-	End Sub
-
 	Private Sub CmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdOK.Click
 		On Error GoTo ErrHandler
 		Dim VBOldCursor As System.Windows.Forms.Cursor = Me.Cursor
@@ -39,7 +35,7 @@ Friend Class FrmUserPassword
 			Case ClsGlobal.ErResult.erOK
 				MessageBox.Show(String.Format(TranslateIfNecessary("Farmer/Client '{0}' has been retrieved."), TxtUserName.Text.Trim), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
 				TxtPassword.Text = ""
-				Me.Hide()
+				Me.DialogResult = System.Windows.Forms.DialogResult.OK
 			Case ClsGlobal.ErResult.erFAIL_CANCELLED
 			Case ClsGlobal.ErResult.erFAIL_USER_EXISTS_LOCALLY
 				MessageBox.Show(TranslateIfNecessary("This Farmer/Client is already on this computer."), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)

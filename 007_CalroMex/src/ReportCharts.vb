@@ -509,7 +509,7 @@ Public Class ReportCharts
         ' Series colours start at index 1, so _colors(0) is never given to a series. With five
         ' entries this allows at most four series per chart.
         iCounter = 1
-        For lineNum = 1 To Grid.Rows - 1
+        For lineNum = 0 To Grid.Rows - 1
             If (Grid.ValueMatrixFixed(lineNum, 7) >= lowOrder) And (Grid.ValueMatrixFixed(lineNum, 7) <= highOrder) Then
                 so = New SeriesOption()
                 so.Color = _colors(iCounter)

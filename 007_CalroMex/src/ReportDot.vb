@@ -26,10 +26,10 @@ Public Class ReportDot
         layout.PageSettings = New C1PageSettings
         layout.PageSettings.Landscape = False
         layout.PageSettings.PaperKind = System.Drawing.Printing.PaperKind.A4
-        layout.PageSettings.TopMargin = New Unit(500, UnitTypeEnum.Document)
-        layout.PageSettings.BottomMargin = New Unit(500, UnitTypeEnum.Document)
-        layout.PageSettings.LeftMargin = New Unit(500, UnitTypeEnum.Document)
-        layout.PageSettings.RightMargin = New Unit(500, UnitTypeEnum.Document)
+        layout.PageSettings.TopMargin = New Unit(10, UnitTypeEnum.Mm)
+        layout.PageSettings.BottomMargin = New Unit(10, UnitTypeEnum.Mm)
+        layout.PageSettings.LeftMargin = New Unit(10, UnitTypeEnum.Mm)
+        layout.PageSettings.RightMargin = New Unit(10, UnitTypeEnum.Mm)
 
         If IsExporting = False Then
             Dim footer As New RenderTable
@@ -49,7 +49,7 @@ Public Class ReportDot
         doc.PageLayouts.Default = layout
 
         Dim picture As New RenderImage(_dotReportPicture)
-        picture.Width = New Unit(layout.PageSettings.Width.ConvertUnit(UnitTypeEnum.Document) - 1000, UnitTypeEnum.Document)
+        picture.Width = New Unit(layout.PageSettings.Width.ConvertUnit(UnitTypeEnum.Mm) - 20, UnitTypeEnum.Mm)
         doc.Body.Children.Add(picture)
 
         doc.Generate()

@@ -33,10 +33,10 @@ Public Class ReportGrid
         layout.PageSettings = New C1PageSettings
         layout.PageSettings.Landscape = _monthly
         layout.PageSettings.PaperKind = System.Drawing.Printing.PaperKind.A4
-        layout.PageSettings.TopMargin = New Unit(500, UnitTypeEnum.Document)
-        layout.PageSettings.BottomMargin = New Unit(500, UnitTypeEnum.Document)
-        layout.PageSettings.LeftMargin = New Unit(500, UnitTypeEnum.Document)
-        layout.PageSettings.RightMargin = New Unit(500, UnitTypeEnum.Document)
+        layout.PageSettings.TopMargin = New Unit(10, UnitTypeEnum.Mm)
+        layout.PageSettings.BottomMargin = New Unit(10, UnitTypeEnum.Mm)
+        layout.PageSettings.LeftMargin = New Unit(10, UnitTypeEnum.Mm)
+        layout.PageSettings.RightMargin = New Unit(10, UnitTypeEnum.Mm)
 
         If IsExporting = False Then
             layout.PageHeader = MakeHeader()

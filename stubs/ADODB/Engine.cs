@@ -133,11 +133,26 @@ namespace ADODB
                 if (path.Length == 0 || !File.Exists(path))
                     throw new AdoException(unchecked((int)0x80004005), "Could not find file '" + path + "'.");
             }
+            if (!sFunctionsRegistered) { SqliteFunction.RegisterFunction(typeof(JetInStr)); sFunctionsRegistered = true; }
             var e = new Engine();
             e.mCn = new SqliteConnection("Data Source=" + path + ";Version=3;Default Timeout=5;");
             e.mCn.Open();
             e.NonQuery("PRAGMA foreign_keys = ON");
             return e;
+        }
+
+        private static bool sFunctionsRegistered;
+
+        /// <summary>Jet's InStr(text, sought): 1-based position, compared without regard to case (SQLite's instr minds case).</summary>
+        [SqliteFunction(Name = "instr", Arguments = 2, FuncType = FunctionType.Scalar)]
+        private sealed class JetInStr : SqliteFunction
+        {
+            public override object Invoke(object[] args)
+            {
+                if (args[0] == null || args[0] is DBNull || args[1] == null || args[1] is DBNull) return DBNull.Value;
+                string text = Convert.ToString(args[0], CultureInfo.InvariantCulture), sought = Convert.ToString(args[1], CultureInfo.InvariantCulture);
+                return (long)(text.IndexOf(sought, StringComparison.OrdinalIgnoreCase) + 1);
+            }
         }
 
         /// <summary>Windows-style paths work here too: backslashes become slashes and the case of each part is found.</summary>

@@ -533,7 +533,7 @@ namespace C1.Win.C1FlexGrid.Classic
             _rowSel = Math.Min(rowSel, _rows.Count - 1);
             _colSel = Math.Min(colSel, _cols.Count - 1);
             Repaint();
-            if (changed)
+            if (changed && row >= 0 && col >= 0) // clearing the cursor (no scrollable row left) is not a move to a cell
             {
                 RowColChange?.Invoke(this, EventArgs.Empty);
                 if (_row == row && _col == col) EnterCell?.Invoke(this, EventArgs.Empty);

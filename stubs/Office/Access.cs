@@ -160,6 +160,7 @@ namespace Microsoft.Office.Interop.Access
                 }
                 int first = hasFieldNames ? 2 : 1;
                 var data = new List<object[]>();
+                var textCols = new bool[cols];
                 for (int r = first; r <= rows; r++)
                 {
                     var values = new object[cols];
@@ -168,6 +169,8 @@ namespace Microsoft.Office.Interop.Access
                     {
                         values[c - 1] = Xlsx.FromCell(source.Cell(r, c));
                         if (values[c - 1] != null) any = true;
+                        // a text cell, even an empty one, makes the column Text as Access reads the sheet
+                        if (source.Cell(r, c).Value.IsText) textCols[c - 1] = true;
                     }
                     if (any) data.Add(values);
                 }
@@ -175,8 +178,9 @@ namespace Microsoft.Office.Interop.Access
                 using (var cn = _app.Connect())
                 using (var tx = cn.BeginTransaction())
                 {
-                    if (!Db.Exists(cn, table, "table")) Db.CreateTable(cn, table, fieldNames, data);
+                    if (!Db.Exists(cn, table, "table")) Db.CreateTable(cn, table, fieldNames, data, textCols);
                     var existing = Db.Columns(cn, table);
+                    var textTypes = Db.TextColumns(cn, table);
                     var used = new List<int>();
                     for (int c = 0; c < cols; c++)
                         if (existing.Contains(fieldNames[c], StringComparer.OrdinalIgnoreCase)) used.Add(c);
@@ -189,7 +193,7 @@ namespace Microsoft.Office.Interop.Access
                         var ps = used.Select(c => { var p = cmd.CreateParameter(); cmd.Parameters.Add(p); return p; }).ToList();
                         foreach (object[] values in data)
                         {
-                            for (int i = 0; i < used.Count; i++) ps[i].Value = Db.ToDb(values[used[i]]);
+                            for (int i = 0; i < used.Count; i++) ps[i].Value = Db.ToDb(values[used[i]], textTypes.Contains(fieldNames[used[i]]));
                             cmd.ExecuteNonQuery();
                         }
                     }
@@ -256,15 +260,32 @@ namespace Microsoft.Office.Interop.Access
             return list;
         }
 
+        /// <summary>The columns declared as text (TEXT, VARCHAR, MEMO, CHAR).</summary>
+        internal static HashSet<string> TextColumns(SqliteConnection cn, string table)
+        {
+            var set = new HashSet<string>(StringComparer.OrdinalIgnoreCase);
+            using (var cmd = cn.CreateCommand())
+            {
+                cmd.CommandText = "PRAGMA table_info(" + Quote(table) + ")";
+                using (var rd = cmd.ExecuteReader())
+                    while (rd.Read())
+                    {
+                        string type = Convert.ToString(rd["type"]).ToUpperInvariant();
+                        if (type.Contains("TEXT") || type.Contains("CHAR") || type.Contains("MEMO")) set.Add(Convert.ToString(rd["name"]));
+                    }
+            }
+            return set;
+        }
+
         /// <summary>A new table with a column per field, typed from the values as Access types an imported sheet.</summary>
-        internal static void CreateTable(SqliteConnection cn, string table, List<string> fields, List<object[]> data)
+        internal static void CreateTable(SqliteConnection cn, string table, List<string> fields, List<object[]> data, bool[] textCols)
         {
             var defs = new List<string>();
             for (int c = 0; c < fields.Count; c++)
             {
                 var values = data.Select(v => v[c]).Where(v => v != null).ToList();
                 string type;
-                if (values.Count == 0 || values.Any(v => v is string)) type = "TEXT COLLATE NOCASE";
+                if (values.Count == 0 || textCols[c] || values.Any(v => v is string)) type = "TEXT COLLATE NOCASE";
                 else if (values.All(v => v is bool)) type = "BIT";
                 else if (values.All(v => v is DateTime)) type = "DATETIME";
                 else if (values.All(v => v is double || v is bool)) type = "DOUBLE";
@@ -278,10 +299,12 @@ namespace Microsoft.Office.Interop.Access
             }
         }
 
-        /// <summary>Values as stored under the database contract: dates as ISO text, Booleans as 0/1.</summary>
-        internal static object ToDb(object v)
+        /// <summary>Values as stored under the database contract: dates as ISO text, Booleans as 0/1; a number
+        /// going into a text field as Access writes it ("350", not "350.0").</summary>
+        internal static object ToDb(object v, bool toText = false)
         {
             if (v == null) return DBNull.Value;
+            if (toText && v is double) return ((double)v).ToString("R", CultureInfo.InvariantCulture);
             if (v is DateTime) return ((DateTime)v).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture);
             if (v is bool) return (bool)v ? 1 : 0;
             return v;
