@@ -368,9 +368,13 @@ Public Class ClsSynchronise
     Friend Function BuyLicences(ByVal count As Integer) As Boolean
         Dim frm As New FrmLicense
         Dim answer As ADODB.Recordset
+        Dim cancelled As Boolean
         frm.TxtDetails(0).Text = count.ToString(ElriDor.ClsGlobal.ConstFormatProviderForDisplay)
         frm.ShowDialog(mParent)
-        If frm.BlnCancelled Then Return False
+        ' The form only hides itself, so that its answer can be read here.
+        cancelled = frm.BlnCancelled
+        frm.Close()
+        If cancelled Then Return False
         Execute(mServer, "PurchaseLicences", count)
         answer = Query(mServer, "Select Status From LicensePurchase Where ID = (Select Max(ID) From LicensePurchase)")
         Return Not answer.EOF AndAlso CStr(answer.Fields("Status").Value) = "Granted"

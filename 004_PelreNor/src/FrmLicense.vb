@@ -137,8 +137,8 @@ ErrHand:
         Dim Cancel As Boolean = eventArgs.Cancel
 
         ' Closing the window counts as cancelling, but other close reasons keep the value already
-        ' set.
-        If eventArgs.CloseReason = CloseReason.UserClosing Then
+        ' set, and so does the close that ends the dialog after OK or Cancel hid it.
+        If eventArgs.CloseReason = CloseReason.UserClosing And Me.Visible Then
             BlnCancelled = True
         End If
         SaveFormSettings(My.Application.Info.Title, Me)

@@ -1255,19 +1255,19 @@ MsgError:
 
         sFilename = AppPath & "\Images\" & sCaption.Replace("/"c, "_"c) & ".bmp"
         If Dir(sFilename) > "" Then
-            GetPicture = System.Drawing.Image.FromFile(sFilename)
+            GetPicture = System.Drawing.Image.FromFile(sFilename.Replace("\"c, IO.Path.DirectorySeparatorChar))
         Else
             sFilename = AppPath & "\Images\" & sCaption.Replace("/"c, "_"c) & ".gif"
             If Dir(sFilename) > "" Then
-                GetPicture = System.Drawing.Image.FromFile(sFilename)
+                GetPicture = System.Drawing.Image.FromFile(sFilename.Replace("\"c, IO.Path.DirectorySeparatorChar))
             Else
                 sFilename = AppPath & "\Images\" & sCaption.Replace("/"c, "_"c) & ".jpg"
                 If Dir(sFilename) > "" Then
-                    GetPicture = System.Drawing.Image.FromFile(sFilename)
+                    GetPicture = System.Drawing.Image.FromFile(sFilename.Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Else
                     sFilename = AppPath & "\" & sCaption.Replace("/"c, "_"c) & ".bmp"
                     If Dir(sFilename) > "" Then
-                        GetPicture = System.Drawing.Image.FromFile(sFilename)
+                        GetPicture = System.Drawing.Image.FromFile(sFilename.Replace("\"c, IO.Path.DirectorySeparatorChar))
                     Else
                         GetPicture = Nothing
                     End If
