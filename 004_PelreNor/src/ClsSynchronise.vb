@@ -110,13 +110,15 @@ Public Class ClsSynchronise
     End Function
 
     ''' <summary>
-    ''' Runs the caller's query on the server: 1 when it finds a row, 0 when not, -1 when the
-    ''' server cannot be asked.
+    ''' Whether the server holds the login that ClsValidate passes as its SQL, a quoted literal
+    ''' ('name'): 1 when it does, 0 when not, -1 when the server cannot be asked.
     ''' </summary>
     Public Function UserExists(ByVal conn As String, ByVal sql As String, ByVal appPath As String, ByVal appTitle As String, ByVal sb As StatusStrip, ByVal pb As ProgressBar) As Integer
+        Dim loginName As String = sql
+        If loginName.Length >= 2 AndAlso loginName.StartsWith("'") AndAlso loginName.EndsWith("'") Then loginName = loginName.Substring(1, loginName.Length - 2)
         Try
             If Not OpenServer(False) Then Return -1
-            Return If(Query(mServer, sql).EOF, 0, 1)
+            Return If(Query(mServer, "Select ID From User_ Where Username = ?", loginName).EOF, 0, 1)
         Catch
             Return -1
         Finally
@@ -368,13 +370,9 @@ Public Class ClsSynchronise
     Friend Function BuyLicences(ByVal count As Integer) As Boolean
         Dim frm As New FrmLicense
         Dim answer As ADODB.Recordset
-        Dim cancelled As Boolean
         frm.TxtDetails(0).Text = count.ToString(ElriDor.ClsGlobal.ConstFormatProviderForDisplay)
         frm.ShowDialog(mParent)
-        ' The form only hides itself, so that its answer can be read here.
-        cancelled = frm.BlnCancelled
-        frm.Close()
-        If cancelled Then Return False
+        If frm.BlnCancelled Then Return False
         Execute(mServer, "PurchaseLicences", count)
         answer = Query(mServer, "Select Status From LicensePurchase Where ID = (Select Max(ID) From LicensePurchase)")
         Return Not answer.EOF AndAlso CStr(answer.Fields("Status").Value) = "Granted"

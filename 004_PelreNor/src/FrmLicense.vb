@@ -98,15 +98,16 @@ ErrHand:
 
 
     ''' <summary>
-    ''' Hide keeps the form alive so the caller can read BlnCancelled.
+    ''' Setting DialogResult ends the dialog and keeps the form alive so the caller can read
+    ''' BlnCancelled.
     ''' </summary>
     Private Sub Cmdcancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cmdcancel.Click
         BlnCancelled = True
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
     Private Sub CmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdOk.Click
         BlnCancelled = False
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
     Private Sub frmLicense_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         On Error GoTo ErrHand
@@ -137,8 +138,8 @@ ErrHand:
         Dim Cancel As Boolean = eventArgs.Cancel
 
         ' Closing the window counts as cancelling, but other close reasons keep the value already
-        ' set, and so does the close that ends the dialog after OK or Cancel hid it.
-        If eventArgs.CloseReason = CloseReason.UserClosing And Me.Visible Then
+        ' set, and so does the close that ends the dialog after OK or Cancel.
+        If eventArgs.CloseReason = CloseReason.UserClosing And Me.DialogResult = System.Windows.Forms.DialogResult.None Then
             BlnCancelled = True
         End If
         SaveFormSettings(My.Application.Info.Title, Me)

@@ -220,7 +220,7 @@ PROC_ERR:
         ' Hides rather than closes, so the caller can still read Cancelled and the other
         ' properties.
         mbCancelled = True
-        Me.Visible = False
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub CmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdOK.Click
@@ -333,7 +333,7 @@ PROC_ERR:
 PROC_EXIT:
 
         mbCancelled = False
-        Me.Visible = False
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
         Exit Sub
 

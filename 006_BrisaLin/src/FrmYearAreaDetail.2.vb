@@ -275,8 +275,9 @@ ErrorHandler:
 
   Private Sub FrmYearAreaDetail_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
     ' Unless _properClose is set, closing only hides the form, so the same instance and its state
-    ' are shown again next time.
-    If Not _properClose Then
+    ' are shown again next time. A modal dialog is only hidden by its close anyway, and letting that
+    ' close go ahead ends ShowDialog cleanly (under Mono a hidden modal dialog leaves its owner disabled).
+    If Not _properClose AndAlso Not Me.Modal Then
       e.Cancel = True
       Me.Hide()
     End If

@@ -124,7 +124,7 @@ Partial Friend Class FrmYearAreaDetail
             ' The form is hidden rather than closed, so the caller can still read Cancelled and
             ' the area properties afterwards.
             mbCancelled = False
-            Me.Hide()
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
 
 ExitLabel:
@@ -153,7 +153,7 @@ ErrLabel:
         End If
 
         mbCancelled = True
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 
 ExitLabel:
         Me.Cursor = mpcMousePointer

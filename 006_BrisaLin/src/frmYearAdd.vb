@@ -18,7 +18,7 @@ Friend Class FrmYearAdd
 		mbCancelled = True
 		' The form is only hidden, so the caller can still read Cancelled, YearName and YearID
 		' afterwards.
-		Me.Visible = False
+		Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 		Dim frm As System.Windows.Forms.Form
 		For Each frm In System.Windows.Forms.Application.OpenForms
 			If frm.Name = "FrmYears" Then
@@ -52,7 +52,7 @@ Friend Class FrmYearAdd
 			'UPGRADE_WARNING: Couldn't resolve default property of object UcYearControl.YearName. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 			msYearName = UcYearControl.YearName
 
-			Me.Visible = False
+			Me.DialogResult = System.Windows.Forms.DialogResult.OK
 			' In wizard mode the years grid is left alone and mlYearID is not taken from the
 			' control.
 			If Not mbWizard Then
@@ -314,7 +314,7 @@ L0:
     ''' </summary>
     Private Sub ucYearControl_RolloverDone(ByVal Sender As Object, ByVal e As System.EventArgs) Handles UcYearControl.RolloverDone
         mbCancelled = False
-        Me.Visible = False
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         FrmYears.RefreshGrid(True)
         mlYearID = UcYearControl.YearID
         FrmYears.Id = mlYearID
