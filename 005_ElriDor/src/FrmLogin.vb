@@ -26,7 +26,7 @@ Public Class FrmLogin
 		ChkRemember.CheckState = CheckState.Unchecked
 		Me.UserLogin = False
 		Me.GroupsLogin = False
-		Me.Hide()
+		Me.DialogResult = DialogResult.Cancel
 
 ProgramExit:
 		
@@ -65,7 +65,7 @@ ErrorHandler:
 			
 			Me.UserLogin = False
 			Me.GroupsLogin = False
-			Me.Hide()
+			Me.DialogResult = DialogResult.OK
 		Else
 			' With GodMode on, the (decrypted) Value of the Settings row described 'Godmode' is also
 			' accepted. If no such row exists, only the normal password applies.
@@ -78,7 +78,7 @@ ErrorHandler:
 						ChkRemember.CheckState = CheckState.Unchecked
 						Me.UserLogin = False
 						Me.GroupsLogin = False
-						Me.Hide()
+						Me.DialogResult = DialogResult.OK
 						GoTo ProgramExit
 					End If
 				End If
