@@ -1,8 +1,9 @@
 #!/usr/bin/env bash
 # Starts the download server replacement (server.py: stands in for the vendor's update and DOT-report servers).
-# The text files come from files/; the archives, which hold built binaries, are made here from the build output
-# into built/ (not committed): ElvaNor.zip (the updater's self-update: ElvaNo.exe.UPDATE, C1.C1Zip.2.dll.UPDATE)
-# and BrisaLinSetup.msi (the setup the updater downloads; here a zip of BrisaLin's output folder).
+# The text files come from files/. The archives hold built binaries, so they are made here from the build output
+# (built first when missing) into built/, which is not committed: ElvaNor.zip, the updater's self-update
+# (ElvaNo.exe.UPDATE, C1.C1Zip.2.dll.UPDATE), and BrisaLinSetup.msi, the setup the updater downloads (here a zip
+# of BrisaLin's output folder).
 #   bash stubs/DownloadServer/start.sh [PORT]      (default 8431; then run the program with http_proxy=http://localhost:PORT)
 set -euo pipefail
 here="$(cd "$(dirname "$0")" && pwd)"
@@ -11,6 +12,8 @@ port="${1:-8431}"
 elvano="$repo/002_ElvaNo/src/bin/Debug/net48"
 brisalin="$repo/006_BrisaLin/src/bin/Debug/net48"
 update="$here/built/www.vendor.example/file/application/update"
+[ -f "$brisalin/BrisaLin.exe" ] || dotnet build "$repo/006_BrisaLin/src/BrisaLin.vbproj" -nologo -v q -clp:ErrorsOnly
+[ -f "$elvano/ElvaNo.exe" ] || dotnet build "$repo/002_ElvaNo/src/ElvaNo.vbproj" -nologo -v q -clp:ErrorsOnly
 mkdir -p "$update"
 python3 - "$elvano" "$brisalin" "$update" <<'PY'
 import os, sys, zipfile
