@@ -54,9 +54,9 @@ Public Class ClsSettings
     ''' </summary>
     Public Property LockDown As Integer = 0
 
-    ' OLE colours (BGR), read through ColorTranslator.FromOle.
-    Public Property TopmostTabActiveColour As Integer = &HFFFFFF
-    Public Property TopmostTabInActiveColour As Integer = &HE0E0E0
+    ' OLE colours (BGR), read through ColorTranslator.FromOle. The topmost (year) tabs carry white captions.
+    Public Property TopmostTabActiveColour As Integer = &H800000
+    Public Property TopmostTabInActiveColour As Integer = &H808080
     Public Property SecondRowTabActiveColour As Integer = &HC0FFFF
     Public Property SecondRowTabInActiveColour As Integer = &HE0E0E0
     Public Property SideRowTabActiveColour As Integer = &HFFFFFF

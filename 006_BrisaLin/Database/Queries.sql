@@ -422,7 +422,8 @@ FROM r ORDER BY Ord'),
 
 -- (NewYearID, StockPct, AreaPct, StockTypeID): scales the new year''s numeric values of that stock
 -- type: area-driven fields (AreaScalar) by 1 + AreaPct * AreaScalar, stock numbers (DataType
--- "StockNo") by 1 + StockPct. Percentages are fractions (0.05 = 5%).
+-- "StockNo") by 1 + StockPct, except the fields the rollover grid sets itself (CalculationID 1378).
+-- Percentages are fractions (0.05 = 5%).
 ('Rollover_ScalarUpdate',
 'WITH p(YearID, StockPct, AreaPct, StockTypeID) AS (SELECT ?, ?, ?, ?)
 UPDATE DynamicFieldYear SET Value = CAST(CAST(Value AS REAL) * (1 + (SELECT CASE
@@ -431,6 +432,7 @@ UPDATE DynamicFieldYear SET Value = CAST(CAST(Value AS REAL) * (1 + (SELECT CASE
 WHERE YearID = (SELECT YearID FROM p)
   AND DynamicFieldID IN (SELECT df.ID FROM DynamicField df, p WHERE df.StockTypeID = p.StockTypeID
         AND (IFNULL(df.AreaScalar, 0) <> 0 OR IFNULL(df.DataType, '''') LIKE ''%StockNo%''))
+  AND DynamicFieldID NOT IN (SELECT DynamicFieldID FROM CalculationDynamicField WHERE CalculationID = 1378)
   AND TRIM(IFNULL(Value, '''')) <> '''' AND NOT Value GLOB ''*[^0-9.eE+-]*'''),
 
 -- (SubCategoryID, YearID, Mode 100..500) -> the stock reconciliation screen: the sub-category''s

@@ -232,6 +232,8 @@ INSERT INTO HelpText (Description, [Help Text]) VALUES
 INSERT INTO Token (Token, TextToSubstitute, CalculationId, IsOther2, Locale) VALUES
 ('$', '$', 2, 0, 'NZ'),
 ('$', 'A$', 2, 0, 'AU'),
+('<hecac>', 'Hectare', 2, 0, 'NZ'),
+('<hecac>', 'Hectare', 2, 0, 'AU'),
 ('<stock>', 'hinds', 3, 0, 'Deer'),
 ('<stock>', 'does', 3, 1, 'Goats'),
 ('<stock>', 'stock', 3, 0, 'Default');
