@@ -4,25 +4,30 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build BrisaLin.sln -nologo -v q -clp:ErrorsOnly
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-dlls=()
+export MONO_IOMAP=all
+export PROGRAMDATA="${PROGRAMDATA:-$(mktemp -d)}"
+# The program reads its data folder as soon as its global object is made: give it one.
+sh 006_BrisaLin/Database/make-data.sh "$PROGRAMDATA"
+out=$(mktemp -d)
+status=0
+# Each test class runs in a process of its own (the program keeps one global object and its open
+# forms), with a time limit so that a window left waiting fails the run instead of hanging it.
 for proj in tests/*/*.vbproj; do
   [ -e "$proj" ] || continue
   name=$(basename "$proj" .vbproj)
   grep -q "$name" BrisaLin.sln || continue
-  dlls+=("$(dirname "$proj")/bin/Debug/net48/$name.dll")
+  dll="$(dirname "$proj")/bin/Debug/net48/$name.dll"
+  for class in $(grep -l "<Fact" "$(dirname "$proj")"/*.vb | xargs sed -n 's/^Public Class \([A-Za-z0-9_]*\).*/\1/p'); do
+    echo "== $name.$class"
+    timeout 300 xvfb-run -a mono "$runner" "$dll" -class "$name.$class" -xml "$out/$name.$class.xml" || { echo "FAILED or timed out: $name.$class"; status=1; }
+  done
 done
-if [ ${#dlls[@]} -eq 0 ]; then echo "0 passed, 0 failed"; exit 0; fi
-export MONO_IOMAP=all
-export PROGRAMDATA="${PROGRAMDATA:-$(mktemp -d)}"
-out=$(mktemp -d)
-status=0
-xvfb-run -a mono "$runner" "${dlls[@]}" -xml "$out/results.xml" || status=$?
-python3 - "$out/results.xml" <<'PY'
-import sys, xml.etree.ElementTree as ET
-r = ET.parse(sys.argv[1]).getroot()
-p = sum(int(a.get("passed", 0)) for a in r.iter("assembly"))
-f = sum(int(a.get("failed", 0)) + int(a.get("errors", 0)) for a in r.iter("assembly"))
-s = sum(int(a.get("skipped", 0)) for a in r.iter("assembly"))
+python3 - "$out" <<'PY'
+import glob, sys, xml.etree.ElementTree as ET
+p = f = s = 0
+for x in glob.glob(sys.argv[1] + "/*.xml"):
+    for a in ET.parse(x).getroot().iter("assembly"):
+        p += int(a.get("passed", 0)); f += int(a.get("failed", 0)) + int(a.get("errors", 0)); s += int(a.get("skipped", 0))
 print(f"{p} passed, {f} failed, {s} skipped")
 PY
 exit $status

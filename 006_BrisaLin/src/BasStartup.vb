@@ -867,7 +867,7 @@ PROC_ERR:
         ExeDateTime = String.Empty
         On Error GoTo PROC_ERR
 
-        Dim fn As String = My.Application.Info.DirectoryPath & "\BRISALIN.EXE"
+        Dim fn As String = My.Application.Info.DirectoryPath & "\BrisaLin.exe"
         Dim dt As String = (New IO.FileInfo(fn)).LastWriteTime.ToString("M/d/yyyy h:mm:ss tt")
         If Err.Number <> 0 Then
             m = "Unable to verify EXE date and time."
@@ -875,7 +875,7 @@ PROC_ERR:
             m = "File: " & fn & vbCr
             Dim parsedDate As Date
             m = m & "Date: " & If(DateTime.TryParse(dt, parsedDate), parsedDate.ToString("MM/dd/yy"), dt) & vbCr
-            m = m & "Time: " & String.Format("{0:h:mm tt}", dt)
+            m = m & "Time: " & String.Format("{0:h:mm tt}", parsedDate)
         End If
         ExeDateTime = dt
 NORMALEXIT:

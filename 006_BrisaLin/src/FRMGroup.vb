@@ -451,13 +451,14 @@ SufferedErrors:
             Rs.Open(strsql, UpgradeSupport.ElriDorclsGlobal_definst.ADOGlobalConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic, 1)
 
             For i_Renamed = 1 To mGridInGroup.Grid.Rows - 1
-                Rs.MoveFirst()
+                If Not Rs.BOF Then Rs.MoveFirst()
                 If mGridInGroup.Grid.get_ValueMatrixFixed(i_Renamed, eFields.efldName) > 0 Then
                     iFarmID = mGridInGroup.Grid.get_ValueMatrixFixed(i_Renamed, eFields.efldName)
                     Rs.Find("FarmID = " & iFarmID, 0, ADODB.SearchDirectionEnum.adSearchForward)
-                    If Rs.EOF Then Rs.AddNew()
-                    Dim intUserGetsReports As Double = Val(CStr(Rs.Fields("UserGetsReports").Value + 0))
-                    If intUserGetsReports <> mGridInGroup.Grid.get_ValueMatrixFixed(i_Renamed, 6) Or Rs.EOF Or Not Rs.Fields("GroupOK").Value Then
+                    Dim bNew As Boolean = Rs.EOF
+                    If bNew Then Rs.AddNew()
+                    Dim intUserGetsReports As Double = If(bNew, 0, Val(CStr(Rs.Fields("UserGetsReports").Value + 0)))
+                    If bNew OrElse intUserGetsReports <> If(mGridInGroup.Grid.get_Cell(CellPropertySettings.flexcpChecked, i_Renamed, 6) = CellCheckedSettings.flexChecked, -1, 0) OrElse Not Rs.Fields("GroupOK").Value Then
                         Rs.Fields("GroupID").Value = mlID
                         Rs.Fields("GroupOK").Value = True
                         Rs.Fields("FarmOK").Value = True
@@ -470,13 +471,14 @@ SufferedErrors:
             Next
 
             For i_Renamed = 1 To mGridAvailable.Grid.Rows - 1
-                Rs.MoveFirst()
+                If Not Rs.BOF Then Rs.MoveFirst()
 
                 If mGridAvailable.Grid.get_ValueMatrixFixed(i_Renamed, eFields.efldName) > 0 Then
                     iFarmID = mGridAvailable.Grid.get_ValueMatrixFixed(i_Renamed, eFields.efldName)
                     Rs.Find("FarmID = " & iFarmID, 0, ADODB.SearchDirectionEnum.adSearchForward)
-                    If Rs.EOF Then Rs.AddNew()
-                    If Rs.Fields("FarmOK").Value Or Rs.EOF Then
+                    Dim bNewRow As Boolean = Rs.EOF
+                    If bNewRow Then Rs.AddNew()
+                    If bNewRow OrElse Rs.Fields("FarmOK").Value Then
                         Rs.Fields("GroupID").Value = mlID
                         Rs.Fields("GroupOK").Value = False
                         Rs.Fields("FarmOK").Value = True
@@ -674,7 +676,7 @@ SufferedErrors:
                 ClsGlobal.LoadArray(Rs.GetRows, Me.VSFlexGrid1(0))
                 Dim iRow As Integer
                 For iRow = .FixedRows To .Rows - 1
-                    If .get_ValueMatrixFixed(iRow, 6) = False Then
+                    If .get_Cell(CellPropertySettings.flexcpChecked, iRow, 6) <> CellCheckedSettings.flexChecked Then
                         .set_Cell(CellPropertySettings.flexcpChecked, iRow, 6, CellCheckedSettings.flexUnchecked)
                     Else
                         .set_Cell(CellPropertySettings.flexcpChecked, iRow, 6, CellCheckedSettings.flexChecked)
@@ -765,6 +767,7 @@ SufferedErrors:
         Dim SaveCursorState As System.Windows.Forms.Cursor = Me.Cursor
         If Index = eGridIndex.efldInGroup And eventArgs.Col = 6 Then
             Me.CmdOK.Enabled = True
+            mbEdited = True
         End If
 ExitHere:
         Me.Cursor = SaveCursorState

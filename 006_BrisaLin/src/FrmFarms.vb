@@ -291,7 +291,7 @@ ERR_frmFarms_Unload:
                 ' If not end of recordset then update
                 If Not .EOF Then
                     ' Update
-                    .Fields("Purchase").Value = VsflexFarms.get_ValueMatrixFixed(eventArgs.Row, eventArgs.Col)
+                    .Fields("Name").Value = VsflexFarms.get_TextMatrix(eventArgs.Row, eventArgs.Col)
                     mADOrs.UpdateBatch()
                 End If
             End If

@@ -215,7 +215,7 @@ L1:
         Do Until icount >= System.Windows.Forms.Application.OpenForms.Count
             ihold = ihold + 1 'Simple incremental count starting at zero to determine loop knt
 
-            If Not TypeOf System.Windows.Forms.Application.OpenForms.Item(icount) Is System.Windows.Forms.Form Then
+            If Not System.Windows.Forms.Application.OpenForms.Item(icount).IsMdiContainer Then
                 If System.Windows.Forms.Application.OpenForms.Item(icount).MdiParent Is Nothing Then
                     'Not part of our MDI forms so close it
                     If System.Windows.Forms.Application.OpenForms.Item(icount).Name <> "FrmMain" Or sformname = "" Or _
@@ -437,6 +437,9 @@ L1:
         ' title is reset to its designer text, so Load can rebuild the suffixes without doubling
         ' them.
         Controls.Clear()
+        ' Mono keeps the cleared MDI client as the form's client area; dropping it lets
+        ' InitializeComponent make a new one, as .NET does after Clear.
+        IsMdiContainer = False
         InitializeComponent()
         ' Rerunning Load reapplies the saved window settings, the debug and version suffixes and
         ' the menu enabling to the new controls before they are translated.
@@ -638,10 +641,9 @@ L1:
                     ' step back by one, and the next item is not skipped. CancelQuit is handled
                     ' the same way as Close here.
                     lCount = lCount - 1 : i = i - 1
-                End If
                 ' The list forms are closed so that their grids are built again with the reset
                 ' column settings.
-                If System.Windows.Forms.Application.OpenForms.Item(i).Name = "FrmYears" Or
+                ElseIf System.Windows.Forms.Application.OpenForms.Item(i).Name = "FrmYears" Or
                     System.Windows.Forms.Application.OpenForms.Item(i).Name = "FrmGroups" Or
                     System.Windows.Forms.Application.OpenForms.Item(i).Name = "FrmUsers" Or
                     System.Windows.Forms.Application.OpenForms.Item(i).Name = "FrmFarms" Then

@@ -220,7 +220,7 @@ L1:
         ' All MDI children are closed and the main menu is reopened. This lets language and tab
         ' settings apply to freshly built forms.
         Me.Close()
-        FrmMain.CloseAllMDIForms(False)
+        FrmMain.CloseAllMDIForms(True)
 
         ' reset tranlation of main window.
         For Each frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
@@ -232,7 +232,7 @@ L1:
             End If
         Next
 
-        oMainMenu = New FrmMainMenu
+        oMainMenu = FrmMainMenu
         oMainMenu.Show()
 L0:
         ' Both success and error paths end here, so the status bar and cursor are always reset.
@@ -461,14 +461,11 @@ L1:
         chkTwoPassCalculations.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(chkTwoPassCalculations.Text))
         chkReserved.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(chkReserved.Text))
         chkAdvancedUser.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(chkAdvancedUser.Text))
-        txtUserID.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(txtUserID.Text))
         cmdAdminMode.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(cmdAdminMode.Text))
         cmdLocationDB.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(cmdLocationDB.Text))
         cmdLocationLogo.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(cmdLocationLogo.Text))
         optAccess.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(optAccess.Text))
         optSQLServer.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(optSQLServer.Text))
-        txtDatabase.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(txtDatabase.Text))
-        txtServer.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(txtServer.Text))
         chkShowSplashScreen.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(chkShowSplashScreen.Text))
         chkCompress.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(chkCompress.Text))
         chkDebug.Text = TranslationHelper.TranslateIfNecessary(TranslationHelper.TranslateBackToEnglish(chkDebug.Text))

@@ -40,7 +40,7 @@ Friend Class FrmUser
 		Dim Ocursor As System.Windows.Forms.Cursor
 		Ocursor = Me.Cursor
 		
-		Call showCreditCardDetails(False)
+		Call showCreditCardDetails(ChkRememberCardDetails.CheckState = CheckState.Checked)
 		
 SubExit: 
 		Me.Cursor = Ocursor
@@ -604,7 +604,7 @@ ErrorHandler:
 						GoTo loopExit
 				End Select
 			Case eFields.efldCardNumber, eFields.efldCardExpiry
-				Call ClsGlobal.NumericKey(KeyAscii)
+				KeyAscii = ClsGlobal.NumericKey(KeyAscii)
 		End Select
 		
 loopExit: 

@@ -107,7 +107,6 @@ ErrorHandler:
                     cmdRemember.Parameters.Append(cmdRemember.CreateParameter("UserName", DataTypeEnum.adVarWChar, ParameterDirectionEnum.adParamInput, 255, msUsername))
                     cmdRemember.Execute()
                     getRecordDetails()
-                    Exit Sub
                 End If
             End If
             objLogin.Close()

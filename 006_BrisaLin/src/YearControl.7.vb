@@ -205,8 +205,9 @@ ErrHandler:
         YearID = lNewYearID     ' Fault 11278 - Multi year changes
         copyYear = True
 
-        ' After a copy, the control is in add mode for the new year.
-        Mode = ElriDor.ClsGlobal.EmEditMode.emNew
+        ' After a copy, the control holds the new year, as if opened for editing: a new-year Mode would
+        ' reload it as a blank year (YearID 0) and save the header over the source year.
+        Mode = ElriDor.ClsGlobal.EmEditMode.emEdit
 
         ' Fault 9881
         ElriDorclsGlobal_definst.LoadDynamicFieldYearValues(lNewYearID)

@@ -314,7 +314,7 @@ L0:
     ''' </summary>
     Private Sub ucYearControl_RolloverDone(ByVal Sender As Object, ByVal e As System.EventArgs) Handles UcYearControl.RolloverDone
         mbCancelled = False
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Visible = False
         FrmYears.RefreshGrid(True)
         mlYearID = UcYearControl.YearID
         FrmYears.Id = mlYearID

@@ -1,0 +1,56 @@
+''' <summary>
+''' FrmRollover, the scaler YearControl offers after a rollover: OK scales the fields listed after
+''' "!" in a row's heading format by that row's percentage increase.
+''' </summary>
+Public Class RolloverTests
+    Implements IDisposable
+
+    Public Sub New()
+        OpenNewDatabase()
+        UseProgressControls()
+        UpgradeSupport.ElriDorclsGlobal_definst.LoadStaticData()
+        BasDynamicField.BuildDynamicFieldDataStructures()
+    End Sub
+
+    <Fact>
+    Public Sub Ok_ScalesTheListedFieldsByTheRowsIncrease()
+        Dim iOld As Integer = AddDairyYear()
+        SetValue(iOld, 312, "100")
+        SetValue(iOld, 2001, "300")
+        SetValue(iOld, 2003, "126000")
+        SetValue(iOld, 3101, "50")
+        ' Total milk solids (2003) follows the cows milked row (2001) of the dairy tab.
+        Conn().Execute("UPDATE CalculationDynamicField SET Constant = 'IP!2003' WHERE CalculationID = 1378 AND DynamicFieldID = 2001")
+        ' YearControl's rollover: the new year and its copied values; then 10% more cows.
+        RunQuery("Year_Copy", iOld, "Rollover", "15-Mar-2026 10:00:00")
+        Dim iNew As Integer = CInt(RunQuery("Year_MaxID").Fields(0).Value)
+        RunQuery("DynamicFieldYear_Copy", iOld, iNew, "15-Mar-2026 10:00:00")
+        Conn().Execute("UPDATE DynamicFieldYear SET Value = '330' WHERE YearID = " & iNew & " AND DynamicFieldID = 2001")
+
+        Dim frm As New FrmRollover
+        With frm
+            .OldYearID = iOld
+            .NewYearID = iNew
+            .DairyPresent = True
+            .LocaleID = "NZ"
+            .OtherName = ""
+            .Other2Name = ""
+            .LoadRecord()
+            .Show()
+            System.Windows.Forms.Application.DoEvents()
+            .CmdOK.PerformClick()
+        End With
+
+        Assert.False(frm.Cancelled)
+        Assert.Equal(138600.0, Val(StoredValue(iNew, 2003)))
+        ' The old year and the stock types not present are left as they were.
+        Assert.Equal("126000", StoredValue(iOld, 2003))
+        Assert.Equal("50", StoredValue(iNew, 3101))
+        frm.Dispose()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseDatabase()
+    End Sub
+
+End Class

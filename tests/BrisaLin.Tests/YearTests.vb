@@ -1,0 +1,61 @@
+''' <summary>
+''' A year made in FrmYearAdd's year header (YearControl), saved by SaveRoutine and read back by
+''' YearControl.LoadRecord, as FrmYears' New and Open do.
+''' </summary>
+Public Class YearTests
+    Implements IDisposable
+
+    Public Sub New()
+        OpenNewDatabase()
+        UseProgressControls()
+        ProvideProgramImages()
+        UpgradeSupport.ElriDorclsGlobal_definst.LoadStaticData()
+        BasDynamicField.BuildDynamicFieldDataStructures()
+    End Sub
+
+    <Fact>
+    Public Sub NewYear_IsSavedAndReadBack()
+        AddDairyYear()
+        Dim iFarm As Integer = CInt(Conn().Execute("SELECT MAX(ID) FROM Farm").Fields(0).Value)
+
+        Dim frmAdd As New FrmYearAdd
+        frmAdd.Mode = ElriDor.ClsGlobal.EmEditMode.emNew
+        With frmAdd.UcYearControl
+            .CboFields(0).SelectedIndex = 0
+            .CboFields(1).SelectedIndex = 0
+            .TxtFields(0).Text = "2026 Budget"
+            .YearYear = "2026"
+            .OptActual(1).Checked = True
+            .TxtArea(11).Text = "150"
+            .CboCFYearStart.SelectedIndex = 6
+
+            Assert.True(.SaveRoutine())
+        End With
+
+        Dim yr As ADODB.Recordset = Conn().Execute("SELECT * FROM [Year] WHERE Name = '2026 Budget'")
+        Assert.False(yr.EOF)
+        Dim iYear As Integer = CInt(yr.Fields("ID").Value)
+        Assert.Equal(iFarm, CInt(yr.Fields("FarmID").Value))
+        Assert.Equal(2026, CInt(yr.Fields("Year").Value))
+        Assert.False(CBool(yr.Fields("Actual").Value))
+        ' A new year's defaults (CalculationID 10) and the start of its financial year (July).
+        Assert.Equal("1", StoredValue(iYear, 22))
+        Assert.Equal("7", StoredValue(iYear, 11187))
+
+        ' FrmYears' Open: the year's record loaded into a year header.
+        Dim frmEdit As New FrmYearAdd
+        frmEdit.YearID = iYear
+        frmEdit.Mode = ElriDor.ClsGlobal.EmEditMode.emDelete
+        With frmEdit.UcYearControl
+            Assert.Equal("2026 Budget", .YearName)
+            Assert.Equal("2026", .YearYear)
+            Assert.True(.OptActual(1).Checked)
+            Assert.Equal(6, .CboCFYearStart.SelectedIndex)
+        End With
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseDatabase()
+    End Sub
+
+End Class
