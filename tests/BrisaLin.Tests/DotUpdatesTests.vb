@@ -8,7 +8,7 @@ Public Class DotUpdatesTests
 
     Private Const ListAddress As String = "http://www.reports.example/file/application/dot/DOTReportList.txt"
 
-    Private ReadOnly _server As New DotTestDownloadServer
+    Private ReadOnly _server As New TestDownloadServer
     Private ReadOnly _reports As String = Path.Combine(Application.StartupPath, "DotReports")
     Private ReadOnly _madeReports As Boolean = Not Directory.Exists(_reports)
     Private ReadOnly _name As String = Guid.NewGuid().ToString("N")
