@@ -510,6 +510,8 @@ Friend Class DialogAnswers
     Implements IDisposable
 
     Friend ReadOnly Messages As New List(Of String)
+    ' The message-box button pressed when it is there; else Yes, then OK.
+    Friend PreferredButton As String = "Yes"
     Private ReadOnly mAnswers As New Dictionary(Of String, Action(Of Form))
     Private ReadOnly mAnswered As New HashSet(Of Form)
     Private WithEvents mTimer As New Timer With {.Interval = 100}
@@ -536,7 +538,8 @@ Friend Class DialogAnswers
             Dim text As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Messages.Add(If(text Is Nothing, frm.Text, CStr(text.GetValue(frm))))
             Dim buttons As List(Of Button) = frm.Controls.OfType(Of Button)().ToList()
-            Dim yes As Button = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
+            Dim yes As Button = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = PreferredButton)
+            If yes Is Nothing Then yes = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes")
             If yes Is Nothing Then yes = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
             If yes Is Nothing Then frm.Close() Else yes.PerformClick()
         End If

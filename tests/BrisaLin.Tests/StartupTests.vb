@@ -76,6 +76,27 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub ConnectToDB_DatabaseOlderThanTheProgram_AsksAndCancelStopsTheStart()
+        Dim frm As Global.BrisaLin.FrmMain = TestProgram.StartedMain
+        TestProgram.OnUi(Sub()
+                             Dim bStop As Boolean
+                             Try
+                                 Glob.ADOGlobalConn.Execute("Insert Into [Version] (Version) Values ('5.03.07')")
+                                 NewConnection()
+                                 Using answers As New DialogAnswers With {.PreferredButton = "Cancel"}
+                                     Assert.False(Global.BrisaLin.BasStartup.ConnectToDB(False, bStop))
+                                     Assert.True(bStop)
+                                     Assert.Contains("not compatable", answers.Messages.Single())
+                                 End Using
+                             Finally
+                                 Glob.ADOGlobalConn.Execute("Delete From [Version] Where Version = '5.03.07'")
+                                 NewConnection()
+                                 Global.BrisaLin.BasStartup.ConnectToDB(False, bStop)
+                             End Try
+                         End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EnableMenus_LockDown_DisablesTheDataMenusAndOffersClearMe()
         Dim frm As Global.BrisaLin.FrmMain = TestProgram.StartedMain
         TestProgram.OnUi(Sub()
