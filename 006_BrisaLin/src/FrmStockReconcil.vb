@@ -1118,9 +1118,11 @@ ErrLabl:
 						' The change row holds the closing total minus the opening total: column 6
 						' minus column 1 for numbers, and column 7 minus column 2 for value.
 						.set_TextMatrixFixed(lchangerow, 6, .get_ValueMatrixFixed(totalRow, 6) - .get_ValueMatrixFixed(totalRow, 1))
+						.set_TextMatrixFixed(lchangerow, 7, .get_ValueMatrixFixed(totalRow, 7) - .get_ValueMatrixFixed(totalRow, 2))
 
 						Call dealWithDynamicFields(totalRow, col + 1)
 						Call dealWithDynamicFields(lchangerow, 6)
+						Call dealWithDynamicFields(lchangerow, 7)
 
 					Case 3, 4, 5
 						.set_TextMatrixFixed(totalRow, col, mySum(col, totalRow - 1, 0))
