@@ -33,6 +33,7 @@ Public Class ClsSynchronise
     Private mProgress As FrmSynchronise
     Private mStatusBar As StatusStrip
     Private mProgressBar As ProgressBar
+    Private mConnectError As String
 
     Public Sub New(ByVal glob As ElriDor.ClsGlobal)
         ElriDorclsGlobal_definst = glob
@@ -43,8 +44,10 @@ Public Class ClsSynchronise
     End Sub
 
     ''' <summary>
-    ''' Settings.LockDown counts the syncs that did not finish: it goes up when a sync starts and
-    ''' back to 0 only when one completes.
+    ''' Settings.LockDown counts the syncs that did not finish: it goes up when a sync starts, once
+    ''' the server answers, and back to 0 only when one completes. When the server cannot be reached,
+    ''' Refresh Static Data (staticOnly) raises the connection error, which its caller reports while
+    ''' the refresh stays due; a full sync reports it and returns.
     ''' </summary>
     Public Function Sync(ByVal conn As String, ByVal staticOnly As Boolean, ByVal appPath As String, ByVal appTitle As String, ByVal sb As StatusStrip, ByVal pb As ProgressBar) As ElriDor.ClsGlobal.ESynchronise
         Dim settings As ElriDor.ClsSettings = ElriDorclsGlobal_definst.Settings
@@ -54,10 +57,13 @@ Public Class ClsSynchronise
         mStatusBar = sb
         mProgressBar = pb
         ElriDorclsGlobal_definst.SynchroniseCancel = False
+        If Not OpenServer(Not staticOnly) Then
+            If staticOnly Then Err.Raise(vbObjectError + 1, "ClsSynchronise", mConnectError)
+            Return result
+        End If
         settings.LockDown = settings.LockDown + 1
         settings.Save()
         Try
-            If Not OpenServer() Then Return result
             mProgress = New FrmSynchronise
             mProgress.Show(mParent)
             mProgress.UpdateProgressBarMaximum(StaticSteps.Length)
@@ -117,7 +123,7 @@ Public Class ClsSynchronise
         Dim loginName As String = sql
         If loginName.Length >= 2 AndAlso loginName.StartsWith("'") AndAlso loginName.EndsWith("'") Then loginName = loginName.Substring(1, loginName.Length - 2)
         Try
-            If Not OpenServer(False) Then Return -1
+            If Not OpenServer() Then Return -1
             Return If(Query(mServer, "Select ID From User_ Where Username = ?", loginName).EOF, 0, 1)
         Catch
             Return -1
@@ -386,7 +392,8 @@ Public Class ClsSynchronise
             Return True
         Catch ex As Exception
             mServer = Nothing
-            If report Then ElriDor.ClsGlobal.RecordError(ElriDor.TranslationHelper.TranslateIfNecessary("Cannot connect to the server") & " " & ElriDorclsGlobal_definst.Settings.Server & vbNewLine & ex.Message, MsgBoxStyle.Exclamation)
+            mConnectError = ElriDor.TranslationHelper.TranslateIfNecessary("Cannot connect to the server") & " " & ElriDorclsGlobal_definst.Settings.Server & vbNewLine & ex.Message
+            If report Then ElriDor.ClsGlobal.RecordError(mConnectError, MsgBoxStyle.Exclamation)
             Return False
         End Try
     End Function

@@ -67,13 +67,13 @@ ErrorHandler:
 			Me.GroupsLogin = False
 			Me.DialogResult = DialogResult.OK
 		Else
-			' With GodMode on, the (decrypted) Value of the Settings row described 'Godmode' is also
-			' accepted. If no such row exists, only the normal password applies.
+			' With GodMode on, the Value of the Settings row described 'Godmode' is also accepted.
+			' If no such row exists, only the normal password applies.
 			If GlobalObj.GodMode Then
 				rs = New ADODB.Recordset
 				rs.Open("Select Value From Settings Where Description ='Godmode'", GlobalObj.ADOGlobalConn)
 				If rs.EOF = False Then
-					If TxtPassword.Text = (New clsEncrypt).DecryptData(rs.Fields(0).Value & "", "brisalin") Then
+					If TxtPassword.Text = CStr(rs.Fields(0).Value) Then
 						OK = True
 						ChkRemember.CheckState = CheckState.Unchecked
 						Me.UserLogin = False

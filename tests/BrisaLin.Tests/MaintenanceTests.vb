@@ -414,21 +414,29 @@ Public Class MaintenanceTests
     End Sub
 
     <Fact>
-    Public Sub Options_AdminModeWithAWrongPassword_IsRefused()
-        TestProgram.OnUi(Sub()
-                             Using answers As New DialogAnswers
-                                 answers.Answer("FrmOptionsLogin", Sub(f)
-                                                                       CType(f, FrmOptionsLogin).TxtPassword.Text = "guess"
-                                                                       CType(f, FrmOptionsLogin).CmdOK.PerformClick()
-                                                                       If f.Visible Then CType(f, FrmOptionsLogin).CmdCancel.PerformClick()
-                                                                   End Sub)
-                                 Dim opts As New FrmOptions
-                                 opts.Show()
-                                 opts.cmdAdminMode.PerformClick()
-                                 opts.cmdCancel.PerformClick()
-                             End Using
-                             Assert.False(UpgradeSupport.ElriDorclsGlobal_definst.GodMode)
-                         End Sub)
+    Public Sub Options_AdminMode_IsRefusedWithOrWithoutAPasswordRow()
+        ' Without a Godmode2 row, and with one whose stored value is the very text typed: nothing decodes it.
+        For Each bRow As Boolean In {False, True}
+            If bRow Then Conn().Execute("INSERT INTO Settings (Description, Value) VALUES ('Godmode2', 'guess')")
+            Try
+                TestProgram.OnUi(Sub()
+                                     Using answers As New DialogAnswers
+                                         answers.Answer("FrmOptionsLogin", Sub(f)
+                                                                               CType(f, FrmOptionsLogin).TxtPassword.Text = "guess"
+                                                                               CType(f, FrmOptionsLogin).CmdOK.PerformClick()
+                                                                               If f.Visible Then CType(f, FrmOptionsLogin).CmdCancel.PerformClick()
+                                                                           End Sub)
+                                         Dim opts As New FrmOptions
+                                         opts.Show()
+                                         opts.cmdAdminMode.PerformClick()
+                                         opts.cmdCancel.PerformClick()
+                                     End Using
+                                     Assert.False(UpgradeSupport.ElriDorclsGlobal_definst.GodMode)
+                                 End Sub)
+            Finally
+                Conn().Execute("DELETE FROM Settings WHERE Description = 'Godmode2'")
+            End Try
+        Next
     End Sub
 
     <Fact>

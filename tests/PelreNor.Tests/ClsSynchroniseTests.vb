@@ -103,7 +103,26 @@ Public Class ClsSynchroniseTests
         Assert.Equal(0, synch.UserExists(Glob.ADOGlobalConn.ConnectionString, "'zoe'", Glob.AppPath, "BrisaLin", Nothing, Nothing))
         File.Delete(ServerFile)
         Assert.Equal(-1, synch.UserExists(Glob.ADOGlobalConn.ConnectionString, "'ann'", Glob.AppPath, "BrisaLin", Nothing, Nothing))
+        Assert.Single(Messages, Function(m) m.StartsWith("Cannot connect to the server FarmSync.Example"))
+    End Sub
+
+    <Fact>
+    Public Sub Sync_ServerUnreachable_ChangesNoSetting()
+        Glob.Settings.RefreshStaticDue = True
+        Glob.Settings.Save()
+        File.Delete(ServerFile)
+
+        ' Refresh Static Data: the error goes to the caller, which reports it and keeps the refresh due.
+        Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Function() Sync(True))
+        Assert.StartsWith("Cannot connect to the server FarmSync.Example", ex.Message)
         Assert.Empty(Messages)
+        ' Synchronise: reported here, no error raised.
+        Assert.Equal(ElriDor.ClsGlobal.ESynchronise.eSYNC_ERROR, Sync(False))
+        Assert.Single(Messages, Function(m) m.StartsWith("Cannot connect to the server FarmSync.Example"))
+
+        Glob.Settings.Load()
+        Assert.Equal(0, Glob.Settings.LockDown)
+        Assert.True(Glob.Settings.RefreshStaticDue)
     End Sub
 
     <Fact>
