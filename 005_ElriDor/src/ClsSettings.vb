@@ -193,7 +193,7 @@ MsgError:
         Dim el As XElement = FindElement(LoadDocument(), "Form", "Key", sKey & "\" & frm.Name)
         If el IsNot Nothing Then
             frm.StartPosition = FormStartPosition.Manual
-            frm.SetBounds(CInt(el.Attribute("Left").Value), CInt(el.Attribute("Top").Value), CInt(el.Attribute("Width").Value), CInt(el.Attribute("Height").Value))
+            SetSavedBounds(frm, New Rectangle(CInt(el.Attribute("Left").Value), CInt(el.Attribute("Top").Value), CInt(el.Attribute("Width").Value), CInt(el.Attribute("Height").Value)))
             frm.WindowState = [Enum].Parse(GetType(FormWindowState), el.Attribute("WindowState").Value)
         Else
             Dim g As Graphics = frm.CreateGraphics()
@@ -235,6 +235,18 @@ MsgError:
         ClsGlobal.RecordError("clsSettings: SaveFormSettings " & vbCrLf & Err.Source & vbCrLf & Err.Description, MsgBoxStyle.Critical)
         Exit Sub
         Resume Next
+    End Sub
+
+    ''' <summary>
+    ''' Saved bounds are those of the scaled form: a form that still scales itself (AutoScaleBaseSize) as
+    ''' it loads gets them after that, when it loads.
+    ''' </summary>
+    Private Shared Sub SetSavedBounds(ByVal frm As Form, ByVal bounds As Rectangle)
+        If frm.AutoScale Then
+            AddHandler frm.Load, Sub() frm.Bounds = bounds
+        Else
+            frm.Bounds = bounds
+        End If
     End Sub
 
     Private Shared Function FindElement(ByVal doc As XDocument, ByVal sElement As String, ByVal sAttribute As String, ByVal sValue As String) As XElement

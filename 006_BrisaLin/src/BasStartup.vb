@@ -307,6 +307,8 @@ PROC_ERR:
 
         Exit Sub
 PROC_ERR:
+        ' Without user32 (not Windows) there is no Excel window to find.
+        If TypeOf Err.GetException() Is TypeLoadException Then Exit Sub
         RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & Erl() & "DetectExcel" & vbCr & "Line Number: " & Erl, MsgBoxStyle.Critical)
         Exit Sub
         Resume Next

@@ -335,6 +335,7 @@ namespace C1.Win.C1FlexGrid.Classic
                     Cd(index, c, true).Value = v;
                 }
             }
+            ClampCursor();
             Repaint();
         }
 
@@ -544,6 +545,7 @@ namespace C1.Win.C1FlexGrid.Classic
         {
             int r = _row, c = _col;
             if (r >= _rows.Count) r = _rows.Count > _fixedRows ? _rows.Count - 1 : -1;
+            else if (r < 0 && _rows.Count > _fixedRows) r = _fixedRows; // rows added to a grid without a cursor: it goes to the first scrollable row
             if (c >= _cols.Count) c = _cols.Count > _fixedCols ? _cols.Count - 1 : -1;
             if (r == _row && c == _col) { _rowSel = Math.Min(_rowSel, _rows.Count - 1); _colSel = Math.Min(_colSel, _cols.Count - 1); return; }
             MoveTo(r, c, r, c);

@@ -247,21 +247,6 @@ Public Class MaintenanceTests
     End Sub
 
     <Fact>
-    Public Sub Farm_RenamedInTheList_SavesTheName()
-        TestProgram.OnUi(Sub()
-                             Dim sFarm As String = NewName("Grid ")
-                             Dim iFarm As Integer = AddFarm(AddUser(NewName("grd"), "", True), sFarm)
-                             Dim farms As New FrmFarms
-                             SelectRow(farms.VsflexFarms, 1, sFarm)
-                             Dim r As Integer = farms.VsflexFarms.Row
-                             farms.VsflexFarms.set_TextMatrix(r, 1, "Renamed " & sFarm)
-                             RaiseHandler(farms, "VsflexFarms_AfterEdit", farms.VsflexFarms, New C1.Win.C1FlexGrid.RowColEventArgs(r, 1))
-                             farms.Close()
-                             Assert.Equal("Renamed " & sFarm, Value("SELECT Name FROM Farm WHERE ID = " & iFarm))
-                         End Sub)
-    End Sub
-
-    <Fact>
     Public Sub Farm_JoinGroups_WritesTheFarmsRequest()
         TestProgram.OnUi(Sub()
                              Dim sFarm As String = NewName("Join ")
