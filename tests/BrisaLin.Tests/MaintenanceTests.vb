@@ -484,6 +484,46 @@ Public Class MaintenanceTests
                          End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Farm_JoinGroups_RemoveOnOpening_MovesTheFirstGroupAcross()
+        TestProgram.OnUi(Sub()
+                             Dim sFarm As String = NewName("Rem ")
+                             Dim sGroup As String = NewName("Grp ")
+                             Dim iFarm As Integer = AddFarm(AddUser(NewName("rm"), "", True), sFarm)
+                             Conn().Execute("INSERT INTO Group_ (FullName, Password, Remember, GroupTypeID) VALUES ('" & sGroup & "', '', 1, 1)")
+                             Conn().Execute("INSERT INTO FarmGroup (FarmID, GroupID, FarmOK, GroupOK) VALUES (" & iFarm & ", " & CInt(Value("SELECT MAX(ID) FROM Group_")) & ", 1, 1)")
+                             Dim sInGroup As String = Nothing
+                             Dim bAvailable As Boolean
+                             Using answers As New DialogAnswers
+                                 answers.Answer("FrmFarmGroup", Sub(f)
+                                                                    Dim g As FrmFarmGroup = CType(f, FrmFarmGroup)
+                                                                    g.CmdRemove.PerformClick()
+                                                                    sInGroup = g.VsFarmGroups(0).get_TextMatrix(0, 1)
+                                                                    bAvailable = Enumerable.Range(1, g.VsFarmGroups(1).Rows - 1).Any(Function(r) g.VsFarmGroups(1).get_TextMatrix(r, 1) = sGroup)
+                                                                    g.CmdCancel.PerformClick()
+                                                                End Sub)
+                                 Dim farms As New FrmFarms
+                                 SelectRow(farms.VsflexFarms, 1, sFarm)
+                                 farms.CmdJoinGroups.PerformClick()
+                                 farms.Close()
+                             End Using
+                             Assert.Equal("Name", sInGroup)
+                             Assert.True(bAvailable)
+                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Farms_Reopened_ComeBackAtTheSizeTheyWereClosed()
+        TestProgram.OnUi(Sub()
+                             Dim farms As New FrmFarms
+                             farms.Size = New Drawing.Size(700, 420)
+                             farms.Close()
+                             farms = New FrmFarms
+                             Assert.Equal(New Drawing.Size(700, 420), farms.Size)
+                             farms.Close()
+                         End Sub)
+    End Sub
+
 End Class
 
 ''' <summary>
