@@ -67,6 +67,31 @@ INSERT INTO DynamicFieldSubCategory (ID, CategoryID, Name, ReportName, Monthly, 
 (501, 50, 'Production', 'Production Benchmarks', 0, 1, NULL, 1),
 (6101, 61, 'Dairy Summary', 'Dairy Summary', 0, 1, NULL, 1);
 
+-- Report tabs of the Reports section: Charts (category 60, shown as charts by the year editor) and
+-- DOT Reports (category 109, the DOT tab; it lists the DotReports files named "<sub-category>-...").
+-- Chart sub-categories are those ReportCharts knows (250 dairy, 254 total); each chart row's order
+-- (grid column 7) picks the chart it feeds, its name (column 18) labels the series.
+INSERT INTO DynamicFieldCategory (ID, SectionID, Category, StockTypeID, Order_) VALUES
+(60, 6, 'Charts', 0, 2),
+(109, 6, 'DOT Reports', 0, 3);
+INSERT INTO DynamicFieldSubCategory (ID, CategoryID, Name, ReportName, Monthly, StockTypeID, Helptext, Order_) VALUES
+(250, 60, 'Dairy Charts', 'Dairy Charts', 0, 1, NULL, 1),
+(254, 60, 'Total Charts', 'Total Charts', 0, 5, NULL, 2),
+(1091, 109, 'Dairy DOT Report', 'Dairy DOT Report', 0, 1, 'Choose a region, year and benchmark.', 1);
+INSERT INTO DynamicField VALUES
+(25001, 250, 'Operating profit', 15, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '2205', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(25002, 250, 'Operating profit per ha', 45, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '4011', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(25003, 250, 'Operating profit margin', 55, 'Percent', 0, NULL, 0, 1, 1, NULL, 0, '2205/2103', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(25004, 250, 'Milk solids per ha (kg)', 65, 'Double', 1, NULL, 0, 1, 1, NULL, 0, '2004', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(25005, 250, 'Milk solids per cow (kg)', 95, 'Double', 1, NULL, 0, 1, 1, NULL, 0, '2002', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(25401, 254, 'Operating profit', 15, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '2205', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(25402, 254, 'Operating profit per ha', 45, 'Currency', 0, NULL, 0, 1, 1, NULL, 0, '4011', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(25403, 254, 'Operating profit margin', 55, 'Percent', 0, NULL, 0, 1, 1, NULL, 0, '2205/2103', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL);
+INSERT INTO DynamicFieldDependancy (AffectedDynamicFieldID, DynamicFieldID, AffectedDependancyType, DependancyType) VALUES
+(2205, 25001, '', ''), (4011, 25002, '', ''), (2205, 25003, '', ''), (2103, 25003, '', ''),
+(2004, 25004, '', ''), (2002, 25005, '', ''),
+(2205, 25401, '', ''), (4011, 25402, '', ''), (2205, 25403, '', ''), (2103, 25403, '', '');
+
 -- DynamicField: (ID, SubCategoryID, FieldName, DynamicFieldOrder_, DataType, StockTypeID, LocaleField,
 --   Heading, Calculated, Displayed, ToolTip, CalculationID, Calculation, MonthCalculation,
 --   Month12Calculation, Month13Calculation, ShowMonthlyPercentages, ValidationTypeID,

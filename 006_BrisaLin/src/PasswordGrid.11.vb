@@ -214,7 +214,8 @@ Partial Public Class PasswordGrid
             C1PrintPreviewControl1.Document = oDoc
         Else
             'If no charts then take Preview off
-            CType(ParentForm, FrmYear).TabStripTop(5).SelectTab(CType(ParentForm, FrmYear).TabStripTop(5).SelectedIndex - 1)
+            ' Not while Print All steps through the tabs: its next step would come back here, without end.
+            If Not mbPrintAllIsHappening Then CType(ParentForm, FrmYear).TabStripTop(5).SelectTab(CType(ParentForm, FrmYear).TabStripTop(5).SelectedIndex - 1)
         End If
 
     End Sub

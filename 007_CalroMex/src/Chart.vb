@@ -1,7 +1,7 @@
 ''' <summary>
-''' A column chart drawn with GDI+. ChartData row 0 holds the headings (column 0 the description,
-''' columns 1.. the category names); rows 1.. hold one series each, with its values in columns 1..
-''' as text in the saving format. Series s is drawn with SeriesOptions(s - 1).
+''' A column chart drawn with GDI+. ChartData row 0 holds the category names (the year columns of
+''' the grid, column 0 the year's own); rows 1.. hold one series each, with its values in columns
+''' 0.. as text in the saving format. Series s is drawn with SeriesOptions(s - 1).
 ''' </summary>
 Public Class Chart
 
@@ -34,7 +34,7 @@ Public Class Chart
         Dim categoryCount As Integer = _chartData.GetUpperBound(1)
         Dim values(seriesCount, categoryCount) As Double
         For s As Integer = 1 To seriesCount
-            For k As Integer = 1 To categoryCount
+            For k As Integer = 0 To categoryCount
                 values(s, k) = ElriDor.ClsGlobal.DoubleParse(_chartData(s, k), ElriDor.ClsGlobal.ConstFormatProviderForSaving, 0)
             Next
         Next
@@ -42,7 +42,7 @@ Public Class Chart
         ' The value axis always takes in 0; stacked columns reach the sums of their parts.
         Dim minValue As Double = 0
         Dim maxValue As Double = 0
-        For k As Integer = 1 To categoryCount
+        For k As Integer = 0 To categoryCount
             Dim positive As Double = 0
             Dim negative As Double = 0
             For s As Integer = 1 To seriesCount
@@ -83,9 +83,9 @@ Public Class Chart
                 v1 += tickStep
             End While
 
-            Dim groupWidth As Single = plot.Width / Math.Max(categoryCount, 1)
-            For k As Integer = 1 To categoryCount
-                Dim groupLeft As Single = plot.Left + (k - 1) * groupWidth
+            Dim groupWidth As Single = plot.Width / (categoryCount + 1)
+            For k As Integer = 0 To categoryCount
+                Dim groupLeft As Single = plot.Left + k * groupWidth
                 Dim positiveTop As Double = 0
                 Dim negativeBottom As Double = 0
                 For s As Integer = 1 To seriesCount

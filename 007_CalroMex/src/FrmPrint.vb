@@ -50,6 +50,15 @@ Public Class FrmPrint
         End If
     End Sub
 
+    ''' <summary>
+    ''' A report whose logos failed their check (SuccessfullyLoaded False; the check has shown its
+    ''' message) is neither previewed, printed nor saved: the window is not shown.
+    ''' </summary>
+    Public Shadows Function ShowDialog() As DialogResult
+        If Not _reportToPreview.SuccessfullyLoaded Then Return DialogResult.Cancel
+        Return MyBase.ShowDialog()
+    End Function
+
     Private Sub FrmPrint_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
         If _doc Is Nothing Then
             Me.Close()

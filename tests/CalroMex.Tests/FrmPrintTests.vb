@@ -14,7 +14,8 @@ Public Class FrmPrintTests
         g.TextMatrix(1, 4) = "12"
         Dim pdf As String = IO.Path.Combine(IO.Path.GetTempPath(), "calromex-" & Guid.NewGuid().ToString("N") & ".pdf")
         Dim frm As New FrmPrint
-        frm.ReportToPreview = New ReportGrid(New ClsFormat) With {.Grid = g, .HiddenColumns = 2}
+        ' Behind the logo check, as a report that passed it.
+        frm.ReportToPreview = New ReportGrid(New ClsFormat) With {.Grid = g, .HiddenColumns = 2, .SuccessfullyLoaded = True}
         frm.ImmediatePdfSaveLocation = pdf
         ' Should the window wait for the user, this closes it and the test fails.
         Dim timedOut As Boolean = False
@@ -33,5 +34,18 @@ Public Class FrmPrintTests
         Finally
             IO.File.Delete(pdf)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ReportThatFailedTheLogoCheckIsNeitherShownNorSaved()
+        Dim pdf As String = IO.Path.Combine(IO.Path.GetTempPath(), "calromex-" & Guid.NewGuid().ToString("N") & ".pdf")
+        Dim frm As New FrmPrint
+        frm.ReportToPreview = New ReportGrid(New ClsFormat) With {.Grid = New C1FlexGridClassic, .HiddenColumns = 2}
+        frm.ImmediatePdfSaveLocation = pdf
+
+        Assert.Equal(Windows.Forms.DialogResult.Cancel, frm.ShowDialog())
+
+        Assert.False(frm.Visible)
+        Assert.False(IO.File.Exists(pdf))
     End Sub
 End Class

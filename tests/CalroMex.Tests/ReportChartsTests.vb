@@ -19,21 +19,21 @@ Public Class ReportChartsTests
     End Class
 
     ''' <summary>
-    ''' BrisaLin's grid: column 7 the chart order, 18 the series name, 19 the description, 20.. the
-    ''' years.
+    ''' BrisaLin's grid: column 7 the chart order, 18 the series name, 19 the year's own value, 20.. the
+    ''' comparison years.
     ''' </summary>
     Private Shared Function ChartGrid(ParamArray orders As Integer()) As C1FlexGridClassic
         Dim g As New C1FlexGridClassic
         g.Cols = 23
         g.Rows = orders.Length + 1
-        g.TextMatrix(0, 19) = "Description"
+        g.TextMatrix(0, 19) = "2020"
         g.TextMatrix(0, 20) = "2017"
         g.TextMatrix(0, 21) = "2018"
         g.TextMatrix(0, 22) = "2019"
         For i As Integer = 0 To orders.Length - 1
             g.TextMatrix(i + 1, 7) = orders(i).ToString
             g.TextMatrix(i + 1, 18) = "Series " & orders(i)
-            g.TextMatrix(i + 1, 19) = "Row " & orders(i)
+            g.TextMatrix(i + 1, 19) = "5"
             g.TextMatrix(i + 1, 20) = "10"
             g.TextMatrix(i + 1, 21) = "25"
             g.TextMatrix(i + 1, 22) = "40"
