@@ -311,14 +311,15 @@ Partial Public Class PasswordGrid
                             MessageBoxDefaultButton.Button1)
 
         End If
-        C1PrintPreviewControl1.Document = oDoc
+        ' A report that failed its logo check leaves the preview empty, as showCharts does.
+        If ReportDot.SuccessfullyLoaded Then C1PrintPreviewControl1.Document = oDoc
     End Sub
 
     Private Sub cboDotReportsRegion_SelectedIndexChanged(sender As Object, e As EventArgs)
         CType(CType(C1PrintPreviewControl1.ToolBars.File, C1.Win.C1Preview.C1PrintPreviewControl.PreviewToolBar).ToolStrip.Items("cboDotReportsYear"), ToolStripComboBox).Items.Clear()
 
         For Each sFilename As String In Directory.GetFiles(Application.StartupPath & "\DotReports\", "*.rdr")
-            sFilename = sFilename.Substring(sFilename.LastIndexOf("\") + 1)
+            sFilename = sFilename.Substring(sFilename.LastIndexOfAny("\/".ToCharArray) + 1)
             ' This drops the ".rdr" extension.
             sFilename = sFilename.Remove(sFilename.Length - 4)
             If sFilename.StartsWith(mlSubCategoryID.ToString & "-" & CStr(CType(CType(C1PrintPreviewControl1.ToolBars.File, C1.Win.C1Preview.C1PrintPreviewControl.PreviewToolBar).ToolStrip.Items("cboDotReportsRegion"), ToolStripComboBox).SelectedItem)) Then
@@ -348,7 +349,7 @@ Partial Public Class PasswordGrid
         CType(CType(C1PrintPreviewControl1.ToolBars.File, C1.Win.C1Preview.C1PrintPreviewControl.PreviewToolBar).ToolStrip.Items("cboDotReportsBenchmark"), ToolStripComboBox).Items.Clear()
 
         For Each sFilename As String In IO.Directory.GetFiles(Application.StartupPath & "\DotReports\", "*.rdr")
-            sFilename = sFilename.Substring(sFilename.LastIndexOf("\") + 1)
+            sFilename = sFilename.Substring(sFilename.LastIndexOfAny("\/".ToCharArray) + 1)
             sFilename = sFilename.Remove(sFilename.Length - 4)
             If sFilename.StartsWith(mlSubCategoryID.ToString & "-" & CStr(CType(CType(C1PrintPreviewControl1.ToolBars.File, C1.Win.C1Preview.C1PrintPreviewControl.PreviewToolBar).ToolStrip.Items("cboDotReportsRegion"), ToolStripComboBox).SelectedItem) & " - " & CStr(CType(CType(C1PrintPreviewControl1.ToolBars.File, C1.Win.C1Preview.C1PrintPreviewControl.PreviewToolBar).ToolStrip.Items("cboDotReportsYear"), ToolStripComboBox).SelectedItem)) Then
                 ' The benchmark name is what follows the four-character year and the single space

@@ -200,7 +200,7 @@ PROC_ERR:
           ' If the DotReports folder under the startup path does not exist, GetFiles throws and
           ' the whole mode change ends in PROC_ERR.
           For Each sFile In System.IO.Directory.GetFiles(System.Windows.Forms.Application.StartupPath & "\DotReports\", "*.rdr")
-            sFile = sFile.Substring(sFile.LastIndexOf("\") + 1)
+            sFile = sFile.Substring(sFile.LastIndexOfAny("\/".ToCharArray) + 1)
             ' Strips the four characters of ".rdr". The search pattern above guarantees the
             ' extension is there.
             sFile = sFile.Remove(sFile.Length - 4)
