@@ -15,8 +15,7 @@ Public Class ReportDot
     End Sub
 
     ''' <summary>
-    ''' Its caller does not test SuccessfullyLoaded, so a report whose logos failed their check
-    ''' is not made here.
+    ''' A report whose logos failed their check is not made (its caller then shows no preview).
     ''' </summary>
     Public Overrides Function MakeDoc(ByVal doc As C1PrintDocument) As String
         doc.Clear()
