@@ -28,8 +28,8 @@ Partial Friend Class FrmYear
             lsSource = String.Empty
             On Error GoTo GridTempSettingsPathVB6_PROC_ERR
 
-            lsSource = ClsGlobal.GetAppDataPath() & "Grids\" & "Grid_Year_" & mlSubCategoryID.ToString & ".xml"
-            lsSource = lsSource.Replace("/"c, "_"c)
+            ' Only the file name loses its "/": the data folder's own path may hold them (not Windows).
+            lsSource = ClsGlobal.GetAppDataPath() & ("Grids\" & "Grid_Year_" & mlSubCategoryID.ToString & ".xml").Replace("/"c, "_"c)
 
             ''UPGRADE_WARNING: Couldn't resolve default property of object GridTempSettingsPath. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             GridTempSettingsPath = lsSource
