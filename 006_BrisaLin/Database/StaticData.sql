@@ -80,6 +80,9 @@ INSERT INTO DynamicField VALUES
 (317, 10, 'Dairy young stock area (ha)', 45, 'Double', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
 (319, 10, 'Sheep area (ha)', 50, 'Double', 2, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
 (322, 10, 'Beef area (ha)', 60, 'Double', 3, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
+(325, 10, '<o1> area (ha)', 62, 'Double', 4, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
+(100325, 10, '<o2> area (ha)', 64, 'Double', 6, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
+(200325, 10, 'Crop area (ha)', 66, 'Double', 7, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, 1),
 (327, 10, 'Total area (ha)', 70, 'Double', 0, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (8666, 10, 'Pasture energy (MJ ME/kg DM)', 80, 'Double', 1, NULL, 0, 0, 1, 'Defaults to the locale''s value.', 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (11187, 10, 'Financial year start month', 90, 'Integer', 0, NULL, 0, 0, 1, '1 = January ... 12 = December', 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
@@ -89,6 +92,10 @@ INSERT INTO DynamicField VALUES
 (11352, 10, 'Licence type', 910, 'String', 0, NULL, 0, 1, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (100328, 10, 'Other 2 stock type', 920, 'Integer', 6, NULL, 0, 1, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (200328, 10, 'Crop type', 930, 'Integer', 7, NULL, 0, 1, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- The primary numbers of the other stock types and the crop, carried by the rollover (CalculationID 1378).
+(4301, 10, '<o1> stock numbers', 940, 'IntegerStockNo', 4, NULL, 0, 0, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(104301, 10, '<o2> stock numbers', 950, 'IntegerStockNo', 6, NULL, 0, 0, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+(204301, 10, 'Crop harvested (t)', 960, 'Double', 7, NULL, 0, 0, 0, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 -- Dairy / Milk Production: inputs, a picklist, and calculated fields.
 (2000, 20, 'Milk production', 10, 'String', 1, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (2001, 20, 'Cows milked', 20, 'IntegerStockNo', 1, NULL, 0, 0, 1, 'Peak cows milked', 0, NULL, NULL, NULL, NULL, 0, 7, 0, 0, 0, NULL, NULL),
@@ -300,6 +307,9 @@ INSERT INTO DynamicField VALUES
 (5781, 1001, '', 40180, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (5790, 1001, 'Death rate', 40190, 'StringStockRec', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (5791, 1001, '', 40190, 'PercentStockRec', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- Run straight away by RunAllCalculations (both passes, with or without stock reconciliation, outside
+-- every section of the sheet): the sales and purchases private rows from the stock rec numbers.
+(5900, 1001, 'Stock rec sales and purchases', 90000, 'Integer', 1, NULL, 0, 1, 0, NULL, 0, ',Immed:5231,5431', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 -- Income & Expenses.
 (2100, 201, 'Income', 10, 'String', 0, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (2101, 201, 'Milk revenue', 20, 'Currency', 1, NULL, 0, 1, 1, NULL, 0, '2006', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
@@ -366,7 +376,19 @@ INSERT INTO CalculationDynamicField (DynamicFieldID, CalculationID, Description,
 (2001, 1378, NULL, 'Dairy', 'IP', 3, 2001),
 (319, 1378, NULL, 'Sheep', 'H', 1, 319),
 (3102, 1378, NULL, 'Sheep', '', 2, 3102),
-(3101, 1378, NULL, 'Sheep', 'IP', 3, 3101);
+(3101, 1378, NULL, 'Sheep', 'IP', 3, 3101),
+(322, 1378, NULL, 'Beef', 'H', 1, 322),
+(4102, 1378, NULL, 'Beef', '', 2, 4102),
+(4101, 1378, NULL, 'Beef', 'IP', 3, 4101),
+(325, 1378, NULL, 'Other', 'H', 1, 325),
+(328, 1378, NULL, 'Other', '', 2, 328),
+(4301, 1378, NULL, 'Other', 'IP', 3, 4301),
+(100325, 1378, NULL, 'Other2', 'H', 1, 100325),
+(100328, 1378, NULL, 'Other2', '', 2, 100328),
+(104301, 1378, NULL, 'Other2', 'IP', 3, 104301),
+(200325, 1378, NULL, 'Crop', 'H', 1, 200325),
+(200328, 1378, NULL, 'Crop', '', 2, 200328),
+(204301, 1378, NULL, 'Crop', 'IP', 3, 204301);
 
 INSERT INTO Locale (Name, Description, GroupTaxRate, OpportunityCostOfCapital, PastureMJperKilogramDM) VALUES
 ('NZ', 'New Zealand', 0.28, 0.06, '11'),

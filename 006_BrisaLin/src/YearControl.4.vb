@@ -553,6 +553,8 @@ ErrRoutine:
 				' The combo index is 0-based and the stored month is 1-based: index 0 is stored as
 				' 1, and no selection (-1) is stored as 0.
 				Calc.SaveDynamicFieldData(11187, CboCFYearStart.SelectedIndex + 1, False)
+				' The year field follows the year row, also for a copied or rolled-over year.
+				Calc.SaveDynamicFieldData(309, mADOrs.Fields("Year").Value & "", False)
 				Calc = Nothing
 				
 				

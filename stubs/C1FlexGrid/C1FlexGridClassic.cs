@@ -171,6 +171,14 @@ namespace C1.Win.C1FlexGrid.Classic
         public string get_TextMatrix(int row, int col) => ValueToText(Cd(row, col, false)?.Value);
         public void set_TextMatrix(int row, int col, string value) => SetValue(row, col, value ?? "", true);
 
+        /// <summary>The text of the current cell (Row, Col), as the grid's Text gives it.</summary>
+        [Browsable(false)]
+        public override string Text
+        {
+            get => ValidRow(_row) && ValidCol(_col) ? get_TextMatrix(_row, _col) : "";
+            set => base.Text = value;
+        }
+
         internal static string ValueToText(object v)
         {
             if (v == null || v is DBNull) return "";

@@ -93,9 +93,10 @@ Public Class ImportTests
 
         ImportIntoTheYear(sFile)
 
-        ' Only the question before the import: no error box.
-        Assert.Equal(1, mMessages.Count)
+        ' The question before the import and the success message after it: no error box.
+        Assert.Equal(2, mMessages.Count)
         Assert.StartsWith("Are you sure you want to import into Year: '2025 Actual'", mMessages(0))
+        Assert.Equal("The spreadsheet has been imported into the Year table sucessfully.", mMessages(1))
         ' Cows milked changed from 300, other income typed into a field the year did not hold yet.
         Assert.Equal("350", StoredValue(miYear, 2001))
         Assert.Equal("5000", StoredValue(miYear, 2102))
@@ -116,7 +117,7 @@ Public Class ImportTests
 
         ImportIntoTheYear(sFile)
 
-        Assert.Equal(1, mMessages.Count)
+        Assert.Equal(2, mMessages.Count)
         Assert.Equal("350", StoredValue(miYear, 2001))
     End Sub
 

@@ -49,6 +49,46 @@ Public Class RolloverTests
         frm.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub Ok_FarmWithDairySheepAndBeef_ScalesEveryStockTypeWithNoErrorBox()
+        ' A beef stock number the grid does not set itself, scaled by the beef tab's stock increase.
+        Conn().Execute("INSERT INTO DynamicField (ID, SubCategoryID, FieldName, DataType, StockTypeID) VALUES (4105, 41, 'Stock bought', 'IntegerStockNo', 3)")
+        Dim iOld As Integer = AddDairyYear()
+        SetValue(iOld, 2001, "300")
+        SetValue(iOld, 3101, "200")
+        SetValue(iOld, 4101, "80")
+        SetValue(iOld, 4105, "50")
+        RunQuery("Year_Copy", iOld, "Rollover", "15-Mar-2026 10:00:00")
+        Dim iNew As Integer = CInt(RunQuery("Year_MaxID").Fields(0).Value)
+        RunQuery("DynamicFieldYear_Copy", iOld, iNew, "15-Mar-2026 10:00:00")
+        ' 10% more beef sold.
+        Conn().Execute("UPDATE DynamicFieldYear SET Value = '88' WHERE YearID = " & iNew & " AND DynamicFieldID = 4101")
+        Dim messages As New List(Of String)
+
+        Dim frm As New FrmRollover
+        Using AnswerMessageBoxes(messages, Function(caption) DialogResult.OK)
+            With frm
+                .OldYearID = iOld
+                .NewYearID = iNew
+                .DairyPresent = True
+                .SheepPresent = True
+                .BeefPresent = True
+                .LocaleID = "NZ"
+                .OtherName = ""
+                .Other2Name = ""
+                .LoadRecord()
+                .Show()
+                System.Windows.Forms.Application.DoEvents()
+                .CmdOK.PerformClick()
+            End With
+        End Using
+
+        Assert.Empty(messages)
+        Assert.False(frm.Cancelled)
+        Assert.Equal(55.0, Val(StoredValue(iNew, 4105)))
+        frm.Dispose()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseDatabase()
     End Sub

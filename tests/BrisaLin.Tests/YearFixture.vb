@@ -42,6 +42,26 @@ Friend Module YearFixture
         If Conn().State = ADODB.ObjectStateEnum.adStateOpen Then Conn().Close()
     End Sub
 
+    ''' <summary>
+    ''' Answers each message box the program shows on this thread with what answer gives for its
+    ''' caption, and notes its text.
+    ''' </summary>
+    Friend Function AnswerMessageBoxes(ByVal messages As List(Of String), ByVal answer As Func(Of String, DialogResult)) As System.Windows.Forms.Timer
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                    If frm.GetType().Name = "MessageBoxForm" AndAlso frm.DialogResult = DialogResult.None Then
+                        Dim text As System.Reflection.FieldInfo = frm.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)
+                        messages.Add(If(text Is Nothing, frm.Text, CStr(text.GetValue(frm))))
+                        frm.DialogResult = answer(frm.Text)
+                    End If
+                Next
+            End Sub
+        timer.Start()
+        Return timer
+    End Function
+
     Friend Function StoredValue(ByVal iYear As Integer, ByVal iDynamicFieldId As Integer) As String
         Dim rs As ADODB.Recordset = Conn().Execute("SELECT Value FROM DynamicFieldYear WHERE YearID = " & iYear & " AND DynamicFieldID = " & iDynamicFieldId)
         If rs.EOF Then Return Nothing

@@ -54,6 +54,32 @@ Public Class YearTests
         End With
     End Sub
 
+    <Fact>
+    Public Sub Rollover_TheNewYearStoresItsOwnYearNumber()
+        ' FrmYears' Rollover of a synchronised (calculated) year.
+        Dim iOld As Integer = AddDairyYear()
+        Conn().Execute("UPDATE [Year] SET Calculated = 1 WHERE ID = " & iOld)
+        SetValue(iOld, 309, "2025")
+        Dim messages As New List(Of String)
+
+        Dim frmAdd As New FrmYearAdd
+        frmAdd.YearID = iOld
+        frmAdd.Mode = ElriDor.ClsGlobal.EmEditMode.emRollover
+        ' The year header without its dialog's RolloverDone handler, which refreshes FrmYears.
+        Dim uc As YearControl = frmAdd.UcYearControl
+        frmAdd.UcYearControl = Nothing
+        ' Yes to the rollover's "Are you sure ?", No to the other questions (the scaler).
+        Using AnswerMessageBoxes(messages, Function(caption) If(caption = "Rollover", DialogResult.Yes, DialogResult.No))
+            Assert.True(uc.SaveRoutine())
+        End Using
+
+        Dim iNew As Integer = CInt(Conn().Execute("SELECT MAX(ID) FROM [Year]").Fields(0).Value)
+        Assert.NotEqual(iOld, iNew)
+        Assert.Equal(2026, CInt(Conn().Execute("SELECT [Year] FROM [Year] WHERE ID = " & iNew).Fields(0).Value))
+        Assert.Equal("2026", StoredValue(iNew, 309))
+        Assert.Equal("2025", StoredValue(iOld, 309))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseDatabase()
     End Sub
