@@ -372,7 +372,9 @@ err_applySettings:
             End If
         End If
 
-        Me.Close()
+        ' Run from frmYear_Closed (the close box) the form is already closing: closing it again
+        ' from inside its Closed event would dispose it under the closing code.
+        If Not isClosing Then Me.Close()
 
 Exit_Renamed:
         mbInCancel_Click = False
