@@ -332,9 +332,10 @@ INSERT INTO DynamicField VALUES
 (5781, 1001, '', 40180, 'IntegerStockRec', 1, NULL, 0, 0, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (5790, 1001, 'Death rate', 40190, 'StringStockRec', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (5791, 1001, '', 40190, 'PercentStockRec', 1, NULL, 0, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
--- Run straight away by RunAllCalculations (both passes, with or without stock reconciliation, outside
--- every section of the sheet): the sales and purchases private rows from the stock rec numbers.
-(5900, 1001, 'Stock rec sales and purchases', 90000, 'Integer', 1, NULL, 0, 1, 0, NULL, 0, ',Immed:5231,5431', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
+-- Run straight away by RunAllCalculations (both passes, with or without stock reconciliation): the sales
+-- and purchases private rows from the stock rec numbers. A hidden last row of the sheet; its order is no
+-- multiple of 10000, which would make it a fifth (wool) section heading.
+(5900, 1001, 'Stock rec sales and purchases', 90001, 'Integer', 1, NULL, 0, 1, 0, NULL, 0, ',Immed:5231,5431', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 -- Income & Expenses.
 (2100, 201, 'Income', 10, 'String', 0, NULL, 1, 1, 1, NULL, 0, NULL, NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
 (2101, 201, 'Milk revenue', 20, 'Currency', 1, NULL, 0, 1, 1, NULL, 0, '2006', NULL, NULL, NULL, 0, 0, 0, 0, 0, NULL, NULL),
