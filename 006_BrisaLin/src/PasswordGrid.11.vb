@@ -215,7 +215,8 @@ Partial Public Class PasswordGrid
         Else
             'If no charts then take Preview off
             ' Not while Print All steps through the tabs: its next step would come back here, without end.
-            If Not mbPrintAllIsHappening Then CType(ParentForm, FrmYear).TabStripTop(5).SelectTab(CType(ParentForm, FrmYear).TabStripTop(5).SelectedIndex - 1)
+            ' Once the tab change under way is done: Mono's TabControl ends a change with the index it began with.
+            If Not mbPrintAllIsHappening Then BeginInvoke(New MethodInvoker(Sub() CType(ParentForm, FrmYear).TabStripTop(5).SelectTab(CType(ParentForm, FrmYear).TabStripTop(5).SelectedIndex - 1)))
         End If
 
     End Sub
