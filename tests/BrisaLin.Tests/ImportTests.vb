@@ -15,7 +15,7 @@ Public Class ImportTests
     Private ReadOnly msOldDatabase As String
     Private ReadOnly msOldConnection As String
     Private ReadOnly mMessages As New List(Of String)
-    Private ReadOnly mTimer As New System.Windows.Forms.Timer
+    Private ReadOnly mTimer As System.Windows.Forms.Timer
 
     Public Sub New()
         ' The global connection as the test finds it.
@@ -35,9 +35,7 @@ Public Class ImportTests
         SetValue(miYear, 2005, "7.5")
         msFolder = Path.GetDirectoryName(sDb)
 
-        mTimer.Interval = 100
-        AddHandler mTimer.Tick, AddressOf AnswerMessageBoxes
-        mTimer.Start()
+        mTimer = AnswerMessageBoxes(mMessages, Function(caption) DialogResult.OK)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -170,16 +168,5 @@ Public Class ImportTests
     Private Shared Function CallPrivate(ByVal obj As Object, ByVal sName As String, ByVal ParamArray args() As Object) As Object
         Return obj.GetType().GetMethod(sName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(obj, args)
     End Function
-
-    ''' <summary>Notes the text of each open message box and answers it OK.</summary>
-    Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
-        For Each frm As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If frm.GetType().Name = "MessageBoxForm" AndAlso frm.DialogResult = DialogResult.None Then
-                Dim text As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                mMessages.Add(If(text Is Nothing, frm.Text, CStr(text.GetValue(frm))))
-                frm.DialogResult = DialogResult.OK
-            End If
-        Next
-    End Sub
 
 End Class
