@@ -15,6 +15,7 @@ Public Class FUpdate
     Dim downloadTo As String = String.Empty
     Dim downloadToSetup As String = String.Empty
     Dim isInstalling As Boolean
+    Dim updateStepFailed As Boolean
 
     Dim localizedOptions As MessageBoxOptions
 
@@ -94,6 +95,7 @@ Public Class FUpdate
     Private Sub updateUpdater()
 
         lblDetails.Text = TranslationHelper.TranslateIfNecessary("Updating Updater...")
+        updateStepFailed = False
         btnUpdate.Enabled = False
         UpdateToolStripMenuItem.Enabled = False
         deleteFile(downloadTo & updaterZip.Substring(updaterZip.LastIndexOf("/", StringComparison.Ordinal) + 1))
@@ -110,11 +112,13 @@ Public Class FUpdate
 
         unzipAllFiles(downloadTo & updaterZip.Substring(updaterZip.LastIndexOf("/", StringComparison.Ordinal) + 1))
         deleteFile(downloadTo & updaterZip.Substring(updaterZip.LastIndexOf("/", StringComparison.Ordinal) + 1))
+        If updateStepFailed Then Return
 
         'Create updater.bat
         Dim EXEName As String = My.Application.Info.AssemblyName & ".exe"
 
         MakeBat(EXEName)
+        If updateStepFailed Then Return
 
         Dim info As ProcessStartInfo = New ProcessStartInfo()
         info.Arguments = "/C updater.bat"
@@ -142,6 +146,7 @@ Public Class FUpdate
         Catch ex As Exception
             recordError(ex.ToString)
             MessageBox.Show(String.Format(TranslationHelper.TranslateIfNecessary("Error writing {0}"), "updater.bat") & Environment.NewLine & TranslationHelper.TranslateIfNecessary("Check ""UpdaterLog.txt"" for detailed error messages."), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, localizedOptions)
+            updateStepFailed = True
         End Try
     End Sub
     Private Sub frmUpdate_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -195,6 +200,7 @@ Public Class FUpdate
         Catch ex As Exception
             recordError(ex.ToString)
             MessageBox.Show(String.Format(TranslationHelper.TranslateIfNecessary("Error reading {0}"), downloadTo & versionFile) & Environment.NewLine & TranslationHelper.TranslateIfNecessary("Check ""UpdaterLog.txt"" for detailed error messages."), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, localizedOptions)
+            Return
         End Try
 
         deleteFile(downloadTo & versionFile)
@@ -256,7 +262,7 @@ Public Class FUpdate
                 Application.DoEvents()
             End While
         Catch ex As WebException
-            MessageBox.Show(String.Format(TranslationHelper.TranslateIfNecessary("Error accessing {0}"), versionText) & Environment.NewLine & TranslationHelper.TranslateIfNecessary("Please check your internet connection and try again."), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, localizedOptions)
+            MessageBox.Show(String.Format(TranslationHelper.TranslateIfNecessary("Error accessing {0}"), updateSetupToUse) & Environment.NewLine & TranslationHelper.TranslateIfNecessary("Please check your internet connection and try again."), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, localizedOptions)
         Catch ex As InvalidOperationException
             MessageBox.Show(String.Format(TranslationHelper.TranslateIfNecessary("Error downloading to {0}"), downloadToSetup & setupFilename) & Environment.NewLine & TranslationHelper.TranslateIfNecessary("A file may already exist and be in use."), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, localizedOptions)
         End Try
@@ -302,6 +308,7 @@ Public Class FUpdate
         Catch ex As Exception
             recordError(ex.ToString())
             MessageBox.Show(TranslationHelper.TranslateIfNecessary("Error in unzipAllFiles()") & Environment.NewLine & TranslationHelper.TranslateIfNecessary("Check ""UpdaterLog.txt"" for detailed error messages."), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, localizedOptions)
+            updateStepFailed = True
         End Try
     End Sub
 
