@@ -28,9 +28,10 @@ Public Class MainLine
 
     Public Sub New(ByVal Definition As LineData, ByVal SubDefinitions As LineData())
         _definition = Definition
-        ' The array is stored by reference and can be Nothing. AddSubDefinition and
+        ' The array is stored by reference; Nothing is replaced by an empty array. AddSubDefinition and
         ' DeleteSubDefinition allow for Nothing.
         _subDefinitions = SubDefinitions
+        If _subDefinitions Is Nothing Then ReDim _subDefinitions(-1)
     End Sub
 
     Public Sub New(ByVal XMLDoc As XmlDocument)
