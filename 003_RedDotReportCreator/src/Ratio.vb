@@ -422,6 +422,14 @@ Public Class Ratio
 
                 _height += _smallHeight
             Next
+
+            maxFill.Dispose()
+            definitionBrush.Dispose()
+            stringFormat.Dispose()
+            bgBrush.Dispose()
+            clearPen.Dispose()
+            dotLinePen.Dispose()
+            dotBrush.Dispose()
         Next
 
         ' The description is drawn after all rows, because its rectangle spans the full
@@ -438,6 +446,10 @@ Public Class Ratio
         If drawBottomGridline Then
             g.DrawLine(p, CSng(x + XPos(0) + 11), CSng(y + _height), CSng(x + XPos(1)), CSng(y + _height))
         End If
+
+        descriptionFormat.Dispose()
+        descriptionBrush.Dispose()
+        p.Dispose()
     End Sub
 
     Public Property Height() As Single
