@@ -102,6 +102,7 @@ Friend Class FrmFarmsSynchronise
 				End If
 			End If
 		Next 
+		If mADOcmd.State = ADODB.ObjectStateEnum.adStateOpen Then mADOcmd.Close()
 		adotrs = Nothing
 		If sError.Length > 0 Then
 			MessageBox.Show(TranslationHelper.TranslateIfNecessary("Synchronise cannot proceed as the following farm(s) are NOT joined to a BrisaLin Account Group:") & Environment.NewLine & Environment.NewLine & sError & Environment.NewLine & TranslationHelper.TranslateIfNecessary("Please check with these Farms(s) that you have both APPLIED to join a Group as well as then ADMITTED the Farm to that Group") & Environment.NewLine & Environment.NewLine & TranslationHelper.TranslateIfNecessary("Select OK to continue and complete the joining of the Farm(s) to a BrisaLin Account Group"), TranslationHelper.TranslateIfNecessary("PelreNor"), MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
@@ -216,7 +217,7 @@ CmdOK_ClickErr:
 			.Outline(-1)
 			.AutoSizeCols(enumFarmsSync.colLoginName, .Cols - 1, 20)
 			' This selects the first farm row, which raises RowColChange and sets mId.
-			.Row = 2
+			If .Rows > 2 Then .Row = 2
 		End With
 		mADOrs.Close()
         ' After the grid is filled, the recordset is reopened on the Farm table with
