@@ -240,7 +240,7 @@ ErrHandler:
             .Outline(-1)
             .AutoSizeCols(1, .Cols - 1, 20)
             ' Selects the first year row under the first farm.
-            .Row = 2
+            If .Rows > 2 Then .Row = 2
         End With
 
 
@@ -299,6 +299,11 @@ ErrHandler:
         mADOrs = Nothing
 	End Sub
 	
+	Private Sub VSFlexGrid1_RowColChange(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles VSFlexGrid1.RowColChange
+		mId = 0
+		If VSFlexGrid1.Row > 0 Then mId = CInt(Val(VSFlexGrid1.TextMatrix(VSFlexGrid1.Row, enumYearsSync.colID)))
+	End Sub
+
 	Private Sub VSFlexGrid1_AfterSort(ByVal eventSender As System.Object, ByVal eventArgs As C1.Win.C1FlexGrid.SortColEventArgs) Handles VSFlexGrid1.AfterSort
 		On Error GoTo ErrHandler
 		Dim oldCursor As System.Windows.Forms.Cursor
