@@ -141,6 +141,8 @@ Public Module BasDynamicField
             Do While (Not .EOF)
                 ' IDs above the highest loaded ID fall outside xMap and raise an error. The
                 ' handler logs it, and Resume Next then carries on at the next statement.
+                dependcol = 0
+                DepedantCol = 0
                 dependcol = xMap(.Fields.Item("AffectedDynamicFieldID").Value)
 
                 ' A 0 from xMap means the field is not among the loaded records, so the row is
@@ -205,8 +207,13 @@ NextRec:
         With UpgradeSupport.ElriDorclsGlobal_definst.RSDynamicFieldDependancy
             .MoveFirst()
             Do While (Not .EOF)
+                DepedantCol = 0
+                dependcol = 0
                 DepedantCol = xMap(.Fields.Item("DynamicFieldID").Value)
                 dependcol = xMap(.Fields.Item("AffectedDynamicFieldID").Value)
+                If DepedantCol = 0 Or dependcol = 0 Then
+                    GoTo NextDep
+                End If
 
                 Select Case .Fields.Item("DependancyType").Value.ToString()
                     Case "MONTHS" : calcType = EmCalculationType.emMonths
@@ -241,6 +248,7 @@ NextRec:
                     .dependentFields(calcType, .numDependentFields(calcType)).calcType = depcalcType
                 End With
 
+NextDep:
                 .MoveNext()
             Loop
         End With
@@ -248,8 +256,12 @@ NextRec:
         Exit Sub
 
 DynamicFieldsError:
-        RecordError(Err.Description & vbCrLf & "Source: " & Err.Source & vbCrLf & "DynamicFieldID= " & UpgradeSupport.ElriDorclsGlobal_definst.RSDynamicFieldDependancy.Fields.Item("DynamicFieldID").Value & vbCr _
-                   & vbLf & "Affcted DynamicFieldID=" & UpgradeSupport.ElriDorclsGlobal_definst.RSDynamicFieldDependancy.Fields.Item("AffectedDynamicFieldID").Value, MsgBoxStyle.Critical)
+        If UpgradeSupport.ElriDorclsGlobal_definst.RSDynamicFieldDependancy.EOF Then
+            RecordError(Err.Description & vbCrLf & "Source: " & Err.Source, MsgBoxStyle.Critical)
+        Else
+            RecordError(Err.Description & vbCrLf & "Source: " & Err.Source & vbCrLf & "DynamicFieldID= " & UpgradeSupport.ElriDorclsGlobal_definst.RSDynamicFieldDependancy.Fields.Item("DynamicFieldID").Value & vbCr _
+                       & vbLf & "Affcted DynamicFieldID=" & UpgradeSupport.ElriDorclsGlobal_definst.RSDynamicFieldDependancy.Fields.Item("AffectedDynamicFieldID").Value, MsgBoxStyle.Critical)
+        End If
         Resume Next
     End Sub
 
