@@ -83,7 +83,7 @@ AddError:
         ' This covers the case where no transaction is open yet.
         On Error Resume Next
         Call ElriDorclsGlobal_definst.ADOGlobalConn.RollbackTrans()
-        Resume Next
+        Exit Function
 
     End Function
 
@@ -106,6 +106,7 @@ AddError:
 
         Dim iSubCategory As Integer
         Dim sImmediate As String = ""
+        Dim oImmed As ADODB.Recordset = Nothing
 
 
         On Error GoTo RunAllCalculations_Error
@@ -184,6 +185,7 @@ AddError:
                 ElriDorclsGlobal_definst.ProgressBar.Refresh()
 
                 .Filter = ""
+                .Close()
                 oCalcRs = Nothing
 
 
@@ -238,7 +240,7 @@ AddError:
                     End If
 
 
-                    Dim oImmed As New ADODB.Recordset()
+                    oImmed = New ADODB.Recordset()
                     oImmed.Open("Select * From DynamicFieldSubcategory where CategoryId = 100 " & sImmediate & ")", ElriDorclsGlobal_definst.ADOGlobalConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
 
@@ -264,6 +266,7 @@ AddError:
                         End If
                         oImmed.MoveNext()
                     End While
+                    oImmed.Close()
                     oImmed = Nothing
                 End If
 
@@ -291,6 +294,9 @@ AddError:
         End With
 
 RunAllCalafterCalc:
+
+        If oCalcRs IsNot Nothing AndAlso oCalcRs.State = ADODB.ObjectStateEnum.adStateOpen Then oCalcRs.Close()
+        If oImmed IsNot Nothing AndAlso oImmed.State = ADODB.ObjectStateEnum.adStateOpen Then oImmed.Close()
 
         ElriDorclsGlobal_definst.StatusBar.Items(0).Text = ElriDor.TranslationHelper.TranslateIfNecessary("Finished running all the calculations.")
         ElriDorclsGlobal_definst.StatusBar.Refresh()
@@ -456,7 +462,7 @@ AddError:
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         Call ElriDor.ClsGlobal.RecordError(Err.Description & vbCrLf & "Source: DoCalulationDrops " & Err.Source, MsgBoxStyle.Critical)
-        Resume Next
+        Exit Function
 
     End Function
 End Module
