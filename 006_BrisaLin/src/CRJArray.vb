@@ -91,11 +91,12 @@ Friend Class CRJArray
 
             ' The value is written into the slot that held the idx-th sorted item. After the
             ' re-sort it may sit at a different sorted position.
-            ItemArray(idxArray(idx)) = Value
+            Dim slot As Integer = idxArray(idx)
+            ItemArray(slot) = Value
             Call Sort()         'needs resort as item now changed
 
             'set current index to new value
-            currentIndex = SearchArray(Value)
+            currentIndex = slot
 
         End Set
     End Property
@@ -128,8 +129,10 @@ Friend Class CRJArray
 
     Public ReadOnly Property SortedToItemIndex(ByVal sortedindex As Integer) As Integer
         Get
-            ' No sort is triggered here, so idxArray must already be current from a sorted
-            ' read or a search.
+            ' idxArray is rebuilt first when it is out of date.
+            If isSorted = False Then
+                Call Sort()
+            End If
             Return idxArray(sortedindex)
         End Get
     End Property
@@ -281,6 +284,8 @@ Friend Class CRJArray
         Dim usingwildcard As Boolean
         Dim sv As String = ""
 
+        If lCount = 0 Then Return -1
+
         ' The search reads idxArray, so it must be current first.
         If isSorted = False Then
             Call Sort()
@@ -314,14 +319,14 @@ Friend Class CRJArray
             For cnt1 As Integer = lowerbound To upperbound
                 If PrevQ > 1 Then
                     'wildcard is present
-                    sv = resolveQuestion(searchvalue.Substring(0, Math.Min(searchvalue.Length, PrevQ - 1)), ItemArray(idxArray(cnt1))) & "*" & resolveQuestion(searchvalue.Substring(PrevQ), ItemArray(idxArray(cnt1)))
+                    sv = resolveQuestion(searchvalue.Substring(0, Math.Min(searchvalue.Length, PrevQ - 1)), ItemArray(idxArray(cnt1))) & "*" & resolveQuestion(searchvalue.Substring(PrevQ), ItemArray(idxArray(cnt1)).Substring(ItemArray(idxArray(cnt1)).Length - Math.Min(ItemArray(idxArray(cnt1)).Length, searchvalue.Length - PrevQ)))
                 Else 'no preceding chars!
                     If PrevQ > 0 Then  'and a wildcard is 1st char
                         sv = "*"
                     Else
                         sv = ""        'no wildcard at ALL 
                     End If
-                    sv = sv & resolveQuestion(searchvalue.Substring(PrevQ), ItemArray(idxArray(cnt1)))
+                    sv = sv & resolveQuestion(searchvalue.Substring(PrevQ), If(PrevQ > 0, ItemArray(idxArray(cnt1)).Substring(ItemArray(idxArray(cnt1)).Length - Math.Min(ItemArray(idxArray(cnt1)).Length, searchvalue.Length - PrevQ)), ItemArray(idxArray(cnt1))))
                 End If
 
                 'now check for match as the fuxzy sv value has all wildcard chars replaced by the matching
@@ -349,9 +354,9 @@ Friend Class CRJArray
                 If found = True Then Exit While
             End If
 
-            ' These comparisons assume idxArray follows the same ordering. Sort uses the
+            ' These comparisons follow the ordering Sort used, which depends on the
             ' CaseSensitive field, not boolcasesensitive.
-            If searchvalue > ItemArray(idxArray(idx)) Or (searchvalue.ToUpper > ItemArray(idxArray(idx)).ToUpper And Not boolcasesensitive) Then
+            If (CaseSensitive And (searchvalue > ItemArray(idxArray(idx)) Or (searchvalue.ToUpper > ItemArray(idxArray(idx)).ToUpper And Not boolcasesensitive))) Or (Not CaseSensitive And searchvalue.ToUpper > ItemArray(idxArray(idx)).ToUpper) Then
                 'searchvalue greater than value at idx so idx shifts up
                 lowerbound = idx
             Else
@@ -389,11 +394,11 @@ Friend Class CRJArray
         Dim pos As Integer = txt.IndexOf("?"c) + 1
         While pos > 0
             If pos = 1 Then
-                txt = base.Substring(0, Math.Min(base.Length, 1)) & txt
+                txt = base.PadRight(1).Substring(0, 1) & txt.Substring(1)
             Else
                 ' Each ? takes the base character at the same position. "T?G" against "TWG"
                 ' gives "T" & "W" & "G".
-                txt = txt.Substring(0, Math.Min(txt.Length, pos - 1)) & base.Substring(pos - 1, 1) & txt.Substring(pos)
+                txt = txt.Substring(0, Math.Min(txt.Length, pos - 1)) & base.PadRight(pos).Substring(pos - 1, 1) & txt.Substring(pos)
             End If
             pos = txt.IndexOf("?"c) + 1
         End While
