@@ -380,7 +380,7 @@ FailedRaise:
 				If mobjControl.GetType().Name = "C1FlexGridClassic" Then
 					' Any cell value above 1 fails, so 1 passes and 1.5 fails; a non-grid control
 					' always fails.
-					If Val(CType(mobjControl, C1.Win.C1FlexGrid.Classic.C1FlexGridClassic).TextMatrix(row, 19)) > 1 Then
+					If Val(UpgradeSupport.ElriDorclsGlobal_definst.FixedFormat((CType(mobjControl, C1.Win.C1FlexGrid.Classic.C1FlexGridClassic).TextMatrix(row, 19)))) > 1 Then
 						Raise()
 						Validated = False
 						Exit Function
@@ -452,6 +452,9 @@ FailedValidated:
 		recordExists = Not rs.EOF
 
 CleanUp:
+		If Not rs Is Nothing Then
+			If rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+		End If
 		rs = Nothing
 		System.Windows.Forms.Cursor.Current = objOldCursor
 		
