@@ -465,7 +465,7 @@ ERROR_Renamed:
 					lGroup = mGridInFarmGroup.Grid.get_ValueMatrixFixed(lRow, eFields.efldName)
 					' Find searches forward from the current record. The MoveFirst below makes
 					' every search start at the top.
-					Call .Find("GroupID = " & lGroup)
+					If Not (.BOF And .EOF) Then Call .Find("GroupID = " & lGroup)
 					If .EOF Then
 						Call .AddNew()
 					End If
@@ -503,6 +503,9 @@ ERROR_Renamed:
 		Dim lCursor As System.Windows.Forms.Cursor
 		lCursor = Me.Cursor
 		Call ElriDor.ClsSettings.SaveFormSettings((My.Application.Info.Title), Me)
+		If Not mADOrs Is Nothing Then
+			If mADOrs.State = ADODB.ObjectStateEnum.adStateOpen Then Call mADOrs.Close()
+		End If
 
 ExitHere:
 		mADOrs = Nothing
@@ -526,7 +529,7 @@ ERROR_Renamed:
 		Dim I As Integer
 
 		lCursor = Me.Cursor
-		bdirty = (Mode = ElriDor.ClsGlobal.EmEditMode.emDelete)
+		bdirty = (Mode = ElriDor.ClsGlobal.EmEditMode.emDelete) Or CmdOK.Enabled
 		Call dirty(bdirty)
 
 
