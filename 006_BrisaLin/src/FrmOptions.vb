@@ -408,6 +408,7 @@ L1:
         txtServer.Text = oSettings.Server
         txtUserID.Text = oSettings.UserID
         mdOpeningBalance = oSettings.OpeningBalance
+        miYearStart = oSettings.YearStart
 
         txtLogo.Text = oSettings.LogoPath
 
