@@ -62,7 +62,9 @@ ErrHandler:
         End Select
         If Not rs.EOF Then
             msPassword = (New clsEncrypt).DecryptData(rs.Fields(0).Value & "", "brisalin")
+            rs.Close()
         Else
+            rs.Close()
             MessageBox.Show(TranslateIfNecessary("These passwords have been added and/or changed which requires a Refresh Static Data to be usable."), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
             Exit Sub
         End If
@@ -87,6 +89,7 @@ ExitSub:
         Exit Sub
 ErrHandler:
         Me.Cursor = System.Windows.Forms.Cursors.Default
+        If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
         RecordError((Err.Description), MsgBoxStyle.Critical)
         Resume ExitSub
     End Sub
