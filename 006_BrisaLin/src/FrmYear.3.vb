@@ -46,6 +46,7 @@ Partial Friend Class FrmYear
 
 			brush = New SolidBrush(Me.tprYearColorActive)
 			g.FillRectangle(brush, e.Bounds)
+			brush.Dispose()
 			brush = New SolidBrush(Me.tprYearFontColor)
 			' A "Finished" tooltip marks a completed section. Its caption is underlined, and it is
 			' also bold when selected.
@@ -67,6 +68,7 @@ Partial Friend Class FrmYear
 
 			brush = New SolidBrush(Me.tprYearColorNormal)
 			g.FillRectangle(brush, e.Bounds)
+			brush.Dispose()
 			brush = New SolidBrush(Me.tprYearFontColor)
 			If tb.ToolTipText = "Finished" Then
 				f = New Font(tprYearFontNormal.FontFamily, tprYearFontNormal.SizeInPoints, FontStyle.Underline, GraphicsUnit.Point)
@@ -80,6 +82,9 @@ Partial Friend Class FrmYear
 				End If
 			End If
 		End If
+		brush.Dispose()
+		sf.Dispose()
+		If tb.ToolTipText = "Finished" Then f.Dispose()
 
 	End Sub
 
@@ -107,6 +112,7 @@ Partial Friend Class FrmYear
 
 			brush = New SolidBrush(Me.topColorActive)
 			g.FillRectangle(brush, e.Bounds)
+			brush.Dispose()
 			brush = New SolidBrush(Me.topFontColor)
 			If tb.ToolTipText = "Finished" Then
 				f = New Font(topFontActive.FontFamily, topFontActive.SizeInPoints, FontStyle.Bold Or FontStyle.Underline, GraphicsUnit.Point)
@@ -128,6 +134,7 @@ Partial Friend Class FrmYear
 
 			brush = New SolidBrush(Me.topColorNormal)
 			g.FillRectangle(brush, e.Bounds)
+			brush.Dispose()
 			brush = New SolidBrush(Me.topFontColor)
 			If tb.ToolTipText = "Finished" Then
 				f = New Font(topFontNormal.FontFamily, topFontNormal.SizeInPoints, FontStyle.Underline, GraphicsUnit.Point)
@@ -142,6 +149,9 @@ Partial Friend Class FrmYear
 				End If
 			End If
 		End If
+		brush.Dispose()
+		sf.Dispose()
+		If tb.ToolTipText = "Finished" Then f.Dispose()
 
 	End Sub
 
@@ -174,6 +184,7 @@ Partial Friend Class FrmYear
 
       brush = New SolidBrush(Me.sideColorActive)
       g.FillRectangle(brush, e.Bounds)
+      brush.Dispose()
 
       If tb.ToolTipText = "Finished" Then
         g.DrawImage(Me.sideCheckmrk, r.X + r.Width - 10, r.Y + 2, Me.sideCheckmrk.Width, Me.sideCheckmrk.Height)
@@ -191,6 +202,7 @@ Partial Friend Class FrmYear
 
       brush = New SolidBrush(Me.sideColorNormal)
       g.FillRectangle(brush, e.Bounds)
+      brush.Dispose()
       If tb.ToolTipText = "Finished" Then
         g.DrawImage(Me.sideCheckmrk, r.X + r.Width - 6, r.Y - 2, Me.sideCheckmrk.Width, Me.sideCheckmrk.Height)
       End If
@@ -198,6 +210,9 @@ Partial Friend Class FrmYear
       brush = New SolidBrush(Me.sideFontColor)
       g.DrawString(s, Me.sideFontNormal, brush, New RectangleF(r.X + r.Width / 2 - r.Height / 2, r.Y + r.Height / 2 - r.Width / 2, r.Height, r.Width), sf)
     End If
+    brush.Dispose()
+    sf.Dispose()
+    tx.Dispose()
 
   End Sub
 	Private Sub frmYear_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
