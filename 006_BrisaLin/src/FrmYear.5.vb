@@ -87,18 +87,21 @@ PROC_ERR:
             UcPasswordGrid(4).Other2Name = .Other2Name
             UcPasswordGrid(5).Other2Name = .Other2Name
 
-            ' Only grids 0 to 3 receive the sheep/beef flag and percent. Grids 4 and 5 keep
-            ' their earlier values.
+            ' All six grids receive the sheep/beef flag and percent.
             If UcPasswordGrid(0).HasSheepBeef <> .HasSheepBeef Or UcPasswordGrid(0).SheepBeefPercent <> .SheepBeefPercent Then
                 UcPasswordGrid(0).HasSheepBeef = .HasSheepBeef
                 UcPasswordGrid(1).HasSheepBeef = .HasSheepBeef
                 UcPasswordGrid(2).HasSheepBeef = .HasSheepBeef
                 UcPasswordGrid(3).HasSheepBeef = .HasSheepBeef
+                UcPasswordGrid(4).HasSheepBeef = .HasSheepBeef
+                UcPasswordGrid(5).HasSheepBeef = .HasSheepBeef
 
                 UcPasswordGrid(0).SheepBeefPercent = .SheepBeefPercent
                 UcPasswordGrid(1).SheepBeefPercent = .SheepBeefPercent
                 UcPasswordGrid(2).SheepBeefPercent = .SheepBeefPercent
                 UcPasswordGrid(3).SheepBeefPercent = .SheepBeefPercent
+                UcPasswordGrid(4).SheepBeefPercent = .SheepBeefPercent
+                UcPasswordGrid(5).SheepBeefPercent = .SheepBeefPercent
                 ' The split procedures run only when the setting changed and the split is on.
                 ' Switching it off calls neither.
                 If .HasSheepBeef Then
