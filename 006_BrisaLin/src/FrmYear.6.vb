@@ -188,7 +188,7 @@ ErrPart:
         On Error GoTo ErrPart
         Me.Cursor = Cursors.WaitCursor
 
-        If mnUserResizedGrid_Index > 0 Then
+        If mnUserResizedGrid_Index > -1 Then
             saveGridSettings(mnUserResizedGrid_Index)
             mnUserResizedGrid_Index = -1
             msGridName = ""
@@ -340,7 +340,7 @@ ExitPart:
 ErrPart:
         Me.Cursor = Cursors.Default
         ClsGlobal.RecordError(Err.Description & vbCrLf & "Source: tprYear_TabPageActivate " & Err.Source, MsgBoxStyle.Critical)
-        Resume Next
+        Resume ExitPart
 
     End Sub
 
@@ -370,7 +370,7 @@ ErrPart:
 
         If frm.OK Then
             If nCPIndex > 0 Then
-                For CP As Integer = 1 To 3
+                For CP As Integer = 1 To 5
                     UcPasswordGrid(CP).Password = frm.Password
                 Next
                 mADOrs.Fields("PasswordS2").Value = frm.Password
