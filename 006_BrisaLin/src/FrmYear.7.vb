@@ -222,7 +222,7 @@ ErrHandler:
         r = New Recordset
         ' Year tab 0 has no grid, so there are no side tabs to build.
         If tprYear.SelectedIndex < 1 Then
-            Return False
+            GoTo ExitHandler
         End If
 
         ' A closed shared connection is logged and reopened before the query.
@@ -335,9 +335,9 @@ ErrHandler:
         End If
 
 
-        settingSubCaptions = False
 
 ExitHandler:
+        settingSubCaptions = False
         r = Nothing
         Me.Cursor = lcurMousePointer
         Exit Function
@@ -494,6 +494,7 @@ ErrHandler:
 
         End If
 
+        rs.Close()
         rs = Nothing
 
     End Function
@@ -534,7 +535,7 @@ ErrHandler:
         With mADOrs
             ' A keyset cursor with batch optimistic locking; the same recordset is handed to
             ' ucYearControl and read later for the presence flags.
-            .Open(strSQL, ElriDorclsGlobal_definst.ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdTableDirect)
+            .Open(strSQL, ElriDorclsGlobal_definst.ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdText)
 
             With ucYearControl
                 ' IsLoading stays True while the year control is filled, and is cleared again at
@@ -707,21 +708,23 @@ ErrHandler:
                     .Other2Name = ucYearControl.Other2Name
                 End With
 
-                ' Only grids 0 to 3 receive the sheep/beef settings; grids 4 and 5 keep whatever
-                ' they had.
+                ' All six grids receive the sheep/beef settings.
                 UcPasswordGrid(0).HasSheepBeef = ucYearControl.HasSheepBeef
                 UcPasswordGrid(1).HasSheepBeef = ucYearControl.HasSheepBeef
                 UcPasswordGrid(2).HasSheepBeef = ucYearControl.HasSheepBeef
                 UcPasswordGrid(3).HasSheepBeef = ucYearControl.HasSheepBeef
+                UcPasswordGrid(4).HasSheepBeef = ucYearControl.HasSheepBeef
+                UcPasswordGrid(5).HasSheepBeef = ucYearControl.HasSheepBeef
                 UcPasswordGrid(0).SheepBeefPercent = ucYearControl.SheepBeefPercent
                 UcPasswordGrid(1).SheepBeefPercent = ucYearControl.SheepBeefPercent
                 UcPasswordGrid(2).SheepBeefPercent = ucYearControl.SheepBeefPercent
                 UcPasswordGrid(3).SheepBeefPercent = ucYearControl.SheepBeefPercent
+                UcPasswordGrid(4).SheepBeefPercent = ucYearControl.SheepBeefPercent
+                UcPasswordGrid(5).SheepBeefPercent = ucYearControl.SheepBeefPercent
 
                 'Assign Locked value - Change in Controls.Proj Ticket#803140
                 If YearControl.licenseExpired(ucYearControl.LicenseExpiryDate) Then
-                    ' An expired licence marks all six grids, including the two that get no
-                    ' sheep/beef settings.
+                    ' An expired licence marks all six grids.
                     For myIndex As Integer = 0 To 5
                         UcPasswordGrid(myIndex).LicenseExpired = True
                     Next
