@@ -135,7 +135,7 @@ PasswordVB6_PROC_ERR:
 pErr1:
         Me.Cursor = System.Windows.Forms.Cursors.Default
         ClsGlobal.RecordError(Err.Description & vbNewLine & "Source: LoadComparisonYears " & Err.Source, MsgBoxStyle.Critical)
-        Resume Next
+        Exit Function
     End Function
 	
 	
