@@ -190,11 +190,10 @@ ErrLabel:
                 setFieldFormat(TxtField(fieldList.eAreaSheepBeefNE), abchkvalue, absettozero)
                 setFieldFormat(TxtField(fieldList.eAreaSheepBeefPercentEF), abchkvalue, absettozero)
                 setFieldFormat(TxtField(fieldList.eAreaSheepBeefPercentNE), abchkvalue, absettozero)
-                ' Not on an Integer is bitwise: Not 1 is -2 and Not 0 is -1. Since only 1 enables,
-                ' both calls leave the separate sheep and beef fields disabled, and they do not
-                ' zero them.
-                Call enabledFields(2, Not abchkvalue, False)
-                Call enabledFields(3, Not abchkvalue, False)
+                ' While the combined box is ticked the separate sheep and beef fields are disabled.
+                ' Otherwise each follows its own checkbox. These calls do not zero them.
+                Call enabledFields(2, If(abchkvalue = 1, 0, CInt(ChkFarmType(2).CheckState)), False)
+                Call enabledFields(3, If(abchkvalue = 1, 0, CInt(ChkFarmType(3).CheckState)), False)
             Case 2
                 setFieldFormat(TxtField(fieldList.eAreaSheepEF), abchkvalue, absettozero)
                 setFieldFormat(TxtField(fieldList.eAreaSheepNE), abchkvalue, absettozero)
@@ -285,26 +284,26 @@ ErrLabel:
         mpcMousePointer = Me.Cursor
 
         lbDataChanged = False
-        ' Each stored Double goes through CStr and Val before comparing, so both sides are
+        ' Each stored Double goes through Str and Val before comparing, so both sides are
         ' compared as parsed numbers.
-        If (TxtField(fieldList.eAreaARTotal).TextValueFixed <> Val(CStr(mdAreaTotalFM).Trim)) Or _
-         (TxtField(fieldList.eAreaDairyTE).TextValueFixed <> Val(CStr(mdAreaDairyTE).Trim)) Or _
-           (TxtField(fieldList.eAreaDairyYGAdj).TextValueFixed <> Val(CStr(mdAreaDairyYGAdj).Trim)) Or _
-             (TxtField(fieldList.eAreaDairyNE).TextValueFixed <> Val(CStr(mdAreaDairyNE).Trim)) Or _
-                (TxtField(fieldList.eAreaSheepEF).TextValueFixed <> Val(CStr(mdAreaSheepEF).Trim)) Or _
-                  (TxtField(fieldList.eAreaSheepNE).TextValueFixed <> Val(CStr(mdAreaSheepNE).Trim)) Or _
-                   (TxtField(fieldList.eAreaSheepBeefEF).TextValueFixed <> Val(CStr(mdAreaSheepBeefEF).Trim)) Or _
-                  (TxtField(fieldList.eAreaSheepBeefNE).TextValueFixed <> Val(CStr(mdAreaSheepBeefNE).Trim)) Or _
-                   (TxtField(fieldList.eAreaSheepBeefPercentEF).TextValueFixed <> Val(CStr(mdAreaSheepBeefPercentEF).Trim)) Or _
-                  (TxtField(fieldList.eAreaSheepBeefPercentNE).TextValueFixed <> Val(CStr(mdAreaSheepBeefPercentNE).Trim)) Or _
-                 (TxtField(fieldList.eAreaBeef_EF).TextValueFixed <> Val(CStr(mdAreaBeef_EF).Trim)) Or _
-                  (TxtField(fieldList.eAreaBeef_NE).TextValueFixed <> Val(CStr(mdAreaBeef_NE).Trim)) Or _
-                   (TxtField(fieldList.eAreaOtherEF).TextValueFixed <> Val(CStr(mdAreaOtherEF).Trim)) Or _
-                    (TxtField(fieldList.eAreaOtherNE).TextValueFixed <> Val(CStr(mdAreaOtherNE).Trim)) Or _
-                     (TxtField(fieldList.eAreaOther2EF).TextValueFixed <> Val(CStr(mdAreaOther2EF).Trim)) Or _
-                    (TxtField(fieldList.eAreaOther2NE).TextValueFixed <> Val(CStr(mdAreaOther2NE).Trim)) Or _
-                     (TxtField(fieldList.eAreaCropEF).TextValueFixed <> Val(CStr(mdAreaCropEF).Trim)) Or _
-                   (TxtField(fieldList.eAreaCropNE).TextValueFixed <> Val(CStr(mdAreaCropNE).Trim)) Then
+        If (TxtField(fieldList.eAreaARTotal).TextValueFixed <> Val(Str(mdAreaTotalFM).Trim)) Or _
+         (TxtField(fieldList.eAreaDairyTE).TextValueFixed <> Val(Str(mdAreaDairyTE).Trim)) Or _
+           (TxtField(fieldList.eAreaDairyYGAdj).TextValueFixed <> Val(Str(mdAreaDairyYGAdj).Trim)) Or _
+             (TxtField(fieldList.eAreaDairyNE).TextValueFixed <> Val(Str(mdAreaDairyNE).Trim)) Or _
+                (TxtField(fieldList.eAreaSheepEF).TextValueFixed <> Val(Str(mdAreaSheepEF).Trim)) Or _
+                  (TxtField(fieldList.eAreaSheepNE).TextValueFixed <> Val(Str(mdAreaSheepNE).Trim)) Or _
+                   (TxtField(fieldList.eAreaSheepBeefEF).TextValueFixed <> Val(Str(mdAreaSheepBeefEF).Trim)) Or _
+                  (TxtField(fieldList.eAreaSheepBeefNE).TextValueFixed <> Val(Str(mdAreaSheepBeefNE).Trim)) Or _
+                   (TxtField(fieldList.eAreaSheepBeefPercentEF).TextValueFixed <> Val(Str(mdAreaSheepBeefPercentEF).Trim)) Or _
+                  (TxtField(fieldList.eAreaSheepBeefPercentNE).TextValueFixed <> Val(Str(mdAreaSheepBeefPercentNE).Trim)) Or _
+                 (TxtField(fieldList.eAreaBeef_EF).TextValueFixed <> Val(Str(mdAreaBeef_EF).Trim)) Or _
+                  (TxtField(fieldList.eAreaBeef_NE).TextValueFixed <> Val(Str(mdAreaBeef_NE).Trim)) Or _
+                   (TxtField(fieldList.eAreaOtherEF).TextValueFixed <> Val(Str(mdAreaOtherEF).Trim)) Or _
+                    (TxtField(fieldList.eAreaOtherNE).TextValueFixed <> Val(Str(mdAreaOtherNE).Trim)) Or _
+                     (TxtField(fieldList.eAreaOther2EF).TextValueFixed <> Val(Str(mdAreaOther2EF).Trim)) Or _
+                    (TxtField(fieldList.eAreaOther2NE).TextValueFixed <> Val(Str(mdAreaOther2NE).Trim)) Or _
+                     (TxtField(fieldList.eAreaCropEF).TextValueFixed <> Val(Str(mdAreaCropEF).Trim)) Or _
+                   (TxtField(fieldList.eAreaCropNE).TextValueFixed <> Val(Str(mdAreaCropNE).Trim)) Then
             lbDataChanged = True
         End If
 
@@ -871,9 +870,9 @@ ErrLabel:
         arsLivestockName(6) = "Crop"
         For liCount As Integer = 1 To 7
             If liCount <> 5 Then
-                ' The check applies only to ticked enterprises. The checkbox and its total share
-                ' the same index.
-                If ChkFarmType(liCount).CheckState = System.Windows.Forms.CheckState.Checked And TxtTotals(liCount).TextValueFixed = 0 Then
+                ' The check applies only to ticked enterprises. Other2 and Crop read their totals
+                ' at other2EF and cropEF; the others share the checkbox index.
+                If ChkFarmType(liCount).CheckState = System.Windows.Forms.CheckState.Checked And TxtTotals(If(liCount = 6, totalsList.other2EF, If(liCount = 7, totalsList.cropEF, liCount))).TextValueFixed = 0 Then
                     lsMsg = "Are you sure you want to create a " & arsLivestockName(liCount - 1) & " area equal to zero?" & _
                     vbCrLf & vbCrLf & "Choose OK to create the area and close this form." & vbCrLf & _
                     "Choose Cancel to continue editing areas."
