@@ -116,7 +116,11 @@ Friend Class FrmYearCompYears
                 mGridComparisn.MoveRows(mGridAvailable, True)
             Case Controls_Renamed.eCmdOk
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-                commandOK()
+                Try
+                    commandOK()
+                Finally
+                    Me.Cursor = System.Windows.Forms.Cursors.Default
+                End Try
             Case Controls_Renamed.eCmdCn
                 commandCancel()
         End Select
