@@ -254,8 +254,10 @@ ErrHand:
             ' form is created.
             If rs.Fields("LockedS1").Value Or rs.Fields("LockedS2").Value Or rs.Fields("LockedS3").Value Or rs.Fields("LockedS4").Value Then
                 MessageBox.Show(ElriDor.TranslationHelper.TranslateIfNecessary("You must unlock the first four sections (Financial, Land & Adjustments, Livestock and Feed) in the Year, before importing..."), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Call rs.Close()
                 Exit Sub
             End If
+            Call rs.Close()
             rs = Nothing
             ' A form passed in through ImportForm is reused. Otherwise a new one is made.
             If mfrmImportForm Is Nothing Then
