@@ -281,7 +281,7 @@ Partial Public Class PasswordGrid
                     TxtHelpText.SetBounds(0, FraTax(0).Height + 3, Me.Width - 1, Math.Abs(Me.ClientRectangle.Height - FraTax(0).Height - 53))
                     PicPasswordContainer.Top = TxtHelpText.Top + TxtHelpText.Height + 8
                 Else
-                    FraTax(0).SetBounds(0, 0, Me.Width - 3, Math.Abs(Me.Height) - 40)
+                    FraTax(0).SetBounds(0, 0, Me.Width - 3, Math.Abs(Me.Height - 40))
                     PicPasswordContainer.Top = FraTax(0).Top + FraTax(0).Height + 8
                 End If
 
@@ -402,23 +402,26 @@ Err_pasGrid_Terminate:
                     frmPrintMe.ReportToPreview = objRptCharts
                     ' The preview dialog is modal, so this handler waits until the user closes it.
                     frmPrintMe.ShowDialog()
+                    frmPrintMe.Dispose()
                     frmPrintMe = Nothing
 
                 End If
                 objRptCharts = Nothing
             Case EnumPasswordGridMode.gmDisplayNotes
-                ' From here to the end of the procedure, errors are skipped silently. A failure
-                ' building or printing the notes therefore gives no message.
-                On Error Resume Next
-                Dim doc As New C1PrintDocument
-                Dim para As New RenderParagraph
-                ' The printed notes start with the farm name, then the report name, then a blank
-                ' line, then the note text.
-                para.Text = FarmName & Environment.NewLine & ReportName & Environment.NewLine & Environment.NewLine & RichTextBox1.Text
-                doc.Body.Children.Add(para)
-                doc.PrintDialog()
-                para = Nothing
-                doc = Nothing
+                ' A failure building or printing the notes is reported to the user in a message.
+                Try
+                    Dim doc As New C1PrintDocument
+                    Dim para As New RenderParagraph
+                    ' The printed notes start with the farm name, then the report name, then a blank
+                    ' line, then the note text.
+                    para.Text = FarmName & Environment.NewLine & ReportName & Environment.NewLine & Environment.NewLine & RichTextBox1.Text
+                    doc.Body.Children.Add(para)
+                    doc.PrintDialog()
+                    para = Nothing
+                    doc = Nothing
+                Catch ex As Exception
+                    MessageBox.Show("Error printing the notes." & vbCrLf & ex.Message)
+                End Try
             Case EnumPasswordGridMode.gmGrid
                 PrintGrid(Nothing)
             Case EnumPasswordGridMode.gmDisplayStockRecBtns
