@@ -130,6 +130,7 @@ Partial Public Class PasswordGrid
                                 ' With a save location set, the dialog saves the PDF to filepath.
                                 frm.ImmediatePdfSaveLocation = filepath
                                 frm.ShowDialog()
+                                frm.Dispose()
                             End If
                             oReportCharts = Nothing
                         Case EnumPasswordGridMode.gmGrid
@@ -152,6 +153,7 @@ Partial Public Class PasswordGrid
                             MessageBoxDefaultButton.Button1)
             mbPrintAllIsHappening = False
         End If
+        FrmPrintMul.Dispose()
 
     End Sub
 
@@ -303,7 +305,7 @@ Partial Public Class PasswordGrid
         ReportDot.DotReportPicture = Sender.Image
 
         'Don't print the preview as this is only where we want print preview
-        ReportDot.MakeDoc(oDoc)
+        sLastErrorMessage = ReportDot.MakeDoc(oDoc)
         If sLastErrorMessage <> "" Then
             MessageBox.Show(sLastErrorMessage,
                             "BrisaLin Reports",
@@ -455,6 +457,7 @@ myError:
                             .MoveNext()
                         Loop
                     End With
+                    oRecFert.Close()
                 End If
                 g.ComboList = msCombolist
                 mbInCombo = True
