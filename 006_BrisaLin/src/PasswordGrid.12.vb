@@ -100,7 +100,7 @@ ErrHand:
                     .set_TextMatrixFixed(lTotalRowNo, col, Me.mySum(col, lTotalRowNo - 1, 3))
                     .set_TextMatrixFixed(lTotalRowNo, col + 1, Me.myMultiplierSum(col, lTotalRowNo - 1, 3, 0))
                     If col = (lMarketValueCol + 1) Then
-                        Dim lTempSum As Integer = 0
+                        Dim lTempSum As Double = 0
                         For i = 0 To lTotalRowNo - 1 Step 1
                             ' Rows whose column 21 back colour is not the window colour have their
                             ' column 20 value taken out of the total.
