@@ -13,12 +13,14 @@ Partial Public Class PasswordGrid
     Inherits System.Windows.Forms.UserControl
 
     Private Sub gridCalcs_FertImportedExported(ByVal section As Integer)
-        ' These static locals are filled only on the first call, from whichever section was passed
-        ' then. Later calls reuse those row numbers without searching again. If no total row is
-        ' found, element 1 stays 0 and the search repeats on the next call.
+        ' These static locals are filled on the first call for a section, and again whenever a
+        ' different section is passed. Later calls for the same section reuse those row numbers
+        ' without searching again. If no total row is found, element 1 stays 0 and the search
+        ' repeats on the next call.
         Static yearlyTotalsRowStartArray(14) As Integer
         'this is set to zero and it is incremented to equal the number of production enterprises the farmer has.
         Static totalNoOfEnterprises As Integer
+        Static cachedSection As Integer
 
         On Error GoTo gridCalcs_FertNutrientBal_err
 
@@ -30,7 +32,7 @@ Partial Public Class PasswordGrid
             endOfSectionRow = _section4Start
         ElseIf section = 4 Then
             startOfSectionRow = _section4Start
-            endOfSectionRow = VSFlexGrid1.Rows - 1
+            endOfSectionRow = VSFlexGrid1.Rows
         Else
             ' Only sections 3 and 4 are handled; any other value shows a message and returns.
             MessageBox.Show("gridCalcs_FertImportedExported:" & Environment.NewLine & "Section is invalid.", Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
@@ -42,9 +44,11 @@ Partial Public Class PasswordGrid
 
         v = VSFlexGrid1
 
-        If yearlyTotalsRowStartArray(1) = 0 Then 'only want to do this the first time the function is called.
+        If yearlyTotalsRowStartArray(1) = 0 OrElse cachedSection <> section Then 'only want to do this the first time the function is called for this section.
+            cachedSection = section
+            totalNoOfEnterprises = 0
             For xx = 1 To 14
-                yearlyTotalsRowStartArray(xx) = findTotalRow(startOfSectionRow, endOfSectionRow, xx)
+                yearlyTotalsRowStartArray(xx) = findTotalRow(startOfSectionRow, endOfSectionRow - 1, xx)
                 If yearlyTotalsRowStartArray(xx) = 0 Then
                     totalNoOfEnterprises = xx - 1
                     Exit For
@@ -54,7 +58,7 @@ Partial Public Class PasswordGrid
         End If
 
         ' The weight is read from column 26 of the row just above endOfSectionRow. For section 4
-        ' that is the second-to-last grid row.
+        ' that is the last grid row.
         Dim totalPigMeatWeight As Double = v.get_ValueMatrixFixed(endOfSectionRow - 1, C_ACCOUNTS_CATEGORY)
 
         'calculate the totals for each farm.
