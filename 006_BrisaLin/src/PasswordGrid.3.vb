@@ -204,8 +204,8 @@ PROC_ERR:
             ' Strips the four characters of ".rdr". The search pattern above guarantees the
             ' extension is there.
             sFile = sFile.Remove(sFile.Length - 4)
-            ' This is a plain prefix match on the ID text, not a comparison of whole IDs.
-            If sFile.StartsWith(Me.mlSubCategoryID.ToString) Then
+            ' This matches the whole ID text followed by its "-" separator.
+            If sFile.StartsWith(Me.mlSubCategoryID.ToString & "-") Then
               ' File names must look like "<subcategory ID>-<region> <anything>.rdr". For example,
               ' "12-Canterbury 2015" gives the region "Canterbury": the text between the first "-"
               ' and the first space. If there is no space after a "-", Substring throws and the
@@ -465,7 +465,8 @@ PROC_ERR:
       Dim iNewMonth As Integer
       iNewMonth = 0
       ' Text of two characters or fewer, including an empty combo, returns 1. Longer text returns
-      ' 0 unless its first three letters, uppercased, match an English month abbreviation.
+      ' the month whose English abbreviation matches its first three letters, uppercased; failing
+      ' that, the selected list position plus one, which is 0 when nothing is selected.
       If Len(Me.CboCFYearStart.Text) > 2 Then
         Select Case Me.CboCFYearStart.Text.Substring(0, Math.Min(Me.CboCFYearStart.Text.Length, 3)).ToUpper
           Case "JAN"
@@ -493,6 +494,7 @@ PROC_ERR:
           Case "DEC"
             iNewMonth = 12
         End Select
+        If iNewMonth = 0 Then iNewMonth = Me.CboCFYearStart.SelectedIndex + 1
         StartFinancialYear = iNewMonth
       Else
         StartFinancialYear = 1
@@ -850,6 +852,7 @@ PROC_EXIT:
 PROC_ERR:
     Cursor.Current = Cursors.Default
     RecordError((Err.Description & vbCrLf & "Source: " & Err.Source), vbCritical)
+    bSuccess = False
     On Error Resume Next
     ' The rollback runs under On Error Resume Next, so any error it raises is ignored before
     ' exiting.
