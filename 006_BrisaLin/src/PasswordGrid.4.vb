@@ -367,9 +367,9 @@ ErrorHandler:
                 If mbMonthly = True Then
 
                     ' lcolAll - 4 drops the editable bit. This only happens in monthly mode, where
-                    ' 4 was added to lcolAll. For example, ihideleftcols = 3 greys columns 20 to
-                    ' 22.
-                    If ihideleftcols > 0.0# Then
+                    ' 4 was added to lcolAll. ihideleftcols counts the year total (column 19) as the
+                    ' first hidden column, so ihideleftcols = 3 greys columns 20 and 21.
+                    If ihideleftcols > 1.0# Then
                         cellRange = .GetCellRange(lrow, 20, lrow, CInt(19 + ihideleftcols - 1))
                         cellRange.Style = lSourceGrid.Styles((lcolAll - 4).ToString)
                     End If
