@@ -132,6 +132,7 @@ Partial Public Class PasswordGrid
 
                 If i >= VSFlexGrid1.Rows Then VSFlexGrid1.Rows = i + 10
 
+                s = rs.Fields("DataType").Value & ""
                 x = rs.Fields("LocaleField").Value & ""
                 bDisplayed = True
 
