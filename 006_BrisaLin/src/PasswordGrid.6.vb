@@ -141,6 +141,7 @@ ErrorHandler:
             ' ShowDialog blocks until the preview is closed, and the exit steps below run only
             ' after that.
             ofrmPrint.ShowDialog()
+            ofrmPrint.Dispose()
         End If
         oPrintReportGrid = Nothing
 
@@ -180,7 +181,7 @@ LocalError:
                     sVal = .TextMatrix(row, 19 + index).Replace("R ", " ")
 
                     If Double.TryParse(sVal, System.Globalization.NumberStyles.Number, formatProvider, result) Then
-                        dMonthValues(index - 1) = 0 + .TextMatrix(row, 19 + index)
+                        dMonthValues(index - 1) = result
                     Else
                         dMonthValues(index - 1) = 0
                     End If
