@@ -422,7 +422,7 @@ ErrHandler:
 		
 		On Error GoTo ErrHandler
 		
-		Dim oForm As FrmYearCompYears
+		Dim oForm As FrmYearCompYears = Nothing
 		
 		oForm = New FrmYearCompYears
 		
@@ -443,6 +443,7 @@ ErrHandler:
 		oForm.Close()
 		
 ExitHere: 
+		If Not oForm Is Nothing Then oForm.Dispose()
 		Exit Sub
 		
 ErrHandler: 
