@@ -369,6 +369,7 @@ ErrHandler:
             End If
         End If
         Dim Content As String
+        Dim bInTrans As Boolean = False
         On Error GoTo ErrHandler
         If GridMode = EnumPasswordGridMode.gmDisplayStockRecBtns Then
             VsFlexStockRec_AfterEdit(eventSender, eventArgs)
@@ -395,6 +396,7 @@ ErrHandler:
         ' below this line must jump there rather than Exit Sub. The exits above run before the
         ' transaction starts.
         ElriDorclsGlobal_definst.ADOGlobalConn.BeginTrans()
+        bInTrans = True
 
         'Get rid of commas so that they don't confuse things.
         'RemoveExtraDecimals the only one not fixed. all others have been converted to fixed
@@ -525,7 +527,7 @@ ErrHandler:
         ' Do the immediate calculations for the current year.
         If (strCalculation > "") Then
             objCalc.UpdateAll()
-            If Not mcolDynFieldIDsToCalc Is Nothing And Not mbMonthly And strCalculation = "" Then Validate(True) 'To force an update to ensure the tax report works
+            If Not mcolDynFieldIDsToCalc Is Nothing And Not mbMonthly Then Validate(True) 'To force an update to ensure the tax report works
 
             Call BasDynamicField.DoImmediateCalcs(objCalc, strCalculation, newType, CInt(VSFlexGrid1.RowData(eventArgs.Row)), Me)
 
@@ -547,13 +549,17 @@ ErrHandler:
         objCalc.UpdateAll()
         objCalc = Nothing
 CleanAfterError:
-        ElriDorclsGlobal_definst.ADOGlobalConn.CommitTrans()
+        If bInTrans Then
+            bInTrans = False
+            ElriDorclsGlobal_definst.ADOGlobalConn.CommitTrans()
+        End If
         Exit Sub
 ErrHandler:
 
         ' Only monthly mode rolls back. In yearly mode, saves made before the error are kept
         ' because CleanAfterError commits them.
-        If mbMonthly Then
+        If mbMonthly And bInTrans Then
+            bInTrans = False
             ElriDorclsGlobal_definst.ADOGlobalConn.RollbackTrans()
         End If
 
