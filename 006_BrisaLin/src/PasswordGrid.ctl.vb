@@ -315,7 +315,7 @@ badfix:
 
         With VSFlexGrid1
             Dim current = .TextMatrix(row, col)
-            Dim below = .TextMatrix(row + 1, col)
+            Dim below = If(row + 1 < .Rows, .TextMatrix(row + 1, col), "")
 
             ' A merged pair shows one value across two rows. The edited value is copied to the
             ' partner row and that row's dynamic field is recalculated, so both stay equal.
@@ -328,7 +328,7 @@ badfix:
             End If
 
             Dim newTopVal = .TextMatrix(row, col)
-            Dim newBotVal = .TextMatrix(row + 1, col)
+            Dim newBotVal = If(row + 1 < .Rows, .TextMatrix(row + 1, col), "")
 
 
             ' Only cells with the Window back colour are editable, and only those drive the
@@ -368,7 +368,11 @@ badfix:
         Exit Sub
 
 doEditError:
+        Dim editErrNumber As Integer = Err.Number
+        Dim editErrSource As String = Err.Source
+        Dim editErrDescription As String = Err.Description
         RecordError(Err.Description & vbCr & vbCr & "Source: " & Err.Source & "DoEdit" & vbCr & "Line Number: " & Erl(), vbCritical)
+        Err.Raise(editErrNumber, editErrSource, editErrDescription)
         Exit Sub
         Resume Next
     End Sub
@@ -412,6 +416,7 @@ doEditError:
                 End If
 
                 mbInCombo = True
+                rs.Close()
                 rs = Nothing
             End If
 
@@ -490,6 +495,7 @@ doEditError:
 
         ' This blocks until the print form closes. The cursor is restored on the exit path.
         frpPrint.ShowDialog()
+        frpPrint.Dispose()
 
         rep = Nothing
         newGrid = Nothing
@@ -578,6 +584,7 @@ PrintGrid_Error:
 
                     _refreshingGrid = True
                     .Row = .Rows - 3
+                    row = .Row
                     _refreshingGrid = oldRowState
 
                 End If
@@ -800,8 +807,8 @@ RowColChangeError:
             End If
 
             ' BeginTrans must come before dealWithDynamicFields and doEdit, so that their writes
-            ' are committed together. Errors raised inside doEdit are handled by its own handler
-            ' and still reach CommitTrans.
+            ' are committed together. Errors raised inside doEdit are recorded by its own handler
+            ' and passed on here, so the transaction is rolled back.
             ElriDorclsGlobal_definst.ADOGlobalConn.BeginTrans()
 
             dealWithDynamicFields(eventArgs.Row, eventArgs.Col)
