@@ -461,6 +461,9 @@ ErrHandler:
         'UPGRADE_NOTE: Object rsList may not be destroyed until it is garbage collected. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 ExitSub: 
         ' Reached on both paths; the cursor saved at entry is restored.
+        If Not rsList Is Nothing Then
+            If rsList.State <> ADODB.ObjectStateEnum.adStateClosed Then rsList.Close()
+        End If
         rsList = Nothing
         Cursor.Current = oldCursor
 
