@@ -104,9 +104,9 @@ Partial Public Class YearControl
             .SaveDynamicFieldData(100325, mADOrs.Fields("AreaOther2").Value + mADOrs.Fields("AreaOther2NOnEffective").Value, True)
             .SaveDynamicFieldData(200325, mADOrs.Fields("AreaCrop").Value + mADOrs.Fields("AreaCropNonEffective").Value, True)
 
-            ' Only sheep, beef and the first other area are counted here, while the non-effective
-            ' total below also includes the second other area and crop.
-            .SaveDynamicFieldData(326, mADOrs.Fields("AreaSheep").Value + mADOrs.Fields("AreaBeef").Value + mADOrs.Fields("AreaOther").Value, True)
+            ' Sheep, beef, both other areas and crop are counted here, matching the non-effective
+            ' total below.
+            .SaveDynamicFieldData(326, mADOrs.Fields("AreaSheep").Value + mADOrs.Fields("AreaBeef").Value + mADOrs.Fields("AreaOther").Value + mADOrs.Fields("AreaOther2").Value + mADOrs.Fields("AreaCrop").Value, True)
             .SaveDynamicFieldData(6291, mADOrs.Fields("AreaSheepNonEffective").Value + mADOrs.Fields("AreaBeefNonEffective").Value + mADOrs.Fields("AreaOtherNonEffective").Value + mADOrs.Fields("AreaOther2NOnEffective").Value + mADOrs.Fields("AreaCropNonEffective").Value, True)
 
             ' The pasture energy constant is copied into four fields only on first entry, so later
@@ -130,6 +130,7 @@ Partial Public Class YearControl
                     .CalculationIDs.Add(rsDefaults.Fields("DynamicFieldID").Value, BasDynamicField.EmCalculationType.emStandard, "")
                     rsDefaults.MoveNext()
                 Loop
+                rsDefaults.Close()
             End If
             rsDefaults = Nothing
 
