@@ -364,6 +364,7 @@ ErrHand:
 		'UPGRADE_WARNING: Screen property System.Windows.Forms.Cursor.Current has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6BA9B8D2-2A32-4B6E-8D36-44949974A5B4"'
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 		RecordError(Err.Description & vbNewLine & "Source: YearControl - LoadRecord " & Err.Source, MsgBoxStyle.Critical)
+		If Not rsUser Is Nothing AndAlso (rsUser.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rsUser.Close()
 		Resume ErrExit
 		Resume Next
 
