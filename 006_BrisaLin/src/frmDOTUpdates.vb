@@ -48,7 +48,7 @@ Public Class frmDOTUpdates
 
         Dim attempt As Integer = 0
         Do While Not tryDownloadFile(remoteList, filePath)
-            If attempt = 5 Then MessageBox.Show(String.Format(ElriDor.TranslationHelper.TranslateIfNecessary("Failed to download {0} 5 times."), remoteList), ElriDor.TranslationHelper.TranslateIfNecessary("BrisaLin Update"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) : Exit Sub
+            If attempt = 5 Then MessageBox.Show(String.Format(ElriDor.TranslationHelper.TranslateIfNecessary("Failed to download {0} 5 times."), remoteList), ElriDor.TranslationHelper.TranslateIfNecessary("BrisaLin Update"), MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1) : backgroundListDownloader.ReportProgress(1) : Exit Sub
             attempt += 1
         Loop
 
@@ -57,43 +57,45 @@ Public Class frmDOTUpdates
         Dim values As String()
         Dim localFiles As FileInfo() = localBaseDI.GetFiles("*.rdr")
         Dim row As Integer = 1
-        Do While Not reportFile.EndOfStream
-            values = reportFile.ReadLine.Split(","c)
-            Dim foundMatch As Boolean = False
-            For Each f As FileInfo In localFiles
-                If values(0) = f.Name Then 'match found
-                    If CDate(values(1)) > f.LastWriteTimeUtc Then
-                        If row >= dotGrid.Rows Then
-                            backgroundListDownloader.ReportProgress(row + 50, True)
-                            Do While dotGrid.Rows < (row + 50)
-                                Threading.Thread.Sleep(100)
-                            Loop
+        Try
+            Do While Not reportFile.EndOfStream
+                values = reportFile.ReadLine.Split(","c)
+                Dim foundMatch As Boolean = False
+                For Each f As FileInfo In localFiles
+                    If values(0) = f.Name Then 'match found
+                        If CDate(values(1)) > f.LastWriteTimeUtc Then
+                            If row >= GetGridRows() Then
+                                backgroundListDownloader.ReportProgress(row + 50, True)
+                                Do While GetGridRows() < (row + 50)
+                                    Threading.Thread.Sleep(100)
+                                Loop
+                            End If
+                            SetGridText(row, 0, values(0))
+                            SetGridText(row, 1, values(1))
+                            SetGridText(row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Queued"))
+                            row += 1
                         End If
-                        ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 0, values(0))
-                        ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 1, values(1))
-                        ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Queued"))
-                        row += 1
+                        foundMatch = True
+                        Exit For
                     End If
-                    foundMatch = True
-                    Exit For
-                End If
-            Next
+                Next
 
-            If Not foundMatch Then
-                If row >= dotGrid.Rows Then
-                    backgroundListDownloader.ReportProgress(row + 50, True)
-                    Do While dotGrid.Rows < (row + 50)
-                        Threading.Thread.Sleep(100)
-                    Loop
+                If Not foundMatch Then
+                    If row >= GetGridRows() Then
+                        backgroundListDownloader.ReportProgress(row + 50, True)
+                        Do While GetGridRows() < (row + 50)
+                            Threading.Thread.Sleep(100)
+                        Loop
+                    End If
+                    SetGridText(row, 0, values(0))
+                    SetGridText(row, 1, values(1))
+                    SetGridText(row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Queued"))
+                    row += 1
                 End If
-                ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 0, values(0))
-                ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 1, values(1))
-                ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Queued"))
-                row += 1
-            End If
-        Loop
-
-        reportFile.Close()
+            Loop
+        Finally
+            reportFile.Close()
+        End Try
         IO.File.Delete(filePath)
 
         backgroundListDownloader.ReportProgress(row)
@@ -126,12 +128,12 @@ Public Class frmDOTUpdates
         Dim urlPath As String
         Dim attempt As Integer = 0
         Dim cancelSetting As Boolean
-        For row As Integer = 1 To dotGrid.Rows - 1
-            ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Downloading..."))
-            filePath = (Application.StartupPath & "\DotReports\") & dotGrid.TextMatrix(row, 0)
-            urlPath = downloadLocation & dotGrid.TextMatrix(row, 0)
+        For row As Integer = 1 To GetGridRows() - 1
+            SetGridText(row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Downloading..."))
+            filePath = (Application.StartupPath & "\DotReports\") & GetGridText(row, 0)
+            urlPath = downloadLocation & GetGridText(row, 0)
             If Not IsInsideFolder(Application.StartupPath & "\DotReports\", filePath) Then
-                ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Download Failed!"))
+                SetGridText(row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Download Failed!"))
                 cancelSetting = True
                 Continue For
             End If
@@ -139,14 +141,14 @@ Public Class frmDOTUpdates
             attempt = 0
             Do While Not tryDownloadFile(urlPath, filePath)
                 If attempt = 5 Then
-                    ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Download Failed!"))
+                    SetGridText(row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Download Failed!"))
                     cancelSetting = True
                     Exit Do
                 End If
                 attempt += 1
             Loop
-            If Not dotGrid.TextMatrix(row, 2) = ElriDor.TranslationHelper.TranslateIfNecessary("Download Failed!") Then
-                ExtensionMethods.set_TextMatrixFixed(dotGrid, row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Download Complete"))
+            If Not GetGridText(row, 2) = ElriDor.TranslationHelper.TranslateIfNecessary("Download Failed!") Then
+                SetGridText(row, 2, ElriDor.TranslationHelper.TranslateIfNecessary("Download Complete"))
             End If
         Next
 
@@ -173,6 +175,24 @@ Public Class frmDOTUpdates
         Catch ex As Exception
             Return False
         End Try
+    End Function
+
+    Private Sub SetGridText(row As Integer, col As Integer, value As String)
+        If Me.InvokeRequired AndAlso Me.IsHandleCreated Then
+            Me.Invoke(New Action(Of Integer, Integer, String)(AddressOf SetGridText), row, col, value)
+        Else
+            ExtensionMethods.set_TextMatrixFixed(dotGrid, row, col, value)
+        End If
+    End Sub
+
+    Private Function GetGridText(row As Integer, col As Integer) As String
+        If Me.InvokeRequired AndAlso Me.IsHandleCreated Then Return CStr(Me.Invoke(New Func(Of Integer, Integer, String)(AddressOf GetGridText), row, col))
+        Return CStr(dotGrid.TextMatrix(row, col))
+    End Function
+
+    Private Function GetGridRows() As Integer
+        If Me.InvokeRequired AndAlso Me.IsHandleCreated Then Return CInt(Me.Invoke(New Func(Of Integer)(AddressOf GetGridRows)))
+        Return dotGrid.Rows
     End Function
 
     Private Sub CloseFormTry()
