@@ -327,6 +327,9 @@ Error_Renamed:
 			If mADOrs Is Nothing Then
 				mADOrs = New ADODB.Recordset
 			End If
+			If mADOrs.State <> ADODB.ObjectStateEnum.adStateClosed Then
+				mADOrs.Close()
+			End If
 			mADOrs.Open("Select ID, Fullname, Password, Remember FROM [Group_] order by FullName", UpgradeSupport.ElriDorclsGlobal_definst.ADOGlobalConn, ADODB.CursorTypeEnum.adOpenForwardOnly, ADODB.LockTypeEnum.adLockUnspecified, CInt(ADODB.CommandTypeEnum.adCmdText))
 			
 			.set_TextMatrixFixed(0, 1, ElriDor.TranslationHelper.TranslateIfNecessary("Group"))
