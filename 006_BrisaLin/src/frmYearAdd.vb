@@ -121,6 +121,7 @@ L1:
             liPrev = ADOARs.Fields("DynamicFieldID").Value
             ADOARs.MoveNext()
         End While
+        ADOARs.Close()
     End Sub
 	
 	Private Sub frmYearAdd_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
