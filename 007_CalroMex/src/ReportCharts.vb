@@ -235,12 +235,12 @@ Public Class ReportCharts
                     New Unit(New Unit(HeaderHeight, UnitTypeEnum.Twip).ConvertUnit(UnitTypeEnum.Document) - 100, UnitTypeEnum.Document), _
                     New LineDef(CType("1pt", Unit), Color.Black, Drawing2D.DashStyle.Dash))
                 area.Children.Add(borderRect3)
-                borderRect3 = New RenderRectangle(layout.PageSettings.LeftMargin, New Unit(100, UnitTypeEnum.Document), _
+                borderRect3 = New RenderRectangle(layout.PageSettings.LeftMargin, New Unit(layout.PageSettings.TopMargin.ConvertUnit(UnitTypeEnum.Document) + New Unit(HeaderHeight, UnitTypeEnum.Twip).ConvertUnit(UnitTypeEnum.Document), UnitTypeEnum.Document), _
                     New Unit(layout.PageSettings.Width.ConvertUnit(UnitTypeEnum.Document) - layout.PageSettings.LeftMargin.ConvertUnit(UnitTypeEnum.Document) - layout.PageSettings.RightMargin.ConvertUnit(UnitTypeEnum.Document), UnitTypeEnum.Document), _
                     New Unit(layout.PageSettings.Height.ConvertUnit(UnitTypeEnum.Document) - layout.PageSettings.TopMargin.ConvertUnit(UnitTypeEnum.Document) - layout.PageSettings.BottomMargin.ConvertUnit(UnitTypeEnum.Document) - New Unit(HeaderHeight, UnitTypeEnum.Twip).ConvertUnit(UnitTypeEnum.Document) - New Unit(FooterHeight, UnitTypeEnum.Twip).ConvertUnit(UnitTypeEnum.Document), UnitTypeEnum.Document), _
                     New LineDef(CType("1pt", Unit), Color.Black, Drawing2D.DashStyle.Dash))
                 area.Children.Add(borderRect3)
-                borderRect3 = New RenderRectangle(layout.PageSettings.LeftMargin, New Unit(100, UnitTypeEnum.Document), _
+                borderRect3 = New RenderRectangle(layout.PageSettings.LeftMargin, New Unit(layout.PageSettings.Height.ConvertUnit(UnitTypeEnum.Document) - layout.PageSettings.BottomMargin.ConvertUnit(UnitTypeEnum.Document) - New Unit(FooterHeight, UnitTypeEnum.Twip).ConvertUnit(UnitTypeEnum.Document) + 100, UnitTypeEnum.Document), _
                     New Unit(layout.PageSettings.Width.ConvertUnit(UnitTypeEnum.Document) - layout.PageSettings.LeftMargin.ConvertUnit(UnitTypeEnum.Document) - layout.PageSettings.RightMargin.ConvertUnit(UnitTypeEnum.Document), UnitTypeEnum.Document), _
                     New Unit(New Unit(FooterHeight, UnitTypeEnum.Twip).ConvertUnit(UnitTypeEnum.Document) - 100, UnitTypeEnum.Document), _
                     New LineDef(CType("1pt", Unit), Color.Black, Drawing2D.DashStyle.Dash))
