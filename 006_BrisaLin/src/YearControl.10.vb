@@ -114,7 +114,7 @@ Partial Public Class YearControl
 		ElriDorclsGlobal_definst.ADOGlobalConn.CommitTrans()
 		' The recordset is closed and reopened only after the commit.
 		mADOrs.Close()
-		mADOrs.Open(Me(mlYearID), ElriDorclsGlobal_definst.ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdTableDirect)
+		mADOrs.Open(Me(mlYearID), ElriDorclsGlobal_definst.ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdText)
 		
 		Exit Function
 		

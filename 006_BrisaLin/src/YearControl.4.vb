@@ -481,7 +481,7 @@ ErrRoutine:
 						' ID, so the field values below go onto a freshly read record.
 						mADOrs.UpdateBatch() 'to fire the validation events
 						mADOrs.Close()
-						mADOrs.Open(YearSQL(mlYearID), ElriDorclsGlobal_definst.ADOGlobalConn, adodb.CursorTypeEnum.adOpenKeyset, adodb.LockTypeEnum.adLockBatchOptimistic, adodb.CommandTypeEnum.adCmdTableDirect)
+						mADOrs.Open(YearSQL(mlYearID), ElriDorclsGlobal_definst.ADOGlobalConn, adodb.CursorTypeEnum.adOpenKeyset, adodb.LockTypeEnum.adLockBatchOptimistic, adodb.CommandTypeEnum.adCmdText)
 					End If
 					.Fields("Modified").Value = ElriDorclsGlobal_definst.GetServerTime
 					' Appending vbNullString turns the text into a String value, never Nothing.

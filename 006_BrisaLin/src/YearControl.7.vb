@@ -430,9 +430,9 @@ ErrHandler:
         strSQL = YearSQL(mlYearID)
         With mADOrs
             .Close()
-            ' adCmdTableDirect makes ADO treat the text from Item as a table name. With batch
-            ' optimistic locking, edits stay local until UpdateBatch.
-            .Open(strSQL, ElriDorclsGlobal_definst.ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdTableDirect)
+            ' adCmdText runs the text from Item as SQL. With batch optimistic locking, edits stay
+            ' local until UpdateBatch.
+            .Open(strSQL, ElriDorclsGlobal_definst.ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdText)
             ' The name is cut to MAX_TEXT_FIELD_LENGTH characters before trimming, so the stored
             ' name can be shorter than 50. For example, "Rollover of " is 12 characters, so a
             ' 45-character year name gives 57 characters and only the first 50 are kept.
