@@ -236,6 +236,7 @@ ErrLabl:
         Dim frm As New CalroMex.FrmPrint
         frm.ReportToPreview = Rpt
 		frm.ShowDialog()
+		frm.Dispose()
 		Rpt = Nothing
         X = Nothing
 Cleanup:
@@ -452,6 +453,7 @@ ErrLabl:
                             comboMap.Add(oCmd.Fields("Description").Value, CInt(oCmd.Fields("Id").Value))
                             oCmd.MoveNext()
                         Loop
+                        oCmd.Close()
                         oCmd = Nothing
                     End If
                     VsFlexStockRec.ComboList = msCombolist
@@ -2325,6 +2327,7 @@ ErrLabl:
                     Next
                 End If
                 mbInCombo = True
+                oCmd.Close()
                 oCmd = Nothing
             End If
 
