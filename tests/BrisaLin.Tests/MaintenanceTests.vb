@@ -376,6 +376,9 @@ Public Class MaintenanceTests
         TestProgram.OnUi(Sub()
                              Dim settings As ElriDor.ClsSettings = UpgradeSupport.ElriDorclsGlobal_definst.Settings
                              Dim bCompress As Boolean = settings.CompressDB
+                             Dim iYearStart As Integer = settings.YearStart
+                             settings.YearStart = 7
+                             settings.Save()
                              Dim opts As New FrmOptions
                              opts.Show()
                              Assert.Equal(bCompress, opts.chkCompress.Checked)
@@ -388,12 +391,14 @@ Public Class MaintenanceTests
                              saved.Load()
                              Assert.Equal(Not bCompress, saved.CompressDB)
                              Assert.Equal(255, saved.FinancialOnlyColour)
+                             Assert.Equal(7, saved.YearStart)
                              Dim opts2 As New FrmOptions
                              opts2.Show()
                              Assert.Equal(Not bCompress, opts2.chkCompress.Checked)
                              opts2.cmdCancel.PerformClick()
                              Assert.Equal(1, Application.OpenForms.Cast(Of Form)().Count(Function(f) f.Name = "FrmMainMenu"))
                              settings.CompressDB = bCompress
+                             settings.YearStart = iYearStart
                              settings.Save()
                          End Sub)
     End Sub

@@ -17,6 +17,7 @@ Public Class YearTests
     Public Sub NewYear_IsSavedAndReadBack()
         AddDairyYear()
         Dim iFarm As Integer = CInt(Conn().Execute("SELECT MAX(ID) FROM Farm").Fields(0).Value)
+        Conn().Execute("UPDATE Farm SET AreaSheep = 10, AreaOther2 = 5, AreaCrop = 3, AreaTotal = 18 WHERE ID = " & iFarm)
 
         Dim frmAdd As New FrmYearAdd
         frmAdd.Mode = ElriDor.ClsGlobal.EmEditMode.emNew
@@ -41,6 +42,8 @@ Public Class YearTests
         ' A new year's defaults (CalculationID 10) and the start of its financial year (July).
         Assert.Equal("1", StoredValue(iYear, 22))
         Assert.Equal("7", StoredValue(iYear, 11187))
+        ' The effective area beside dairy counts sheep, beef and both other areas and crop.
+        Assert.Equal("18", StoredValue(iYear, 326))
 
         ' FrmYears' Open: the year's record loaded into a year header.
         Dim frmEdit As New FrmYearAdd
