@@ -430,9 +430,9 @@ ErrHandler:
         strSQL = YearSQL(mlYearID)
         With mADOrs
             .Close()
-            ' adCmdTableDirect makes ADO treat the text from Item as a table name. With batch
-            ' optimistic locking, edits stay local until UpdateBatch.
-            .Open(strSQL, ElriDorclsGlobal_definst.ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdTableDirect)
+            ' adCmdText runs the text from Item as SQL. With batch optimistic locking, edits stay
+            ' local until UpdateBatch.
+            .Open(strSQL, ElriDorclsGlobal_definst.ADOGlobalConn, CursorTypeEnum.adOpenKeyset, LockTypeEnum.adLockBatchOptimistic, CommandTypeEnum.adCmdText)
             ' The name is cut to MAX_TEXT_FIELD_LENGTH characters before trimming, so the stored
             ' name can be shorter than 50. For example, "Rollover of " is 12 characters, so a
             ' 45-character year name gives 57 characters and only the first 50 are kept.
@@ -460,7 +460,9 @@ ErrHandler:
         ElriDorclsGlobal_definst.ADOGlobalConn.RollbackTrans()
         Cursor.Current = Cursors.Default
         ClsGlobal.RecordError(Err.Description & vbNewLine & "Source: DoRollover " & Err.Source, MsgBoxStyle.Critical)
+        If Not oRs Is Nothing AndAlso oRs.State <> 0 Then oRs.Close()
 
+        Exit Function
         Resume Next
     End Function
 
