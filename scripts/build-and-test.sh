@@ -7,7 +7,7 @@ runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 export MONO_IOMAP=all
 export PROGRAMDATA="${PROGRAMDATA:-$(mktemp -d)}"
 # The program reads its data folder as soon as its global object is made: give it one.
-sh 006_BrisaLin/Database/make-data.sh "$PROGRAMDATA"
+sh BrisaLin/Database/make-data.sh "$PROGRAMDATA"
 out=$(mktemp -d)
 status=0
 # Each test class runs in a process of its own (the program keeps one global object and its open

@@ -6,17 +6,17 @@
 # Usage: scripts/start.sh [program arguments]
 set -euo pipefail
 cd "$(dirname "$0")/.."
-dotnet build 006_BrisaLin/src/BrisaLin.vbproj -nologo -v q -clp:ErrorsOnly
-dotnet build 002_ElvaNo/src/ElvaNo.vbproj -nologo -v q -clp:ErrorsOnly
+dotnet build BrisaLin/src/BrisaLin.vbproj -nologo -v q -clp:ErrorsOnly
+dotnet build ElvaNo/src/ElvaNo.vbproj -nologo -v q -clp:ErrorsOnly
 export PROGRAMDATA="${BRISALIN_DATA:-$HOME/.brisalin}"
 export FARMSYNC_DATA="$PROGRAMDATA/FarmSync"
 export MONO_IOMAP=all
 # cmd.exe and msiexec, started by the updater, are the stand-ins of stubs/HostPrograms.
 export PATH="$PWD/stubs/HostPrograms:$PATH"
 export TEMP="${TEMP:-/tmp}"
-sh 006_BrisaLin/Database/make-data.sh "$PROGRAMDATA"
+sh BrisaLin/Database/make-data.sh "$PROGRAMDATA"
 sh stubs/FarmSync/make-server.sh "$FARMSYNC_DATA"
-cd 006_BrisaLin/src/bin/Debug/net48
+cd BrisaLin/src/bin/Debug/net48
 if [ -n "${DISPLAY:-}" ]; then
   exec mono BrisaLin.exe "$@"
 else

@@ -9,11 +9,11 @@ set -euo pipefail
 here="$(cd "$(dirname "$0")" && pwd)"
 repo="$(cd "$here/../.." && pwd)"
 port="${1:-8431}"
-elvano="$repo/002_ElvaNo/src/bin/Debug/net48"
-brisalin="$repo/006_BrisaLin/src/bin/Debug/net48"
+elvano="$repo/ElvaNo/src/bin/Debug/net48"
+brisalin="$repo/BrisaLin/src/bin/Debug/net48"
 update="$here/built/www.vendor.example/file/application/update"
-[ -f "$brisalin/BrisaLin.exe" ] || dotnet build "$repo/006_BrisaLin/src/BrisaLin.vbproj" -nologo -v q -clp:ErrorsOnly
-[ -f "$elvano/ElvaNo.exe" ] || dotnet build "$repo/002_ElvaNo/src/ElvaNo.vbproj" -nologo -v q -clp:ErrorsOnly
+[ -f "$brisalin/BrisaLin.exe" ] || dotnet build "$repo/BrisaLin/src/BrisaLin.vbproj" -nologo -v q -clp:ErrorsOnly
+[ -f "$elvano/ElvaNo.exe" ] || dotnet build "$repo/ElvaNo/src/ElvaNo.vbproj" -nologo -v q -clp:ErrorsOnly
 mkdir -p "$update"
 python3 - "$elvano" "$brisalin" "$update" <<'PY'
 import os, sys, zipfile

@@ -1,6 +1,6 @@
 -- Stands in for the synchronisation server's database (Settings.Server, "FarmSync.Example"), which
 -- cannot be had. The ADODB replacement opens $FARMSYNC_DATA/<server>.mdb when a connection names the
--- server. That database is 006_BrisaLin/Database/Schema.sql + Queries.sql + StaticData.sql (the
+-- server. That database is BrisaLin/Database/Schema.sql + Queries.sql + StaticData.sql (the
 -- same tables, saved queries and static data the program's own database holds: the server keeps
 -- the farmers/clients, farms, groups and years in the same tables) + this file, built by
 -- make-server.sh.

@@ -1,6 +1,6 @@
 #!/bin/sh
 # Makes the synchronisation server replacement's database: <folder>/FarmSync.Example.mdb (a SQLite
-# file) from 006_BrisaLin/Database/{Schema,Queries,StaticData}.sql and Server.sql, when absent.
+# file) from BrisaLin/Database/{Schema,Queries,StaticData}.sql and Server.sql, when absent.
 # Point FARMSYNC_DATA at <folder> for the ADODB replacement to find it.
 # Usage: make-server.sh <folder>      (needs the sqlite3 command-line tool)
 set -e
@@ -9,7 +9,7 @@ if [ $# -ne 1 ]; then
     exit 2
 fi
 here=$(cd "$(dirname "$0")" && pwd)
-sql="$here/../../006_BrisaLin/Database"
+sql="$here/../../BrisaLin/Database"
 mkdir -p "$1"
 db="$1/FarmSync.Example.mdb"
 if [ ! -f "$db" ]; then

@@ -3,7 +3,7 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' A data folder made by 006_BrisaLin/Database/make-data.sh (as the start command makes it), with
+''' A data folder made by BrisaLin/Database/make-data.sh (as the start command makes it), with
 ''' PROGRAMDATA pointing at it, and the program's global connection opened on a fresh copy of its
 ''' database.
 ''' </summary>
@@ -11,10 +11,10 @@ Friend Module DatabaseFixture
 
     Private msProgramData As String
 
-    ''' <summary>The repository root: the first parent folder holding 006_BrisaLin/Database.</summary>
+    ''' <summary>The repository root: the first parent folder holding BrisaLin/Database.</summary>
     Friend Function RepoRoot() As String
         Dim dir As New DirectoryInfo(Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly().CodeBase).LocalPath))
-        Do While dir IsNot Nothing AndAlso Not File.Exists(Path.Combine(dir.FullName, "006_BrisaLin", "Database", "make-data.sh"))
+        Do While dir IsNot Nothing AndAlso Not File.Exists(Path.Combine(dir.FullName, "BrisaLin", "Database", "make-data.sh"))
             dir = dir.Parent
         Loop
         Return dir.FullName
@@ -23,7 +23,7 @@ Friend Module DatabaseFixture
     ''' <summary>Runs make-data.sh on a new folder and returns the folder.</summary>
     Friend Function MakeDataFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "BrisaLinDbTests" & Guid.NewGuid().ToString("N"))
-        Dim info As New ProcessStartInfo("sh", """" & Path.Combine(RepoRoot(), "006_BrisaLin", "Database", "make-data.sh") & """ """ & folder & """")
+        Dim info As New ProcessStartInfo("sh", """" & Path.Combine(RepoRoot(), "BrisaLin", "Database", "make-data.sh") & """ """ & folder & """")
         info.UseShellExecute = False
         info.RedirectStandardError = True
         Using p As Process = Process.Start(info)

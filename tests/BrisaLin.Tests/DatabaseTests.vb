@@ -1,5 +1,5 @@
 ''' <summary>
-''' The database made from 006_BrisaLin/Database (Schema.sql, Queries.sql, StaticData.sql) through
+''' The database made from BrisaLin/Database (Schema.sql, Queries.sql, StaticData.sql) through
 ''' the program's own code: the start's version check and static data load, and one saved query of
 ''' each job family as its caller runs it.
 ''' </summary>

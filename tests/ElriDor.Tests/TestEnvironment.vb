@@ -65,15 +65,15 @@ Friend Module TestEnvironment
     End Sub
 
     ''' <summary>
-    ''' The text of one of the program's database SQL files (006_BrisaLin/Database), found by
+    ''' The text of one of the program's database SQL files (BrisaLin/Database), found by
     ''' walking up from the test assembly to the repository.
     ''' </summary>
     Friend Function DatabaseSql(ByVal sFile As String) As String
         Dim dir As DirectoryInfo = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not File.Exists(Path.Combine(dir.FullName, "006_BrisaLin", "Database", sFile))
+        While Not File.Exists(Path.Combine(dir.FullName, "BrisaLin", "Database", sFile))
             dir = dir.Parent
         End While
-        Return File.ReadAllText(Path.Combine(dir.FullName, "006_BrisaLin", "Database", sFile))
+        Return File.ReadAllText(Path.Combine(dir.FullName, "BrisaLin", "Database", sFile))
     End Function
 
     ''' <summary>

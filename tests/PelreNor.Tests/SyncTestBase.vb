@@ -38,7 +38,7 @@ Public MustInherit Class SyncTestBase
 
         LocalFile = Path.Combine(folder, "BrisaLin.mdb")
         ServerFile = Path.Combine(ServerFolder, "FarmSync.Example.mdb")
-        Exec(LocalFile, DatabaseSql("006_BrisaLin", "Database", "Schema.sql") & DatabaseSql("006_BrisaLin", "Database", "Queries.sql") & DatabaseSql("006_BrisaLin", "Database", "StaticData.sql"))
+        Exec(LocalFile, DatabaseSql("BrisaLin", "Database", "Schema.sql") & DatabaseSql("BrisaLin", "Database", "Queries.sql") & DatabaseSql("BrisaLin", "Database", "StaticData.sql"))
         File.Copy(LocalFile, ServerFile)
         Exec(ServerFile, DatabaseSql("stubs", "FarmSync", "Server.sql"))
 
