@@ -460,7 +460,7 @@ ErrHandler:
         ElriDorclsGlobal_definst.ADOGlobalConn.RollbackTrans()
         Cursor.Current = Cursors.Default
         ClsGlobal.RecordError(Err.Description & vbNewLine & "Source: DoRollover " & Err.Source, MsgBoxStyle.Critical)
-        If Not oRs Is Nothing AndAlso oRs.State <> 0 Then oRs.Close()
+        If Not oRs Is Nothing AndAlso oRs.State <> ADODB.ObjectStateEnum.adStateClosed Then oRs.Close()
 
         Exit Function
         Resume Next

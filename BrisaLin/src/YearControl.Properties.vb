@@ -82,7 +82,7 @@ ErrExit:
 LocalError:
         Cursor.Current = Cursors.Default
         RecordError(Err.Description & vbCrLf & "Source: GetFarmDetails " & Err.Source, vbCritical)
-        If Not trs Is Nothing AndAlso trs.State <> 0 Then trs.Close()
+        If Not trs Is Nothing AndAlso trs.State <> ADODB.ObjectStateEnum.adStateClosed Then trs.Close()
         Resume ErrExit
         Resume Next
     End Sub
@@ -144,7 +144,7 @@ ErrExit:
 ErrHandler:
         Cursor.Current = Cursors.Default
         RecordError(Err.Description & vbCrLf & "Source: LoadOpportunityCostGroupTax" & Err.Source, vbCritical)
-        If Not ors Is Nothing AndAlso ors.State <> 0 Then ors.Close()
+        If Not ors Is Nothing AndAlso ors.State <> ADODB.ObjectStateEnum.adStateClosed Then ors.Close()
         Resume ErrExit
     End Sub
 
