@@ -376,7 +376,7 @@ ErrHandler:
             Exit Sub
         End If
         Dim lVal As Double
-        Dim strShortMonth As Boolean
+        Dim bIsPercentage As Boolean
         Dim strCalculation As String
         Dim driver As String
         Dim newType As BasDynamicField.EmCalculationType ' New type of calculation, corresponding to new formula.
@@ -384,7 +384,7 @@ ErrHandler:
 
 
         Content = ""
-        strShortMonth = False
+        bIsPercentage = False
         strCalculation = ""
         driver = ""
 
@@ -501,8 +501,8 @@ ErrHandler:
 
         ' A format name in column 2 starting with "Per" marks a percentage row. An entry of 15
         ' becomes 0.15 before it is formatted and saved.
-        strShortMonth = (VSFlexGrid1.TextMatrix(eventArgs.Row, 2).Substring(0, Math.Min(VSFlexGrid1.TextMatrix(eventArgs.Row, 2).Length(), 3)) = "Per")
-        If strShortMonth Then
+        bIsPercentage = (VSFlexGrid1.TextMatrix(eventArgs.Row, 2).Substring(0, Math.Min(VSFlexGrid1.TextMatrix(eventArgs.Row, 2).Length(), 3)) = "Per")
+        If bIsPercentage Then
             lVal = lVal / 100
             'truncate long percentages
             ExtensionMethods.set_TextMatrixFixed(VSFlexGrid1, eventArgs.Row, eventArgs.Col, ElriDorclsGlobal_definst.GetFormattedData(lVal, VSFlexGrid1.TextMatrix(eventArgs.Row, 2)))
@@ -513,7 +513,7 @@ ErrHandler:
         ' In yearly mode the calculation string comes from column 9 and the type is always
         ' standard.
         If mbMonthly Then
-            CashflowGridEdit(eventArgs.Row, eventArgs.Col, objCalc, strShortMonth, lVal, strCalculation, driver, newType)
+            CashflowGridEdit(eventArgs.Row, eventArgs.Col, objCalc, bIsPercentage, lVal, strCalculation, driver, newType)
         Else
             If Not bPercent Then
                 BasDynamicField.GetCalculationStrs(VSFlexGrid1.TextMatrix(eventArgs.Row, 9), strCalculation)
