@@ -83,6 +83,25 @@ Public Class YearTests
         Assert.Equal("2025", StoredValue(iOld, 309))
     End Sub
 
+    <Fact>
+    Public Sub AreaDetails_CombinedSheepBeefUnticked_OpensTheSheepAndBeefAreasAgain()
+        ' YearControl's View Area Details on an editable year with sheep and beef; its warnings answered OK.
+        Dim messages As New List(Of String)
+        Using AnswerMessageBoxes(messages, Function(caption) DialogResult.OK)
+            Dim frm As New FrmYearAreaDetail
+            frm.HasSheepArea = True
+            frm.HasBeef_Area = True
+            frm.Editable = True
+            frm.Show()
+            frm.ChkFarmType(14).CheckState = CheckState.Checked
+            Assert.False(frm.TxtField(4).Enabled)
+            frm.ChkFarmType(14).CheckState = CheckState.Unchecked
+            Assert.True(frm.TxtField(4).Enabled)
+            Assert.True(frm.TxtField(6).Enabled)
+            frm.Close()
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseDatabase()
     End Sub
