@@ -187,7 +187,7 @@ Public Class frmDOTUpdates
 
     Private Function GetGridText(row As Integer, col As Integer) As String
         If Me.InvokeRequired AndAlso Me.IsHandleCreated Then Return CStr(Me.Invoke(New Func(Of Integer, Integer, String)(AddressOf GetGridText), row, col))
-        Return CStr(dotGrid.TextMatrix(row, col))
+        Return dotGrid.TextMatrix(row, col)
     End Function
 
     Private Function GetGridRows() As Integer
