@@ -334,8 +334,6 @@ ErrHandler:
             End If
         End If
 
-
-
 ExitHandler:
         settingSubCaptions = False
         r = Nothing

@@ -463,7 +463,6 @@ ErrHandler:
         If Not oRs Is Nothing AndAlso oRs.State <> ADODB.ObjectStateEnum.adStateClosed Then oRs.Close()
 
         Exit Function
-        Resume Next
     End Function
 
 End Class
