@@ -596,6 +596,7 @@ PROC_ERR:
                         MessageBox.Show(String.Format(TranslateIfNecessaryFallback("BrisaLin can't open database [{0}] while another user has it open."), SDatabaseName), Application.ProductName, MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                         Environment.Exit(0)
                     End If
+                    On Error GoTo PROC_ERR
                 End If
             End If
             frmM.SbStatusBar.Items(0).Text = TranslateIfNecessaryFallback("Connecting to Access database...")
@@ -686,7 +687,7 @@ PROC_ERR:
             With catalog.Tables("DynamicField")
 
                 Dim ascolexist As Boolean = False
-                For cIndex = 1 To .Columns.Count - 1
+                For cIndex = 0 To .Columns.Count - 1
 
                     If .Columns.Item(cIndex).Name = "AreaScalar" Then
                         ascolexist = True

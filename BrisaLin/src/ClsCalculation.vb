@@ -324,8 +324,10 @@ ErrorRoutine:
                             'Clear its Recalculate flag
                             BasDynamicField.xDynoFields(lindex).Recalculate(.CalcType) = False
 
-                            moveToNextCalculation(lcalc, ltotalcalculations, _
-                                    lnumreorders, TranslationHelper.TranslateIfNecessary("Pass 3 of 3: Calculating..."))
+                            ' lcalc stays: the dependencies reOrderList moved in front now sit at
+                            ' lcalc and are met next; once they are done this item, now cleared, is
+                            ' passed over.
+                            lnumreorders = 0
 
                         End If
                     End If
@@ -1492,10 +1494,10 @@ ErrorRoutine:
             returnmonths = FinalReturnMonth
 
             For lmonthnum = 1 To 12
-                ' A nonzero value in returnmonths at index lmonthnum closes a tax period at
-                ' financial month lmonthnum. When imonth is 13, month 12 always closes the last
-                ' period, so anything left over is still counted.
-                If returnmonths(lmonthnum) Or (lmonthnum = 12 And imonth = 13) Then
+                ' A nonzero value in returnmonths at index lmonthnum - 1 closes a tax period at
+                ' financial month lmonthnum, as numarray is read. When imonth is 13, month 12 always
+                ' closes the last period, so anything left over is still counted.
+                If returnmonths(lmonthnum - 1) Or (lmonthnum = 12 And imonth = 13) Then
                     'add up tax to this point
                     linitialmonth = lmonthnum
                     ltotal = 0

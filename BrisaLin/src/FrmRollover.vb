@@ -40,7 +40,7 @@ Friend Class FrmRollover
     Private mlNewYearID As Integer
     Private msLocaleID As String = ""
 
-    Private mbCancelled As Boolean
+    Private mbCancelled As Boolean = True
 
     Private mbAreaChanged As Boolean
 
@@ -932,7 +932,7 @@ PROC_ERR:
     End Property
 
     ''' <summary>
-    ''' True only after Cancel. The OK path clears it.
+    ''' True until OK clears it, so Cancel and the close box both leave it True.
     ''' </summary>
     Public ReadOnly Property Cancelled() As Boolean
         Get

@@ -1790,7 +1790,7 @@ ErrLabl:
             ' The reproduction sheet uses fixed row indexes, with spacers making them even, so its
             ' row layout must not change.
             Select Case row
-                Case 4, 6, 16
+                Case 2, 4, 6, 16
 
                     ' When row 10 is hidden, its count is left out of the base for row 12.
                     If .RowHidden(10) Then

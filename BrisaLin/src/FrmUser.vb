@@ -635,7 +635,7 @@ ErrorHandler:
 		Me.Id = lid
 		
 		With mADOrs
-			.Open("Select * From User_", ElriDorclsGlobal_definst.ADOGlobalConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic, ADODB.CommandTypeEnum.adCmdTableDirect)
+			.Open("Select * From User_", ElriDorclsGlobal_definst.ADOGlobalConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic, ADODB.CommandTypeEnum.adCmdText)
 			
 			If Mode = ClsGlobal.emEditMode.emNew Then
 				CmdChangePassword.Enabled = False

@@ -367,13 +367,14 @@ err_applySettings:
             If ucYearControl.HasChanged = True Then
                 If MessageBox.Show(TranslationHelper.TranslateIfNecessary("Close This Document without saving?"), System.Windows.Forms.Application.ProductName, MessageBoxButtons.YesNo,
                                MessageBoxIcon.None, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.No Then
+                    mbInCancel_Click = False : isClosing = False
                     Exit Sub
                 End If
             End If
         End If
 
-        ' Run from frmYear_Closed (the close box) the form is already closing: closing it again
-        ' from inside its Closed event would dispose it under the closing code.
+        ' Run from frmYear_FormClosing (the close box) the form is already closing: closing it
+        ' again from inside its closing events would dispose it under the closing code.
         If Not isClosing Then Me.Close()
 
 Exit_Renamed:
@@ -393,8 +394,17 @@ Err_Renamed:
         Dim cmdTmp As New ADODB.Command
         Dim rsTmp As ADODB.Recordset
 
-        ' isClosing is set before the duplicate cleanup and stays True from here on.
+        ' isClosing is set before the duplicate cleanup and stays True from here on, unless the
+        ' unsaved-changes prompt keeps the form open.
         isClosing = True
+        ' CmdCancel_Click sets mbInCancel_Click before calling Me.Close, and this event fires
+        ' during that Close. The flag stops the cancel logic from running a second time. Closing
+        ' by any other route, such as the window's close box, runs it here, while the close can
+        ' still be cancelled: No to its prompt clears isClosing and keeps the form open.
+        If Not mbInCancel_Click Then
+            Call CmdCancel_Click(cmdCancel, New System.EventArgs())
+            If Not isClosing Then eventArgs.Cancel = True : Exit Sub
+        End If
         'UPGRADE_WARNING: Couldn't resolve default property of object cmdTmp.ActiveConnection. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
         cmdTmp.ActiveConnection = UpgradeSupport.ElriDorclsGlobal_definst.ADOGlobalConn
         'UPGRADE_WARNING: Couldn't resolve default property of object cmdTmp.CommandText. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
@@ -406,11 +416,11 @@ Err_Renamed:
         Do While Not rsTmp.EOF
             ' Each DynamicFieldID is deleted once, on the first of its rows. Skipping repeats only
             ' works when rows with the same ID come one after another. The delete removes every
-            ' DynamicFieldyear row for this year and field, so later rows with the same ID need no
-            ' further pass.
+            ' DynamicFieldyear row for this year and field but the first (lowest ID), so later rows
+            ' with the same ID need no further pass.
             If iLastDFID <> rsTmp.Fields("DynamicFieldID").Value Then
                 'UPGRADE_WARNING: Couldn't resolve default property of object rsTmp.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                UpgradeSupport.ElriDorclsGlobal_definst.ADOGlobalConn.Execute("Delete * from DynamicFieldyear where YearId = " & mlYearID & " AND DynamicFieldID = " & CInt(rsTmp.Fields("DynamicFieldID").Value))
+                UpgradeSupport.ElriDorclsGlobal_definst.ADOGlobalConn.Execute("Delete * from DynamicFieldyear where YearId = " & mlYearID & " AND DynamicFieldID = " & CInt(rsTmp.Fields("DynamicFieldID").Value) & " AND ID > (Select Min(ID) From DynamicFieldyear Where YearId = " & mlYearID & " AND DynamicFieldID = " & CInt(rsTmp.Fields("DynamicFieldID").Value) & ")")
             End If
             'UPGRADE_WARNING: Couldn't resolve default property of object rsTmp.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             iLastDFID = rsTmp.Fields("DynamicFieldID").Value
@@ -427,13 +437,6 @@ Err_Renamed:
         FrmMain.MnuFileUserPassword.Enabled = True
         FrmMain.MnuGenerateImport.Enabled = True
         FrmMain.MnuImport.Enabled = True
-
-        ' CmdCancel_Click sets mbInCancel_Click before calling Me.Close, and this event fires
-        ' during that Close. The flag stops the cancel logic from running a second time. Closing
-        ' by any other route, such as the window's close box, runs it here instead.
-        If Not mbInCancel_Click Then
-            Call CmdCancel_Click(cmdCancel, New System.EventArgs())
-        End If
 
         Call SaveFormSettings(My.Application.Info.Title, Me)
         Dim iIdx As Integer

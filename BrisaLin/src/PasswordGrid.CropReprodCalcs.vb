@@ -183,7 +183,7 @@ ErrHand:
             Select Case row
                 ' Edits in these rows recompute the reproduction figures. Any other row recomputes
                 ' the deaths figures instead.
-                Case lLambingsOut, lAfterAndBeforeLambingsIn, lLessDeadsBirths
+                Case lBeforeAndAfterLambingsIn, lLambingsOut, lAfterAndBeforeLambingsIn, lLessDeadsBirths
                     ' When the quantity-after-lambing row is hidden, the reproduction base is 0
                     ' instead of the after-and-before figure.
                     If .RowHidden(lQtyAfterLambing) Then

@@ -299,7 +299,7 @@ PROC_ERR:
   '------------------------------------------------------------------------------------
 
   <System.ComponentModel.Browsable(False)>
-  Public ReadOnly Property TheControls() As System.Windows.Forms.Form.ControlCollection
+  Public ReadOnly Property TheControls() As System.Windows.Forms.Control.ControlCollection
     Get
       TheControls = Me.Controls
     End Get

@@ -255,7 +255,7 @@ ErrHandler:
             StockRec = ChkCheckboxes(8).Checked
         End Get
     End Property
-    <System.ComponentModel.Browsable(False)> ReadOnly Property TheControls() As Global.System.Windows.Forms.Form.ControlCollection
+    <System.ComponentModel.Browsable(False)> ReadOnly Property TheControls() As Global.System.Windows.Forms.Control.ControlCollection
         Get
             TheControls = Me.Controls
         End Get

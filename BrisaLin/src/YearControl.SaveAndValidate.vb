@@ -20,7 +20,7 @@ Partial Public Class YearControl
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 		
 		' Saves, then reruns the dependent calculations. Returns True only if validation passed
-		' and the save path was reached.
+		' and the save went through.
 		If Validate_Renamed() Then 
 			
 			If Mode = EmEditMode.emCopy Then 
@@ -60,6 +60,8 @@ Partial Public Class YearControl
 			End If
 			
 			saveRecord()
+			' A save that failed returns False, with the change flag kept and no recalculation.
+			If mbSaveRecordFailed Then GoTo CopyEnd
 			' A deleted year gets no recalculation.
 			If Mode <> EmEditMode.emDelete Then 
 				Dim Calc As New ClsCalculation
@@ -98,23 +100,20 @@ CopyEnd:
 ErrRoutine: 
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 		RecordError(Err.Description & vbNewLine & "Source: SaveRoutine " & Err.Source, MsgBoxStyle.Critical)
-		' After logging, execution carries on with the next statement.
-		Resume Next
+		' After logging, the save stops and returns False.
+		Resume CopyEnd
 	End Function
 	
 	Public Sub saveRecordThreadStarter()
-		'the purpose of 'saverecordthreadstarter' is to start a new *thread* that does the real work of saving,
-		'saving on a new thread is called asynchronous execution
+		'saveRecord reads the form's controls, so it runs on this (the UI) thread.
 		
 		mbInSaveRecord = True
 		
-		'call saverecord asynchronously:
-		System.Threading.ThreadPool.QueueUserWorkItem(AddressOf saveRecord)
+		saveRecord()
 		
 		'and then wait for it to finish.
-		While mbInSaveRecord 'wait for the new thread, while it runs in the background
-			' DoEvents keeps the form painting and responsive while the worker thread runs; the
-			' loop ends only when saveRecord clears mbInSaveRecord.
+		While mbInSaveRecord
+			' The loop ends only when saveRecord clears mbInSaveRecord.
 			Application.DoEvents()
 		End While
 	End Sub
@@ -448,12 +447,13 @@ ErrRoutine:
 	End Function
 	
 	''' <summary>
-	''' Runs on the UI thread from SaveRoutine or on a pool thread from saveRecordThreadStarter.
-	''' Errors are logged and the routine always ends at ErrorHandler.
+	''' Runs on the UI thread from SaveRoutine or from saveRecordThreadStarter.
+	''' Errors are logged, set mbSaveRecordFailed, and the routine always ends at ErrorHandler.
 	''' </summary>
 	Private Sub saveRecord()
 		
 		On Error GoTo ErrRoutine
+		mbSaveRecordFailed = False
 		
 		Dim lCursor As System.Windows.Forms.Cursor
 		Dim oCommand As adodb.Command
@@ -611,6 +611,7 @@ ErrorHandler:
 ErrRoutine: 
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 		RecordError(Err.Description & vbNewLine & "Source: Saverecord " & Err.Source & vbNewLine & Err.Description & Erl(), MsgBoxStyle.Critical)
+		mbSaveRecordFailed = True
 		Resume ErrorHandler
 		Resume Next
 	End Sub

@@ -75,9 +75,9 @@ ErrorHandler:
                 rsCombined4YearMarketLoad("YearID").Value = mlYearID
                 rsCombined4YearMarketLoad(C_RSFldHasCombined4YearMarket).Value = mbHasCombined4YearMarket
             End If
-            ' The write happens only when the field holds a non-empty value and
-            ' mbHasCombined4YearMarket is True. Otherwise nothing is sent to the database.
-            If rsCombined4YearMarketLoad(C_RSFldHasCombined4YearMarket).Value & "" <> "" And mbHasCombined4YearMarket Then
+            ' The write happens when the field holds a value (a new row has just been given one) or
+            ' mbHasCombined4YearMarket is True, so a cleared option is stored as False.
+            If rsCombined4YearMarketLoad(C_RSFldHasCombined4YearMarket).Value & "" <> "" Or mbHasCombined4YearMarket Then
                 rsCombined4YearMarketLoad(C_RSFldHasCombined4YearMarket).Value = mbHasCombined4YearMarket & ""
                 rsCombined4YearMarketLoad.UpdateBatch()
             End If

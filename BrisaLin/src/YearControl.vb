@@ -162,6 +162,7 @@ Partial Public Class YearControl
 	'Passwords - user can change these
 	Private msPassword As String = ""
 	Private mbInSaveRecord As Boolean = False
+	Private mbSaveRecordFailed As Boolean
 	
 	
 	''' <summary>

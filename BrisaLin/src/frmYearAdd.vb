@@ -111,10 +111,11 @@ L1:
             ' The delete runs once per run of equal DynamicFieldID values, so rows must come back
             ' grouped by that field. liPrev starts at 0, so a first field ID of 0 is skipped.
             If liPrev <> ADOARs.Fields("DynamicFieldID").Value Then
-                ' This removes every DynamicFieldyear row for that year and field, not only the
-                ' extra copies.
+                ' This removes the extra copies and keeps the first row (lowest ID) of that year and field.
                 lsSql = "Delete * from DynamicFieldyear where YearId = " & mlYearID & _
-                        " AND DynamicFieldID = " & ADOARs.Fields("DynamicFieldID").Value
+                        " AND DynamicFieldID = " & ADOARs.Fields("DynamicFieldID").Value & _
+                        " AND ID > (Select Min(ID) From DynamicFieldyear Where YearId = " & mlYearID & _
+                        " AND DynamicFieldID = " & ADOARs.Fields("DynamicFieldID").Value & ")"
                 UpgradeSupport.ElriDorclsGlobal_definst.ADOGlobalConn.Execute(lsSql)
             End If
 

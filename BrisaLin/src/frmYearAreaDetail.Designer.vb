@@ -71,7 +71,7 @@ Partial Class FrmYearAreaDetail
     Private Const C_MEAT As Integer = 1
     Private Const C_MILK As Integer = 2
     Private Const C_FIBRE As Integer = 3
-    Private mbCancelled As Boolean
+    Private mbCancelled As Boolean = True
     Private mbLoading As Boolean
     Private mbEditable As Boolean
     Private mbDataChanged As Boolean

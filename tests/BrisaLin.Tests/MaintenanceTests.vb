@@ -430,6 +430,29 @@ Public Class MaintenanceTests
     End Sub
 
     <Fact>
+    Public Sub Year_CloseBoxWithUnsavedChanges_NoKeepsTheEditorOpen()
+        TestProgram.OnUi(Sub()
+                             Dim iFarm As Integer = AddFarm(AddUser(NewName("yr"), "", True), NewName("YFarm "))
+                             Conn().Execute("INSERT INTO [Year] (FarmID, Name, [Year], Actual, DairyPresent) VALUES (" & iFarm & ", '2025 Actual', 2025, 1, 1)")
+                             ProvideProgramImages()
+                             Using answers As New DialogAnswers
+                                 ' FrmYears' Edit.
+                                 Dim frm As New FrmYear
+                                 frm.RefreshTab()
+                                 frm.LoadRecord(CInt(Value("SELECT MAX(ID) FROM [Year]")))
+                                 frm.ucYearControl.TxtFields(0).Text = "2025 Changed"
+                                 answers.PreferredButton = "No"
+                                 frm.Close()
+                                 Assert.Contains("Close This Document without saving?", answers.Messages)
+                                 Assert.False(frm.IsDisposed)
+                                 answers.PreferredButton = "Yes"
+                                 frm.Close()
+                                 Assert.True(frm.IsDisposed)
+                             End Using
+                         End Sub)
+    End Sub
+
+    <Fact>
     Public Sub MainWindow_ResetGridColumns_DeletesTheSavedWidthsAndClosesTheLists()
         TestProgram.OnUi(Sub()
                              Dim sGrid As String = ElriDor.ClsGlobal.GetAppDataPath() & "Grids\Grid_VsflexFarms.xml"

@@ -44,6 +44,8 @@ Public Class YearTests
         Assert.Equal("7", StoredValue(iYear, 11187))
         ' The effective area beside dairy counts sheep, beef and both other areas and crop.
         Assert.Equal("18", StoredValue(iYear, 326))
+        ' The combined four-year market option, left clear, is stored as such.
+        Assert.Equal("False", StoredValue(iYear, 11355))
 
         ' FrmYears' Open: the year's record loaded into a year header.
         Dim frmEdit As New FrmYearAdd
@@ -55,6 +57,11 @@ Public Class YearTests
             Assert.True(.OptActual(1).Checked)
             Assert.Equal(6, .CboCFYearStart.SelectedIndex)
         End With
+        ' Closing the dialog removes a field's extra copies and keeps its first row.
+        Conn().Execute("INSERT INTO DynamicFieldYear (YearID, DynamicFieldID, Value) VALUES (" & iYear & ", 22, '1')")
+        frmEdit.Show()
+        frmEdit.Close()
+        Assert.Equal(1, CInt(Conn().Execute("SELECT COUNT(*) FROM DynamicFieldYear WHERE YearID = " & iYear & " AND DynamicFieldID = 22").Fields(0).Value))
     End Sub
 
     <Fact>
@@ -98,7 +105,9 @@ Public Class YearTests
             frm.ChkFarmType(14).CheckState = CheckState.Unchecked
             Assert.True(frm.TxtField(4).Enabled)
             Assert.True(frm.TxtField(6).Enabled)
+            ' Closed without OK (as by its close box), the dialog's changes are not taken.
             frm.Close()
+            Assert.True(frm.Cancelled)
         End Using
     End Sub
 
