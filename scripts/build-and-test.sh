@@ -10,6 +10,9 @@ export PROGRAMDATA="${PROGRAMDATA:-$(mktemp -d)}"
 sh BrisaLin/Database/make-data.sh "$PROGRAMDATA"
 out=$(mktemp -d)
 status=0
+# Each class gets a display number of its own (xvfb-run -a looks upwards from it), so that a class
+# never meets the display the one before it is still closing.
+display=99
 # Each test class runs in a process of its own (the program keeps one global object and its open
 # forms), with a time limit so that a window left waiting fails the run instead of hanging it.
 for proj in tests/*/*.vbproj; do
@@ -19,7 +22,8 @@ for proj in tests/*/*.vbproj; do
   dll="$(dirname "$proj")/bin/Debug/net48/$name.dll"
   for class in $(grep -l "<Fact" "$(dirname "$proj")"/*.vb | xargs sed -n 's/^Public Class \([A-Za-z0-9_]*\).*/\1/p'); do
     echo "== $name.$class"
-    timeout 300 xvfb-run -a mono "$runner" "$dll" -class "$name.$class" -xml "$out/$name.$class.xml" || { echo "FAILED or timed out: $name.$class"; status=1; }
+    display=$((display + 1))
+    timeout 300 xvfb-run -a -n "$display" mono "$runner" "$dll" -class "$name.$class" -xml "$out/$name.$class.xml" || { echo "FAILED or timed out: $name.$class"; status=1; }
   done
 done
 python3 - "$out" <<'PY'
